@@ -1,0 +1,52 @@
+Partial Class Options
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabControlSettings As TabControl
+    Friend WithEvents TabPageGeneral As TabPage
+    Friend WithEvents TabPageTabs As TabPage
+    Friend WithEvents PanelBottom As Panel
+    Friend WithEvents ButtonApply As Button
+    Friend WithEvents ButtonOK As Button
+    Friend WithEvents ButtonCancel As Button
+    Friend WithEvents PanelTop As Panel
+    Friend WithEvents TabPageFavorites As TabPage
+    Friend WithEvents TabPageWarnings As TabPage
+    Friend WithEvents CheckBoxInlineAutoComplete As CheckBox
+    Friend WithEvents ButtonSelectFavoriteFolder As Button
+    Friend WithEvents TextBoxStartupFolder As TextBox
+    Friend WithEvents CheckBoxHideMenuBar As CheckBox
+    Friend WithEvents CheckBoxAutoUpdate As CheckBox
+    Friend WithEvents RadioButtonLeft As RadioButton
+    Friend WithEvents RadioButtonRight As RadioButton
+    Friend WithEvents Label2 As Label
+    Friend WithEvents GroupBoxTabTitle As GroupBox
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents LabelNewConnection As Label
+    Friend WithEvents TextBoxDisconnected As TextBox
+    Friend WithEvents TextBoxConnected As TextBox
+    Friend WithEvents TextBoxConnecting As TextBox
+    Friend WithEvents TextBoxNewConnection As TextBox
+    Friend WithEvents NumericUpDownLimitTitleLength As NumericUpDown
+    Friend WithEvents CheckBoxLimitTitleLength As CheckBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents CheckBoxFavoritesAutoConnect As CheckBox
+    Friend WithEvents CheckBoxWarningClosingTab As CheckBox
+    Friend WithEvents CheckBoxWarningClosingApp As CheckBox
+    Friend WithEvents TabPageSysKeys As TabPage
+    Friend WithEvents ComboBoxSysKeyFirstKeyStroke As ComboBox
+    Friend WithEvents LabelFirstKeyStroke As Label
+    Friend WithEvents CheckBoxShowNotificationSysKey As CheckBox
+    Friend WithEvents CheckBoxUseSysKeyShortcuts As CheckBox
+    Friend WithEvents Label9 As Label
+    Friend WithEvents LinkLabelShowSysKeys As LinkLabel
+    Friend WithEvents CheckBoxRemoveFromMRUOnFailure As CheckBox
+    Friend WithEvents CheckBoxFavoriteOnStartup As CheckBox
+    Friend WithEvents ButtonResetToDefault As Button
+    Friend WithEvents ButtonResetToClassic As Button
+    Friend WithEvents Label7 As Label
+    Friend WithEvents NumericUpDownDetachedHeight As NumericUpDown
+    Friend WithEvents NumericUpDownDetachedWidth As NumericUpDown
+End Class
