@@ -55,7 +55,7 @@ Public Class ProfileCleaner
     ''' </summary>
     Private Sub LoadCurrentRDTabsSettingsFilesToListView(root As String)
         If My.Computer.FileSystem.DirectoryExists(root) Then
-            For Each foundFile As String In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "settings.history.*")
+            For Each foundFile As String In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "Settings.history.*")
                 Dim myFileInfo As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(foundFile)
                 Dim myListItem As New ListViewItem("Current")
                 myListItem.SubItems.Add("Settings History - " & myFileInfo.LastWriteTime.ToShortDateString())
@@ -63,7 +63,7 @@ Public Class ProfileCleaner
                 ListViewMain.Items.Add(myListItem)
                 myFileInfo = Nothing
             Next
-            For Each foundFile As String In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "persistentstorage.history.*")
+            For Each foundFile As String In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "PersistentStorage.history.*")
                 Dim myFileInfo As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(foundFile)
                 Dim myListItem As New ListViewItem("Current")
                 myListItem.SubItems.Add("Persistent Storage History - " & myFileInfo.LastWriteTime.ToShortDateString())
@@ -71,7 +71,7 @@ Public Class ProfileCleaner
                 ListViewMain.Items.Add(myListItem)
                 myFileInfo = Nothing
             Next
-            For Each foundFile As String In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "favorites.history.*")
+            For Each foundFile As String In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "Favorites.history.*")
                 Dim myFileInfo As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(foundFile)
                 Dim myListItem As New ListViewItem("Current")
                 myListItem.SubItems.Add("Favorites History - " & myFileInfo.LastWriteTime.ToShortDateString())
@@ -79,7 +79,7 @@ Public Class ProfileCleaner
                 ListViewMain.Items.Add(myListItem)
                 myFileInfo = Nothing
             Next
-            For Each foundFile As String In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "settings.old.*")
+            For Each foundFile As String In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "Settings.old.*")
                 Dim myFileInfo As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(foundFile)
                 Dim myListItem As New ListViewItem("Previous")
                 myListItem.SubItems.Add("Settings Pre-Upgrade - " & myFileInfo.LastWriteTime.ToShortDateString())
@@ -87,7 +87,7 @@ Public Class ProfileCleaner
                 ListViewMain.Items.Add(myListItem)
                 myFileInfo = Nothing
             Next
-            For Each foundFile As String In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "persistentstorage.old.*")
+            For Each foundFile As String In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "PersistentStorage.old.*")
                 Dim myFileInfo As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(foundFile)
                 Dim myListItem As New ListViewItem("Previous")
                 myListItem.SubItems.Add("Persistent Storage Pre-Upgrade - " & myFileInfo.LastWriteTime.ToShortDateString())
@@ -95,7 +95,7 @@ Public Class ProfileCleaner
                 ListViewMain.Items.Add(myListItem)
                 myFileInfo = Nothing
             Next
-            For Each foundFile As String In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "favorites.old.*")
+            For Each foundFile As String In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchTopLevelOnly, "Favorites.old.*")
                 Dim myFileInfo As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(foundFile)
                 Dim myListItem As New ListViewItem("Previous")
                 myListItem.SubItems.Add("Favorites Pre-Upgrade - " & myFileInfo.LastWriteTime.ToShortDateString())
@@ -111,14 +111,6 @@ Public Class ProfileCleaner
 
         LoadLegacyRDTabsProfiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NorveTec")
 
-        LoadLegacyRDTabsProfiles(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\NorveTec")
-
-        LoadLegacyRDTabsProfiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NorveTec")
-
-        LoadLegacyRDTabsProfiles(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\NorveTec")
-
-        LoadLegacyRDTabsProfiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\NorveTec")
-
     End Sub
 
     Private Sub LoadLegacyRDTabsProfiles(root As String)
@@ -127,10 +119,9 @@ Public Class ProfileCleaner
             ' Populate the versions list with just upgradeable versions
             Dim ProductName As String
             For Each foundpath As String In My.Computer.FileSystem.GetDirectories(root)
-                ' Mid is 1-based, so adding 2 to the 0-based LastIndexOf starts just after the
-                ' last backslash. For "C:\Z\RDTabs.exe_X", LastIndexOf is 4 and Mid starts at
-                ' position 6, giving "RDTabs.exe_X".
-                ProductName = Mid(foundpath, foundpath.LastIndexOf("\") + 2)
+                ' The last part of the path, e.g. "RDTabs.exe_X" for "C:\Z\RDTabs.exe_X", whichever
+                ' separator the system returns.
+                ProductName = IO.Path.GetFileName(foundpath)
                 ' This is a case-insensitive prefix match. Strings.Left returns the whole name
                 ' when it is shorter than the count, so short names simply fail the comparison.
                 If Strings.Left(ProductName, 10).ToUpper = "RDTABS.EXE" OrElse Strings.Left(ProductName, 17).ToUpper = "RDTABS.VSHOST.EXE" Then
@@ -145,7 +136,7 @@ Public Class ProfileCleaner
         ' its name.
         For Each foundpath As String In My.Computer.FileSystem.GetDirectories(root)
             ' Add an entry to the versions list
-            Dim ProductVersion As String = Mid(foundpath, foundpath.LastIndexOf("\") + 2)
+            Dim ProductVersion As String = IO.Path.GetFileName(foundpath)
             If ProductVersion.Split("."c).Length >= 4 Then ProductVersion = Strings.Left(ProductVersion, ProductVersion.LastIndexOf("."))
             ' Add the item
             Dim myListItem As New ListViewItem(ProductVersion)
