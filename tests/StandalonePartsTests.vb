@@ -135,3 +135,72 @@ Public Class ProfileCleanerTests
         f.Close()
     End Sub
 End Class
+
+Public Class LaunchTSAdminTests
+    <Fact>
+    Public Sub FindsTheManagerUnderSystemRootOrReportsNotFound()
+        Dim root As String = Path.Combine(Path.GetTempPath(), "sysroot" & Guid.NewGuid().ToString("N"))
+        Dim saved As String = Environment.GetEnvironmentVariable("SystemRoot")
+        Environment.SetEnvironmentVariable("SystemRoot", root)
+        Try
+            Directory.CreateDirectory(Path.Combine(root, "system32"))
+            Assert.False(NorveTec.RDTabs.LaunchTSAdmin.Launch.FindTSAdmin().Found)
+            ' The .msc needs mmc.exe; without it the tsadmin.exe fallbacks are not tried.
+            File.WriteAllText(Path.Combine(root, "system32", "tsadmin.msc"), "")
+            Assert.False(NorveTec.RDTabs.LaunchTSAdmin.Launch.FindTSAdmin().Found)
+            File.WriteAllText(Path.Combine(root, "system32", "mmc.exe"), "")
+            Dim found = NorveTec.RDTabs.LaunchTSAdmin.Launch.FindTSAdmin()
+            Assert.True(found.Found)
+            Assert.Equal(root & "\system32\mmc.exe", found.FileName)
+            Assert.Equal(root & "\system32\tsadmin.msc", found.Arguments)
+        Finally
+            Environment.SetEnvironmentVariable("SystemRoot", saved)
+        End Try
+    End Sub
+End Class
+
+Public Class ErrorReportTests
+    Private Shared Function SendAndWait(answer As String, ByRef request As String) As String
+        Dim listener As New HttpListener()
+        Dim prefix As String = "http://127.0.0.1:" & (39000 + New Random().Next(1000)) & "/"
+        listener.Prefixes.Add(prefix)
+        listener.Start()
+        Dim got As String = Nothing
+        Dim server As New Thread(Sub()
+                                     Dim ctx As HttpListenerContext = listener.GetContext()
+                                     got = ctx.Request.Url.Query
+                                     Dim b As Byte() = Text.Encoding.UTF8.GetBytes(answer)
+                                     ctx.Response.OutputStream.Write(b, 0, b.Length)
+                                     ctx.Response.Close()
+                                 End Sub)
+        server.Start()
+        Dim dlg As New NorveTec.ErrorReporter.SendReportDialog(prefix & "report", "TestApp", New InvalidOperationException("boom"), New Version(1, 2, 3), New ObjectModel.ReadOnlyCollection(Of Reflection.Assembly)({GetType(ErrorReportTests).Assembly}))
+        Try
+            dlg.Show()
+            Assert.Contains("TestApp", dlg.LabelMessage.Text)
+            dlg.ButtonSendErrorReport.PerformClick()
+            Dim until As Date = Now.AddSeconds(15)
+            While dlg.ButtonCancel.Text <> "&Close" AndAlso Now < until
+                Application.DoEvents()
+                Thread.Sleep(20)
+            End While
+            request = got
+            Return dlg.LabelSendStatus.Text
+        Finally
+            dlg.Close()
+            listener.Stop()
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub ReportReachesTheServerAndItsAnswerIsShown()
+        Dim request As String = Nothing
+        Assert.StartsWith("Error Report Successfully Transmitted", SendAndWait("SUCCESS|stored", request))
+        Dim q = Web.HttpUtility.ParseQueryString(request)
+        Assert.Equal("TestApp", q("a"))
+        Assert.Equal("1.2.3", q("v"))
+        Assert.Contains("boom", q("e"))
+        Assert.EndsWith("Details: Disk full", SendAndWait("FAILURE|Disk full", request))
+        Assert.Contains("(2)", SendAndWait("SUCCESS", request))
+    End Sub
+End Class
