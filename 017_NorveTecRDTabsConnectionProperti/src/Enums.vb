@@ -12,6 +12,8 @@ Public Class Enums
         Disconnected
         Connecting
         Connected
+        ' Connected, with the remote logon/authentication still in progress.
+        Authenticating
     End Enum
 
     ''' <summary>
