@@ -51,9 +51,9 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 			Dim newRDP As RDTabs.ConnectionProperties.RDPConnectionProperties = Nothing
 
 			Select Case absoluteTabPaneLocation
-				Case TabPaneAbsoluteLocation.OriginatingPane
+				Case TabPaneAbsoluteLocation.FirstTabPane
 					tempPG = _manager.FindFirstPageGroup()
-				Case TabPaneAbsoluteLocation.ActivePane
+				Case TabPaneAbsoluteLocation.ActiveTabPane
 					' The active page's group is used, so the new tab follows whichever pane has
 					' focus.
 					tempPG = _manager.ActivePage.MyParentPageGroup
@@ -61,7 +61,7 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 					Throw New PowerShellAutomationRuntimeException("Invalid value for TabPaneAbsoluteLocation.")
 			End Select
 
-			' The pane lookup runs before the relative location is checked, so even a Floating
+			' The pane lookup runs before the relative location is checked, so even a Detached
 			' request fails here when no group is found.
 			If tempPG Is Nothing Then
 				Throw New PowerShellAutomationRuntimeException("Unable to locate Tab Window.  This error should not be encountered unless you are somehow executing a script while RD Tabs itself is terminating.  If this is not the case, please inform the developer on how to reproduce this error.")
@@ -80,24 +80,24 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 
 
 			Select Case relativeTabPaneLocation
-				Case TabPaneRelativeLocation.TabGroup
-					' TabGroup adds the tab to the existing pane without making a new one.
+				Case TabPaneRelativeLocation.InCurrentTabPane
+					' InCurrentTabPane adds the tab to the existing pane without making a new one.
 					_manager.CreateTab(tempPG, False, newRDP, autoConnect, False, True)
-				Case TabPaneRelativeLocation.PaneDown
+				Case TabPaneRelativeLocation.Below
 					' The page is created with no group, then the existing group places it beside
 					' itself in a new pane.
 					Dim tempPage As TabPanel.Page = _manager.CreateTab(Nothing, False, newRDP, autoConnect, True, True)
 					tempPG.NewTabAndPaneAbove(tempPage)
-				Case TabPaneRelativeLocation.PaneUp
+				Case TabPaneRelativeLocation.Above
 					Dim tempPage As TabPanel.Page = _manager.CreateTab(Nothing, False, newRDP, autoConnect, True, True)
 					tempPG.NewTabAndPaneBelow(tempPage)
-				Case TabPaneRelativeLocation.PaneRight
+				Case TabPaneRelativeLocation.ToTheRight
 					Dim tempPage As TabPanel.Page = _manager.CreateTab(Nothing, False, newRDP, autoConnect, True, True)
 					tempPG.NewTabAndPaneToTheLeft(tempPage)
-				Case TabPaneRelativeLocation.PaneLeft
+				Case TabPaneRelativeLocation.ToTheLeft
 					Dim tempPage As TabPanel.Page = _manager.CreateTab(Nothing, False, newRDP, autoConnect, True, True)
 					tempPG.NewTabAndPaneToTheRight(tempPage)
-				Case TabPaneRelativeLocation.Floating
+				Case TabPaneRelativeLocation.Detached
 					' A floating tab ignores the group found above.
 					_manager.CreateNewFloatingTab(newRDP, autoConnect, True)
 				Case Else
@@ -237,17 +237,17 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 		' that moment.
 		Dim tempAwc As New ActiveWindowClass(_manager)
 		Select Case window
-			Case TargetWindow.AttachedWindow
+			Case TargetWindow.MainWindow
 				isFloatingFlag = False
-			Case TargetWindow.DetachedWindow
+			Case TargetWindow.ActiveWindow
 				isFloatingFlag = True
 		End Select
 
-		' A DetachedWindow request falls back to the main form when the main form is active. Any
+		' An ActiveWindow request falls back to the main form when the main form is active. Any
 		' other TargetWindow value leaves the flag False and also targets the main form.
 		If Not isFloatingFlag OrElse tempAwc.IsMain Then
 			If My.Application.MainFormReference Is Nothing Then
-				Return Enumerations.WindowState.Invisible
+				Return Enumerations.WindowState.Minimized
 			End If
 
 			' A borderless form counts as full screen whatever its WindowState, so this test has
@@ -262,12 +262,12 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 				Else
 					Dim temp As Windows.Forms.FormWindowState = My.Application.MainFormReference.WindowState
 					' NOTE: have to use this complex routine because Form.WindowState never seems to return Minimized.
-					Return Enumerations.WindowState.Invisible
+					Return Enumerations.WindowState.Minimized
 				End If
 			End If
 		ElseIf isFloatingFlag AndAlso tempAwc.IsFloatingPanel Then
 			If tempAwc.ActiveFloatingPanel Is Nothing Then
-				Return Enumerations.WindowState.Invisible
+				Return Enumerations.WindowState.Minimized
 			End If
 
 			' Floating panels follow the same border-first rule as the main form.
@@ -281,12 +281,12 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 				Else
 					Dim temp As Windows.Forms.FormWindowState = tempAwc.ActiveFloatingPanel.WindowState
 					' NOTE: have to use this complex routine because Form.WindowState never seems to return Minimized.
-					Return Enumerations.WindowState.Invisible
+					Return Enumerations.WindowState.Minimized
 				End If
 			End If
 		ElseIf isFloatingFlag AndAlso tempAwc.IsFloatingTab Then
 			If tempAwc.ActiveFloatingTab Is Nothing Then
-				Return Enumerations.WindowState.Invisible
+				Return Enumerations.WindowState.Minimized
 			End If
 
 			' Floating tabs have no border check, so for them FullScreen is never reported.
@@ -297,10 +297,10 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 			Else
 				Dim temp As Windows.Forms.FormWindowState = tempAwc.ActiveFloatingTab.WindowState
 				' NOTE: have to use this complex routine because Form.WindowState never seems to return Minimized.
-				Return Enumerations.WindowState.Invisible
+				Return Enumerations.WindowState.Minimized
 			End If
 		Else
-			Return Enumerations.WindowState.Invisible
+			Return Enumerations.WindowState.Minimized
 		End If
 	End Function
 
@@ -313,9 +313,9 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 			Dim isFloatingFlag As Boolean = False
 			Dim tempAwc As New ActiveWindowClass(_manager)
 			Select Case window
-				Case TargetWindow.AttachedWindow
+				Case TargetWindow.MainWindow
 					isFloatingFlag = False
-				Case TargetWindow.DetachedWindow
+				Case TargetWindow.ActiveWindow
 					isFloatingFlag = True
 			End Select
 
@@ -339,8 +339,8 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 							My.Application.MainFormReference.FullScreen(False)
 						End If
 						My.Application.MainFormReference.WindowState = Windows.Forms.FormWindowState.Normal
-					ElseIf state = Enumerations.WindowState.Invisible Then
-						' Invisible minimizes the form. GetWindowState reports it as Invisible
+					ElseIf state = Enumerations.WindowState.Minimized Then
+						' Minimized minimizes the form. GetWindowState reports it as Minimized
 						' again because any state other than Maximized or Normal maps there.
 						My.Application.MainFormReference.WindowState = Windows.Forms.FormWindowState.Minimized
 					End If
@@ -362,7 +362,7 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 							tempAwc.ActiveFloatingPanel.FullScreen(False)
 						End If
 						tempAwc.ActiveFloatingPanel.WindowState = Windows.Forms.FormWindowState.Normal
-					ElseIf state = Enumerations.WindowState.Invisible Then
+					ElseIf state = Enumerations.WindowState.Minimized Then
 						tempAwc.ActiveFloatingPanel.WindowState = Windows.Forms.FormWindowState.Minimized
 					End If
 				End If
@@ -377,7 +377,7 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 						tempAwc.ActiveFloatingTab.WindowState = Windows.Forms.FormWindowState.Maximized
 					ElseIf state = Enumerations.WindowState.Normal Then
 						tempAwc.ActiveFloatingTab.WindowState = Windows.Forms.FormWindowState.Normal
-					ElseIf state = Enumerations.WindowState.Invisible Then
+					ElseIf state = Enumerations.WindowState.Minimized Then
 						tempAwc.ActiveFloatingTab.WindowState = Windows.Forms.FormWindowState.Minimized
 					End If
 				End If
@@ -395,9 +395,9 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 		Dim isFloatingFlag As Boolean = False
 		Dim tempAwc As New ActiveWindowClass(_manager)
 		Select Case window
-			Case TargetWindow.AttachedWindow
+			Case TargetWindow.MainWindow
 				isFloatingFlag = False
-			Case TargetWindow.DetachedWindow
+			Case TargetWindow.ActiveWindow
 				isFloatingFlag = True
 		End Select
 
@@ -424,9 +424,9 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 			Dim isFloatingFlag As Boolean = False
 			Dim tempAwc As New ActiveWindowClass(_manager)
 			Select Case window
-				Case TargetWindow.AttachedWindow
+				Case TargetWindow.MainWindow
 					isFloatingFlag = False
-				Case TargetWindow.DetachedWindow
+				Case TargetWindow.ActiveWindow
 					isFloatingFlag = True
 			End Select
 
@@ -452,9 +452,9 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 		Dim isFloatingFlag As Boolean = False
 		Dim tempAwc As New ActiveWindowClass(_manager)
 		Select Case window
-			Case TargetWindow.AttachedWindow
+			Case TargetWindow.MainWindow
 				isFloatingFlag = False
-			Case TargetWindow.DetachedWindow
+			Case TargetWindow.ActiveWindow
 				isFloatingFlag = True
 		End Select
 
