@@ -151,26 +151,26 @@ Partial Public Class ConnectionPropertiesControl
         Else
             prop.DesktopHeight = 200
         End If
-        ' If neither radio button is checked, the mode falls back to FitToMonitor.
+        ' If neither radio button is checked, the mode falls back to RDPAutomatic.
         If RadioButtonCustomSize.Checked = True Then
-            prop.DesktopDisplayMode = DisplayMode.CustomSize
+            prop.DesktopDisplayMode = DisplayMode.Custom
         ElseIf RadioButtonFitToAppWindow.Checked = True Then
-            prop.DesktopDisplayMode = DisplayMode.FitToAppWindow
+            prop.DesktopDisplayMode = DisplayMode.FitAppWindow
         Else
-            prop.DesktopDisplayMode = DisplayMode.FitToMonitor
+            prop.DesktopDisplayMode = DisplayMode.RDPAutomatic
         End If
 
         'Bit Depth
         If RadioButton8Bit.Checked = True Then
-            prop.BitDepth = RDPColorDepth.Bit8
+            prop.BitDepth = RDPColorDepth.EightBit
         ElseIf RadioButton15Bit.Checked = True Then
-            prop.BitDepth = RDPColorDepth.Bit15
+            prop.BitDepth = RDPColorDepth.FifteenBit
         ElseIf RadioButton24Bit.Checked = True Then
-            prop.BitDepth = RDPColorDepth.Bit24
+            prop.BitDepth = RDPColorDepth.TwentyFourBit
         ElseIf RadioButton32Bit.Checked = True Then
-            prop.BitDepth = RDPColorDepth.Bit32
+            prop.BitDepth = RDPColorDepth.ThirtyTwoBit
         Else
-            prop.BitDepth = RDPColorDepth.Bit16
+            prop.BitDepth = RDPColorDepth.SixteenBit
         End If
         prop.ScaleDesktopToFit = CheckBoxScaleToFit.Checked
         prop.ScaleDesktopMaintainAspectRatio = CheckBoxMaintainAspectRatio.Checked
@@ -178,6 +178,7 @@ Partial Public Class ConnectionPropertiesControl
         prop.SuspendBackgroundNetworkTraffic = CheckBoxSuspendNetworkTraffic.Checked
         prop.DisableCompression = CheckBoxDisableCompression.Checked
         prop.AutoRedial = CheckBoxRedial.Checked
+        prop.AutoReconnect = CheckBoxAutoReconnect.Checked
 
         'Programs
         prop.StartProgramAfterLogon = CheckBoxProgramStart.Checked
@@ -187,17 +188,17 @@ Partial Public Class ConnectionPropertiesControl
         'Local Resources
         'Sound
         If RadioButtonSoundBring.Checked = True Then
-            prop.AudioRedirectionMode = RDPAudioRedirection.Play
+            prop.AudioRedirectionMode = RDPAudioRedirection.RedirectToClient
         ElseIf RadioButtonSoundLeave.Checked = True Then
-            prop.AudioRedirectionMode = RDPAudioRedirection.LeaveAtRemoteComputer
+            prop.AudioRedirectionMode = RDPAudioRedirection.PlayAtRemote
         Else
-            prop.AudioRedirectionMode = RDPAudioRedirection.DoNotPlay
+            prop.AudioRedirectionMode = RDPAudioRedirection.DisableSound
         End If
         'Windows Keys
         If RadioButtonWindowsKeySend.Checked = True Then
-            prop.KeyboardHookMode = RDPKeyboardHookMode.RemoteComputer
+            prop.KeyboardHookMode = RDPKeyboardHookMode.AlwaysRemote
         Else
-            prop.KeyboardHookMode = RDPKeyboardHookMode.LocalComputer
+            prop.KeyboardHookMode = RDPKeyboardHookMode.OnlyLocal
         End If
 
         'Devices Resource
@@ -227,11 +228,11 @@ Partial Public Class ConnectionPropertiesControl
 
         'Advanced
         If RadioButtonSecurityTLSAttempt.Checked Then
-            prop.AuthenticationLevel = RDPAuthLevel.TLSAuthAttempt
+            prop.AuthenticationLevel = RDPAuthLevel.Attempt
         ElseIf RadioButtonSecurityTLSRequired.Checked Then
-            prop.AuthenticationLevel = RDPAuthLevel.TLSAuthRequired
+            prop.AuthenticationLevel = RDPAuthLevel.Require
         Else
-            prop.AuthenticationLevel = RDPAuthLevel.TLSAuthNone
+            prop.AuthenticationLevel = RDPAuthLevel.None
         End If
 
         prop.NetworkLevelAuthentication = CheckBoxEnableNetworkLevelAuthentication.Checked
@@ -245,14 +246,14 @@ Partial Public Class ConnectionPropertiesControl
         prop.SetTSGatewayPassword(TextBoxGatewayPassword.Text)
         prop.TSGatewayDomain = TextBoxGatewayDomain.Text
         ' An item must be selected here, because SelectedItem.ToString is called without a null
-        ' check. The match ignores case, so "ntlm" and "NTLM" both map to AuthenticationRequired.
-        ' Any item other than the two named ones maps to None.
+        ' check. The match ignores case, so "ntlm" and "NTLM" both map to NTLM.
+        ' Any item other than the two named ones maps to SelectLater.
         If ComboBoxLogonMethod.SelectedItem.ToString.ToUpper = "NTLM" Then
-            prop.TSGatewayLogonAuthMethod = TSGatewayLogonMethod.AuthenticationRequired
+            prop.TSGatewayLogonAuthMethod = TSGatewayLogonMethod.NTLM
         ElseIf ComboBoxLogonMethod.SelectedItem.ToString.ToUpper = "SMART CARD" Then
             prop.TSGatewayLogonAuthMethod = TSGatewayLogonMethod.SmartCard
         Else
-            prop.TSGatewayLogonAuthMethod = TSGatewayLogonMethod.None
+            prop.TSGatewayLogonAuthMethod = TSGatewayLogonMethod.SelectLater
         End If
 
 

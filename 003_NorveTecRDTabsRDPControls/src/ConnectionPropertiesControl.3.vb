@@ -56,11 +56,11 @@ Partial Public Class ConnectionPropertiesControl
         ' becomes 4096x2048.
         If prop.DesktopWidth < 200 Then prop.DesktopWidth = 200
         If prop.DesktopHeight < 200 Then prop.DesktopHeight = 200
-        If Me.RDPVersion >= RDPVer.RDP80 Then
+        If Me.RDPVersion >= RDPVersionType.AX8 Then
             If prop.DesktopWidth > 8192 Then prop.DesktopWidth = 8192
             If prop.DesktopHeight > 8192 Then prop.DesktopHeight = 8192
         Else
-            If Me.RDPVersion >= RDPVer.RDP61 Then
+            If Me.RDPVersion >= RDPVersionType.AX5 Then
                 If prop.DesktopWidth > 4096 Then prop.DesktopWidth = 4096
                 If prop.DesktopHeight > 2048 Then prop.DesktopHeight = 2048
             Else
@@ -84,7 +84,7 @@ Partial Public Class ConnectionPropertiesControl
             RadioButtonCustomSize.Checked = True
             RadioButtonFitToAppWindow.Checked = False
             RadioButtonFitToTabPane.Checked = False
-        ElseIf prop.DesktopDisplayMode = DisplayMode.FitToAppWindow Then
+        ElseIf prop.DesktopDisplayMode = DisplayMode.FitAppWindow Then
             RadioButtonCustomSize.Checked = False
             RadioButtonFitToAppWindow.Checked = True
             RadioButtonFitToTabPane.Checked = False
@@ -93,25 +93,25 @@ Partial Public Class ConnectionPropertiesControl
             RadioButtonFitToAppWindow.Checked = False
             RadioButtonFitToTabPane.Checked = True
         End If
-        If prop.BitDepth = RDPColorDepth.Depth8 Then
+        If prop.BitDepth = RDPColorDepth.EightBit Then
             RadioButton8Bit.Checked = True
             RadioButton15Bit.Checked = False
             RadioButton16Bit.Checked = False
             RadioButton24Bit.Checked = False
             RadioButton32Bit.Checked = False
-        ElseIf prop.BitDepth = RDPColorDepth.Depth15 Then
+        ElseIf prop.BitDepth = RDPColorDepth.FifteenBit Then
             RadioButton8Bit.Checked = False
             RadioButton15Bit.Checked = True
             RadioButton16Bit.Checked = False
             RadioButton24Bit.Checked = False
             RadioButton32Bit.Checked = False
-        ElseIf prop.BitDepth = RDPColorDepth.Depth24 And _rdpVersion >= RDPVer.RDP51 Then
+        ElseIf prop.BitDepth = RDPColorDepth.TwentyFourBit And _rdpVersion >= RDPVersionType.AX2 Then
             RadioButton8Bit.Checked = False
             RadioButton15Bit.Checked = False
             RadioButton16Bit.Checked = False
             RadioButton24Bit.Checked = True
             RadioButton32Bit.Checked = False
-        ElseIf prop.BitDepth = RDPColorDepth.Depth32 And _rdpVersion >= RDPVer.RDP61 Then
+        ElseIf prop.BitDepth = RDPColorDepth.ThirtyTwoBit And _rdpVersion >= RDPVersionType.AX5 Then
             RadioButton8Bit.Checked = False
             RadioButton15Bit.Checked = False
             RadioButton16Bit.Checked = False
@@ -134,11 +134,11 @@ Partial Public Class ConnectionPropertiesControl
         CheckBoxProgramStart.Checked = prop.StartProgramAfterLogon
         TextBoxProgramPath.Text = prop.StartProgramPath
         TextBoxProgramFolder.Text = prop.StartProgramWorkingFolder
-        If prop.AudioRedirectionMode = RDPAudioRedirection.LeaveAtRemote Then
+        If prop.AudioRedirectionMode = RDPAudioRedirection.PlayAtRemote Then
             RadioButtonSoundDoNotPlay.Checked = False
             RadioButtonSoundBring.Checked = False
             RadioButtonSoundLeave.Checked = True
-        ElseIf prop.AudioRedirectionMode = RDPAudioRedirection.BringHere Then
+        ElseIf prop.AudioRedirectionMode = RDPAudioRedirection.RedirectToClient Then
             RadioButtonSoundDoNotPlay.Checked = False
             RadioButtonSoundBring.Checked = True
             RadioButtonSoundLeave.Checked = False
@@ -147,7 +147,7 @@ Partial Public Class ConnectionPropertiesControl
             RadioButtonSoundBring.Checked = False
             RadioButtonSoundLeave.Checked = False
         End If
-        If prop.KeyboardHookMode = RDPKeyboardHookMode.FocusOnApp Then
+        If prop.KeyboardHookMode = RDPKeyboardHookMode.AlwaysRemote Then
             RadioButtonWindowsKeySend.Checked = True
             RadioButtonWindowsKeyLeave.Checked = False
         Else
@@ -162,7 +162,7 @@ Partial Public Class ConnectionPropertiesControl
         _selectedRedirectDrives = prop.ResourceDrivesList
         _selectedRedirectDevices = prop.ResourceDevicesList
         ' Before RDP 6.1 the saved clipboard setting is ignored and the box is always ticked.
-        If Me.RDPVersion >= RDPVer.RDP61 Then
+        If Me.RDPVersion >= RDPVersionType.AX5 Then
             CheckBoxClipboard.Checked = prop.ResourceClipboard
         Else
             CheckBoxClipboard.Checked = True
@@ -179,8 +179,8 @@ Partial Public Class ConnectionPropertiesControl
         CheckBoxDesktopComposition.Checked = prop.DisplayDesktopComposition
 
         ' Before RDP 6.0 only RDP security can be selected, whatever the saved level.
-        If _rdpVersion >= RDPVer.RDP60 Then
-            If prop.AuthenticationLevel = RDPAuthLevel.Required Then
+        If _rdpVersion >= RDPVersionType.AX4 Then
+            If prop.AuthenticationLevel = RDPAuthLevel.Require Then
                 RadioButtonSecurityTLSRequired.Checked = True
                 RadioButtonSecurityTLSAttempt.Checked = False
                 RadioButtonSecurityRDP.Checked = False
@@ -413,7 +413,7 @@ Partial Public Class ConnectionPropertiesControl
 
     Private Sub CheckBoxDevices_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxDevices.CheckedChanged
         If _automaticallyEnablePropertiesInContext Then
-            If _rdpVersion >= RDPVer.RDP61 Then
+            If _rdpVersion >= RDPVersionType.AX5 Then
                 ButtonSelectDevices.Enabled = CheckBoxDevices.Checked
             Else
                 ButtonSelectDevices.Enabled = False
@@ -423,7 +423,7 @@ Partial Public Class ConnectionPropertiesControl
 
     Private Sub CheckBoxDiskDrives_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxDiskDrives.CheckedChanged
         If _automaticallyEnablePropertiesInContext Then
-            If _rdpVersion >= RDPVer.RDP61 Then
+            If _rdpVersion >= RDPVersionType.AX5 Then
                 ButtonSelectDrives.Enabled = CheckBoxDiskDrives.Checked
             Else
                 ButtonSelectDrives.Enabled = False

@@ -177,14 +177,14 @@ Partial Public Class ConnectionPropertiesControl
             ComboBoxLogonMethod.SelectedIndex = 0
 
             'Disable 24-bit for the unsupported versions
-            If _rdpVersion >= Enums.RDPVersionType.Version2 Then
+            If _rdpVersion >= Enums.RDPVersionType.AX2 Then
                 RadioButton24Bit.Enabled = True
             Else
                 RadioButton24Bit.Enabled = False
             End If
 
             'disable options for the unsupported versions
-            If _rdpVersion >= Enums.RDPVersionType.Version4 Then
+            If _rdpVersion >= Enums.RDPVersionType.AX4 Then
                 GroupBoxSecurity.Enabled = True
                 RadioButtonSecurityRDP.Enabled = True
                 RadioButtonSecurityTLSAttempt.Enabled = True
@@ -199,10 +199,10 @@ Partial Public Class ConnectionPropertiesControl
             ' Maximum size by version: 8 and up allows 8192 x 8192, 5 to 7 allows 4096 x 2048,
             ' and below 5 allows 1600 x 1200. NumericUpDown pulls a current Value above a new
             ' Maximum down to it.
-            If _rdpVersion >= Enums.RDPVersionType.Version8 Then
+            If _rdpVersion >= Enums.RDPVersionType.AX8 Then
                 NumericUpDownWidth.Maximum = 8192
                 NumericUpDownHeight.Maximum = 8192
-            ElseIf _rdpVersion >= Enums.RDPVersionType.Version5 Then
+            ElseIf _rdpVersion >= Enums.RDPVersionType.AX5 Then
                 NumericUpDownWidth.Maximum = 4096
                 NumericUpDownHeight.Maximum = 2048
             Else
@@ -211,7 +211,7 @@ Partial Public Class ConnectionPropertiesControl
             End If
 
             'enable options for the supported versions
-            If _rdpVersion >= Enums.RDPVersionType.Version5 Then
+            If _rdpVersion >= Enums.RDPVersionType.AX5 Then
                 RadioButton32Bit.Enabled = True
                 CheckBoxClipboard.Enabled = True
                 CheckBoxDevices.Enabled = True
@@ -233,7 +233,7 @@ Partial Public Class ConnectionPropertiesControl
 
             ' This reads TSGatewayIsSupported as it is now. Changing that flag later does not
             ' enable or disable the gateway until the version is set again.
-            If _rdpVersion >= Enums.RDPVersionType.Version6 AndAlso _tsGatewayIsSupported Then
+            If _rdpVersion >= Enums.RDPVersionType.AX6 AndAlso _tsGatewayIsSupported Then
                 GroupBoxTSGateway.Enabled = True
                 CheckBoxUseTSGateway.Enabled = True
             Else
@@ -380,23 +380,23 @@ Partial Public Class ConnectionPropertiesControl
         Get
             ' FitToTabPane is the result when neither of the other two buttons is checked.
             If RadioButtonCustomSize.Checked = True Then _
-                Return Enums.DisplayMode.CustomSize
+                Return Enums.DisplayMode.Custom
             If RadioButtonFitToAppWindow.Checked Then _
-                Return Enums.DisplayMode.FitToAppWindow
-            Return Enums.DisplayMode.FitToTabPane
+                Return Enums.DisplayMode.FitAppWindow
+            Return Enums.DisplayMode.RDPAutomatic
         End Get
         Set(ByVal value As Enums.DisplayMode)
             ' A value outside the three named modes leaves the buttons as they were.
             Select Case value
-                Case RDTabs.ConnectionProperties.Enums.DisplayMode.CustomSize
+                Case RDTabs.ConnectionProperties.Enums.DisplayMode.Custom
                     RadioButtonCustomSize.Checked = True
                     RadioButtonFitToAppWindow.Checked = False
                     RadioButtonFitToTabPane.Checked = False
-                Case RDTabs.ConnectionProperties.Enums.DisplayMode.FitToAppWindow
+                Case RDTabs.ConnectionProperties.Enums.DisplayMode.FitAppWindow
                     RadioButtonCustomSize.Checked = False
                     RadioButtonFitToAppWindow.Checked = True
                     RadioButtonFitToTabPane.Checked = False
-                Case RDTabs.ConnectionProperties.Enums.DisplayMode.FitToTabPane
+                Case RDTabs.ConnectionProperties.Enums.DisplayMode.RDPAutomatic
                     RadioButtonCustomSize.Checked = False
                     RadioButtonFitToAppWindow.Checked = False
                     RadioButtonFitToTabPane.Checked = True
@@ -591,10 +591,10 @@ Partial Public Class ConnectionPropertiesControl
 
     Public Property RedirectPrinters() As Boolean
         Get
-            Return CheckBoxPrinters.Enabled
+            Return CheckBoxPrinters.Checked
         End Get
         Set(ByVal value As Boolean)
-            CheckBoxPrinters.Enabled = value
+            CheckBoxPrinters.Checked = value
         End Set
     End Property
 
@@ -619,10 +619,10 @@ Partial Public Class ConnectionPropertiesControl
     '------ALTERNATE SHELL------
     Public Property AlternateShellEnabled As Boolean
         Get
-            Return CheckBoxProgramStart.Enabled
+            Return CheckBoxProgramStart.Checked
         End Get
         Set(value As Boolean)
-            CheckBoxProgramStart.Enabled = value
+            CheckBoxProgramStart.Checked = value
         End Set
     End Property
 
@@ -900,28 +900,28 @@ Partial Public Class ConnectionPropertiesControl
 
     Public Property ScriptBeforeConnecting() As String
         Get
-            Return TextBoxBeforeConnecting.Text
+            Return TextBoxBeforeConnecting.ScriptFileName
         End Get
         Set(ByVal script As String)
-            TextBoxBeforeConnecting.Text = script
+            TextBoxBeforeConnecting.ScriptFileName = script
         End Set
     End Property
 
     Public Property ScriptAfterConnected() As String
         Get
-            Return TextBoxAfterConnected.Text
+            Return TextBoxAfterConnected.ScriptFileName
         End Get
         Set(ByVal script As String)
-            TextBoxAfterConnected.Text = script
+            TextBoxAfterConnected.ScriptFileName = script
         End Set
     End Property
 
     Public Property ScriptAfterDisconnected() As String
         Get
-            Return TextBoxAfterDisconnected.Text
+            Return TextBoxAfterDisconnected.ScriptFileName
         End Get
         Set(ByVal script As String)
-            TextBoxAfterDisconnected.Text = script
+            TextBoxAfterDisconnected.ScriptFileName = script
         End Set
     End Property
 

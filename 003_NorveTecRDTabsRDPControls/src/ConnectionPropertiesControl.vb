@@ -41,7 +41,7 @@ Partial Public Class ConnectionPropertiesControl
   ''' Stays unknown until the protocol version is determined, so code must not treat the initial
   ''' value as a real version.
   ''' </summary>
-  Private _rdpVersion As RDPVersionType = RDPVersionType.UnknownProtocolVersion
+  Private _rdpVersion As RDPVersionType = RDPVersionType.NotAvailable
   ''' <summary>
   ''' Starts as "*" rather than an empty string, so the drive selection has a value before any
   ''' saved connection is loaded.

@@ -77,7 +77,7 @@ Partial Class ConnectionPropertiesEditorControl
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.PropertiesControl.AspectRatioEnabled = False
         Me.PropertiesControl.AutomaticallyReconnect = False
-        Me.PropertiesControl.ColorDepth = NorveTec.RDTabs.ConnectionProperties.Enums.RDPColorDepth.RDP16Bit
+        Me.PropertiesControl.ColorDepth = NorveTec.RDTabs.ConnectionProperties.Enums.RDPColorDepth.SixteenBit
         Me.PropertiesControl.Computer = ""
         Me.PropertiesControl.DisableCompression = False
         Me.PropertiesControl.DisableMRUUpdating = False
@@ -91,8 +91,8 @@ Partial Class ConnectionPropertiesEditorControl
         Me.PropertiesControl.OverrideTSGatewayCheck = False
         Me.PropertiesControl.Password = ""
         Me.PropertiesControl.Port = 3389
-        Me.PropertiesControl.RDPSecurityLevel = NorveTec.RDTabs.ConnectionProperties.Enums.RDPAuthLevel.NegotiateSecurityLayer
-        Me.PropertiesControl.RDPVersion = NorveTec.RDTabs.ConnectionProperties.Enums.RDPVersionType.RDP10
+        Me.PropertiesControl.RDPSecurityLevel = NorveTec.RDTabs.ConnectionProperties.Enums.RDPAuthLevel.Attempt
+        Me.PropertiesControl.RDPVersion = NorveTec.RDTabs.ConnectionProperties.Enums.RDPVersionType.MAX_VALUE
         Me.PropertiesControl.Redial = False
         Me.PropertiesControl.RedirectClipboard = True
         Me.PropertiesControl.RedirectDevices = False
@@ -100,9 +100,9 @@ Partial Class ConnectionPropertiesEditorControl
         Me.PropertiesControl.RedirectPrinters = True
         Me.PropertiesControl.RedirectSerialPorts = False
         Me.PropertiesControl.RedirectSmartCards = False
-        Me.PropertiesControl.RemoteSound = NorveTec.RDTabs.ConnectionProperties.Enums.RDPAudioRedirection.PlayOnClient
+        Me.PropertiesControl.RemoteSound = NorveTec.RDTabs.ConnectionProperties.Enums.RDPAudioRedirection.RedirectToClient
         Me.PropertiesControl.ScaleDesktopEnabled = False
-        Me.PropertiesControl.ScreenDisplayMode = NorveTec.RDTabs.ConnectionProperties.Enums.DisplayMode.FitToAppWindow
+        Me.PropertiesControl.ScreenDisplayMode = NorveTec.RDTabs.ConnectionProperties.Enums.DisplayMode.FitAppWindow
         Me.PropertiesControl.ScreenSizeheight = 768
         Me.PropertiesControl.ScreenSizeWidth = 1024
         Me.PropertiesControl.ScriptAfterConnected = ""
@@ -121,7 +121,7 @@ Partial Class ConnectionPropertiesEditorControl
         Me.PropertiesControl.TSGatewayAutomatic = False
         Me.PropertiesControl.TSGatewayDomain = ""
         Me.PropertiesControl.TSGatewayIsSupported = False
-        Me.PropertiesControl.TSGatewayMethod = NorveTec.RDTabs.ConnectionProperties.Enums.TSGatewayLogonMethod.Password
+        Me.PropertiesControl.TSGatewayMethod = NorveTec.RDTabs.ConnectionProperties.Enums.TSGatewayLogonMethod.NTLM
         Me.PropertiesControl.TSGatewayPassword = ""
         Me.PropertiesControl.TSGatewayServer = ""
         Me.PropertiesControl.TSGatewayUsername = ""

@@ -11,7 +11,7 @@ Public Class ConnectionPropertiesEditorControl
         ' This call is required by the designer.
         InitializeComponent()
 
-        PropertiesControl.RDPVersion = ConnectionProperties.Enums.RDPVersionType.RDP10
+        PropertiesControl.RDPVersion = ConnectionProperties.Enums.RDPVersionType.MAX_VALUE
         ' Add any initialization after the InitializeComponent() call.
         PropertiesControl.AddHandlers(AddressOf PropertiesControl_DoConnect, AddressOf PropertiesControl_RequestDevices, Nothing, Nothing, Nothing, Nothing, AddressOf PropertiesControl_RequestScriptNames, AddressOf PropertiesControl_RequestSelectScript)
 

@@ -46,7 +46,7 @@ Partial Public Class RDPControl
 
     ' GetErrorDescription is only asked for on RDC_60 or later. If it throws, the code text is
     ' built with an empty description instead.
-    If RDPVersion >= Enums.RDPVersionType.RDC_60 Then
+    If RDPVersion >= Enums.RDPVersionType.AX4 Then
       Try
 
         Dim x As Integer = e.discReason

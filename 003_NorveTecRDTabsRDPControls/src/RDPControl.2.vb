@@ -171,7 +171,7 @@ Partial Public Class RDPControl
             ' An argument equal to the enum's zero value cannot be told apart from an omitted
             ' one, so it also starts the chain at the newest version.
             If rdpType = Nothing Then
-                _RDPVersion = RDPVersionType.RDP_VERSION_WIN61_SP1
+                _RDPVersion = RDPVersionType.AX9
                 exb.AppendLine("RDPControl.New: RDPVersion not available, set to MAX_VALUE.")
 
             Else
@@ -215,7 +215,7 @@ Partial Public Class RDPControl
                     exb.AppendLine("RDPControl.New: Start of initialize loop.")
 
                     Select Case _RDPVersion
-                        Case RDPVersionType.RDP_VERSION_WIN61_SP1
+                        Case RDPVersionType.AX9
                             exb.AppendLine("RDPControl.New: Attempting initialize of AX9.")
 
                             Try
@@ -286,7 +286,7 @@ Partial Public Class RDPControl
                                 exb.AppendLine("RDPControl.New: AX9 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX8.
-                                _RDPVersion = RDPVersionType.RDP_VERSION_WIN61
+                                _RDPVersion = RDPVersionType.AX8
                             End Try
 
                             ' VB cases never fall through, so leaving the Select returns to
@@ -294,7 +294,7 @@ Partial Public Class RDPControl
                             Exit Select
 
 
-                        Case RDPVersionType.RDP_VERSION_WIN61
+                        Case RDPVersionType.AX8
 
                             exb.AppendLine("RDPControl.New: Attempting initialize of AX8.")
 
@@ -348,12 +348,12 @@ Partial Public Class RDPControl
                                 exb.AppendLine("RDPControl.New: AX8 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX7.
-                                _RDPVersion = RDPVersionType.RDP_VERSION_WIN61_BASE
+                                _RDPVersion = RDPVersionType.AX7
                             End Try
 
                             Exit Select
 
-                        Case RDPVersionType.RDP_VERSION_WIN61_BASE
+                        Case RDPVersionType.AX7
 
                             exb.AppendLine("RDPControl.New: Attempting initialize of AX7.")
 
@@ -403,13 +403,13 @@ Partial Public Class RDPControl
                                 exb.AppendLine("RDPControl.New: AX7 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX6.
-                                _RDPVersion = RDPVersionType.RDP_VERSION_WIN6
+                                _RDPVersion = RDPVersionType.AX6
                             End Try
 
                             Exit Select
 
 
-                        Case RDPVersionType.RDP_VERSION_WIN6
+                        Case RDPVersionType.AX6
                             exb.AppendLine("RDPControl.New: Attempting initialize of AX6.")
 
                             Try
@@ -452,13 +452,13 @@ Partial Public Class RDPControl
                                 exb.AppendLine("RDPControl.New: AX6 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX5.
-                                _RDPVersion = RDPVersionType.RDP_VERSION_WIN5_2
+                                _RDPVersion = RDPVersionType.AX5
                             End Try
 
                             Exit Select
 
 
-                        Case RDPVersionType.RDP_VERSION_WIN5_2
+                        Case RDPVersionType.AX5
 
                             exb.AppendLine("RDPControl.New: Attempting initialize of AX5.")
 
@@ -499,12 +499,12 @@ Partial Public Class RDPControl
                                 exb.AppendLine("RDPControl.New: AX5 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX4.
-                                _RDPVersion = RDPVersionType.RDP_VERSION_WIN5_1
+                                _RDPVersion = RDPVersionType.AX4
                             End Try
 
                             Exit Select
 
-                        Case RDPVersionType.RDP_VERSION_WIN5_1
+                        Case RDPVersionType.AX4
 
                             exb.AppendLine("RDPControl.New: Attempting initialize of AX4.")
 
@@ -536,11 +536,11 @@ Partial Public Class RDPControl
                                 exb.AppendLine("RDPControl.New: AX4 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX3.
-                                _RDPVersion = RDPVersionType.RDP_VERSION_WIN5_0
+                                _RDPVersion = RDPVersionType.AX3
                             End Try
                             Exit Select
 
-                        Case RDPVersionType.RDP_VERSION_WIN5_0
+                        Case RDPVersionType.AX3
 
                             exb.AppendLine("RDPControl.New: Attempting initialize of AX3.")
 
@@ -571,12 +571,12 @@ Partial Public Class RDPControl
                                 exb.AppendLine("RDPControl.New: AX3 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX2.
-                                _RDPVersion = RDPVersionType.RDP_VERSION_WIN2
+                                _RDPVersion = RDPVersionType.AX2
                             End Try
 
                             Exit Select
 
-                        Case RDPVersionType.RDP_VERSION_WIN2
+                        Case RDPVersionType.AX2
                             exb.AppendLine("RDPControl.New: Attempting initialize of AX2.")
 
                             Try
@@ -610,7 +610,7 @@ Partial Public Class RDPControl
                                 ' ERROR is set before the throw, so _RDPVersion reflects the
                                 ' failure. The exception leaves the loop and is caught by one
                                 ' of the outer handlers below.
-                                _RDPVersion = RDPVersionType.RDP_VERSION_ERROR
+                                _RDPVersion = RDPVersionType.NotAvailable
 
                                 'Throw an exception as there are NO RDPs registered on this system at all
                                 Throw New RDPNotRegisteredException("Cannot initialize any RDP Control version. Are there any RDP controls registered on this computer?", ex)
@@ -640,7 +640,7 @@ Partial Public Class RDPControl
 
                 ' This relies on RDPVersionType values growing with version, so WIN6 and every
                 ' later member in the chain compare greater or equal.
-                If _RDPVersion >= RDPVersionType.RDP_VERSION_WIN6 Then
+                If _RDPVersion >= RDPVersionType.AX6 Then
 
                     exb.AppendLine("RDPControl.New: AX6 or newer, check if TS is supported.")
                     Try
@@ -685,7 +685,7 @@ Partial Public Class RDPControl
             ' This shows a modal dialog from inside the constructor. Yes gives
             ' RDPNotRegisteredException with no inner exception and no breadcrumb. No gives
             ' the breadcrumb-wrapped exception with the COMException inside.
-            If MessageBox.Show("RD Tabs encountered an error while attempting to initialize the Remote Desktop COM library on your system (which is an internal Windows library). Would you like to launch the RD Tabs Remote Desktop Repair Utility? If you select ""no,"" you will be given a chance to submit an error report to the author. Submit an error report if the repair utility does not work.", "RD Tabs", MessageBoxButtons.YesNo, MessageBoxIcon.Error) = Windows.Forms.DialogResult.Yes Then
+            If MessageBox.Show("RD Tabs encountered an error while attempting to initialize the Remote Desktop COM library on your system (which is an internal Windows library). Would you like to launch the RD Tabs Remote Desktop Repair Utility? If you select ""no,"" you will be given a chance to submit an error report to the author. Submit an error report if the repair utility does not work.", "RD Tabs", MessageBoxButtons.YesNo, MessageBoxIcon.Error) = System.Windows.Forms.DialogResult.Yes Then
 
                 Throw New RDPNotRegisteredException("RDP ActiveX Control is Not Available", Nothing)
             Else

@@ -12,7 +12,7 @@ Partial Public Class RDPControl : Inherits System.Windows.Forms.UserControl : Im
     ' ** outside of a With...End With block if needed.
 
     '-- CONSTRUCTOR
-    Public Sub New(properties As RDPConnectionProperties, Optional isNewTab As Boolean = True, Optional rdpType As RDPVersionType = RDPVersionType.Automatic, Optional connect As Boolean = False)
+    Public Sub New(properties As RDPConnectionProperties, Optional isNewTab As Boolean = True, Optional rdpType As RDPVersionType = RDPVersionType.NotAvailable, Optional connect As Boolean = False)
         Me.New(False, rdpType)
         Reset(properties, isNewTab)
     End Sub
@@ -62,7 +62,7 @@ Partial Public Class RDPControl : Inherits System.Windows.Forms.UserControl : Im
         End Try
     End Sub
 
-    Public Sub Reset(properties As RDPConnectionProperties, Optional isConnectionNew As Boolean = True)
+    Public Sub Reset(properties As RDPConnectionProperties, Optional isConnectionNew As Boolean = True) Implements Protocol.IGenericTerminalProtocol.Reset
         ' While a dialog is open the whole reset is skipped silently, and nothing is disconnected
         ' or raised.
         If Not _isDialogOpen Then
@@ -76,7 +76,7 @@ Partial Public Class RDPControl : Inherits System.Windows.Forms.UserControl : Im
                 ' A new connection gets a blank title with port 3389 and the default
                 ' authentication level. A repeated connection reuses the names, port and level
                 ' from properties.
-                Dim myData As New TitleData((If(isConnectionNew, "", properties.FavoriteName)), (If(isConnectionNew, "", properties.ServerName)), (If(isConnectionNew, "", properties.UserName)), (If(isConnectionNew, 3389, properties.RDPPort)), (If(isConnectionNew, RDPAuthLevel.Default, properties.AuthenticationLevel)))
+                Dim myData As New TitleData((If(isConnectionNew, "", properties.FavoriteName)), (If(isConnectionNew, "", properties.ServerName)), (If(isConnectionNew, "", properties.UserName)), (If(isConnectionNew, 3389, properties.RDPPort)), (If(isConnectionNew, RDPAuthLevel.Attempt, properties.AuthenticationLevel)))
 
                 '-- Disconnect if there's an active connection (and the control to be reset is not a freshly initialized control)
                 '   Wait for disconnection, but for no longer than a certain amount of time, and resume any events as necessary.
@@ -139,7 +139,7 @@ Partial Public Class RDPControl : Inherits System.Windows.Forms.UserControl : Im
                 ' The warning is raised when the version is below Windows7 or when
                 ' GatewayIsSupported is zero. AndAlso skips reading TransportSettings2 on older
                 ' versions.
-                If Not (_RDPVersion >= RDPVersionType.Windows7 AndAlso AxMsRdpClientTerminal.TransportSettings2.GatewayIsSupported > 0) Then
+                If Not (_RDPVersion >= RDPVersionType.AX7 AndAlso AxMsRdpClientTerminal.TransportSettings2.GatewayIsSupported > 0) Then
                     debugLog.AppendLine("RDPControl.Reset: Gateway is NOT supported -- raise event to warn user.")
                     RaiseEvent TSGatewayDisableWarning(Me, EventArgs.Empty)
                 End If
@@ -262,7 +262,7 @@ Partial Public Class RDPControl : Inherits System.Windows.Forms.UserControl : Im
         _lastAXConnectionProperties.ServerName = ""
         _lastAXConnectionProperties.UserName = ""
         _lastAXConnectionProperties.RDPPort = 3389
-        _lastAXConnectionProperties.AuthenticationLevel = RDPAuthLevel.Default
+        _lastAXConnectionProperties.AuthenticationLevel = RDPAuthLevel.Attempt
 
         '-- Remove AxMsRdpClientTerminal from panel if it exists.
         If PanelTerminal.Controls.Contains(AxMsRdpClientTerminal) Then

@@ -139,7 +139,7 @@ Partial Public Class RDPControl
                 Dim i As Integer
                 .AppendLine("RDPControl.GetRDPDevices: Initialized device enumeration count.")
 
-                If _RDPVersion >= Enums.RDPVersionType.Ax5 Then
+                If _RDPVersion >= Enums.RDPVersionType.AX5 Then
                     .AppendLine("RDPControl.GetRDPDevices: AX5 minimum version met.")
 
                     ' The first read of the late-bound DeviceCollection sits in its own Try so
@@ -234,18 +234,18 @@ Partial Public Class RDPControl
     ''' the two mapped here, and any older client, yields No.
     ''' </summary>
     Private Function GetRDPAuthLevel() As Enums.RDPAuthLevel
-        If _RDPVersion >= Enums.RDPVersionType.RDC61 Then
-            If AxMsRdpClientTerminal.AdvancedSettings4.AuthenticationLevel = Enums.RDPAuthLevel.ConnectAndFailIfFail _
+        If _RDPVersion >= Enums.RDPVersionType.AX4 Then
+            If AxMsRdpClientTerminal.AdvancedSettings4.AuthenticationLevel = Enums.RDPAuthLevel.Require _
               Then
-                Return Enums.RDPAuthLevel.ConnectAndFailIfFail
+                Return Enums.RDPAuthLevel.Require
             ElseIf AxMsRdpClientTerminal.AdvancedSettings4.AuthenticationLevel =
-                   Enums.RDPAuthLevel.ConnectIfAuthenticated _
+                   Enums.RDPAuthLevel.Attempt _
               Then
-                Return Enums.RDPAuthLevel.ConnectIfAuthenticated
+                Return Enums.RDPAuthLevel.Attempt
             End If
         End If
 
-        Return Enums.RDPAuthLevel.No
+        Return Enums.RDPAuthLevel.None
     End Function
 
 

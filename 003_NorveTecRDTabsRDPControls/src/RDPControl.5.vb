@@ -28,7 +28,7 @@ Partial Public Class RDPControl
         UpdateMRU(RCEA.MRUList)
 
     End Sub
-    Public Sub UpdateMRU(ByVal MRUList As ArrayList)
+    Public Sub UpdateMRU(ByVal MRUList As ArrayList) Implements IGenericTerminalProtocol.UpdateMRU
 
         ' The disable flag and the missing properties control are checked only after a non-null
         ' list, and both exit silently.
@@ -48,7 +48,7 @@ Partial Public Class RDPControl
     ''' disconnected. Raise controls whether ConnectionMenuChanged fires at the end; it never fires
     ''' if anything below throws.
     ''' </summary>
-    Public Sub UpdateToolStripAndMenus(Optional ByVal raise As Boolean = True)
+    Public Sub UpdateToolStripAndMenus(Optional ByVal raise As Boolean = True) Implements IGenericTerminalProtocol.UpdateToolStripAndMenus
 
         Dim anythingBefore As Boolean = False
         Try
@@ -172,10 +172,10 @@ Partial Public Class RDPControl
             If _RDPVersion >= 4 Then
                 ' AdvancedSettings4 is only read at version 4 or higher. Anything older, or any
                 ' other auth level, is reported as legacy security.
-                If AxMsRdpClientTerminal.AdvancedSettings4.AuthenticationLevel = Enums.RDPAuthLevel.TLSRequired Then
+                If AxMsRdpClientTerminal.AdvancedSettings4.AuthenticationLevel = Enums.RDPAuthLevel.Require Then
                     ConnectionStatusBarRDP.ConnectionSecurityText = "TLS Required"
 
-                ElseIf AxMsRdpClientTerminal.AdvancedSettings4.AuthenticationLevel = Enums.RDPAuthLevel.TLSAttempt Then
+                ElseIf AxMsRdpClientTerminal.AdvancedSettings4.AuthenticationLevel = Enums.RDPAuthLevel.Attempt Then
                     ConnectionStatusBarRDP.ConnectionSecurityText = "TLS Attempt"
 
                 Else

@@ -177,10 +177,10 @@ Partial Public Class RDPControl
     Private Function CalculateAXScreenSizeSettings(mode As Enums.DisplayMode, statusBarHidden As Boolean, Optional width As Integer = Nothing, Optional height As Integer = Nothing) As Size
 
         Select Case mode
-            Case Enums.DisplayMode.FitToTab
+            Case Enums.DisplayMode.RDPAutomatic
                 width = PanelTerminal.Width
                 height = PanelTerminal.Height
-            Case Enums.DisplayMode.FitToSessionWindow
+            Case Enums.DisplayMode.FitAppWindow
                 Dim ev As New RDPControlEventArgs_RequestAppWindowSize()
 
                 RaiseEvent RequestAppWindowSize(Me, ev)
@@ -198,10 +198,10 @@ Partial Public Class RDPControl
 
         ' Caps are 8192x8192 for RDP 8 and later, 4096x2048 for RDP 5 and later, and 1600x1200
         ' below that; e.g. a 5000x3000 tab under RDP 5 becomes 4096x2048.
-        If RDPVersion >= Enums.RDPVersionType.RDPv8 Then
+        If RDPVersion >= Enums.RDPVersionType.AX8 Then
             If width > 8192 Then width = 8192
             If height > 8192 Then height = 8192
-        ElseIf RDPVersion >= Enums.RDPVersionType.RDPv5 Then
+        ElseIf RDPVersion >= Enums.RDPVersionType.AX5 Then
             If width > MaxScreenX5 Then width = MaxScreenX5
             If height > MaxScreenY5 Then height = MaxScreenY5
         Else

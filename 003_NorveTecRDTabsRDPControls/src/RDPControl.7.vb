@@ -363,7 +363,7 @@ Partial Public Class RDPControl
                             CType(AxMsRdpClientTerminal.GetOCX, MSTSCLib.IMsRdpClient6).TransportSettings2.GatewayDomain = _lastAXConnectionProperties.TSGatewayDomain.Trim()
                         End If
 
-                        If _lastAXConnectionProperties.TSGatewayLogonAuthMethod = NorveTec.RDTabs.ConnectionProperties.Enums.TSGatewayLogonMethod.Password Then
+                        If _lastAXConnectionProperties.TSGatewayLogonAuthMethod = NorveTec.RDTabs.ConnectionProperties.Enums.TSGatewayLogonMethod.NTLM Then
                             'Password
                             CType(AxMsRdpClientTerminal.GetOCX, MSTSCLib.IMsRdpClient6).TransportSettings2.GatewayCredsSource = 0UI
                         ElseIf _lastAXConnectionProperties.TSGatewayLogonAuthMethod = NorveTec.RDTabs.ConnectionProperties.Enums.TSGatewayLogonMethod.SmartCard Then

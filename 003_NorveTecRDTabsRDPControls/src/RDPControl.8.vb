@@ -350,7 +350,7 @@ Partial Public Class RDPControl
         If allow Then
             ' Only if the connection never left NotConnected is the pre-connecting flag
             ' cleared here; after that point the disconnect path owns the state.
-            If _connectionState = RDPConnectionState.NotConnected Then
+            If _connectionState = RDPConnectionState.Disconnected Then
                 _isPreConnecting = False
             End If
 
@@ -799,7 +799,7 @@ Partial Public Class RDPControl
 
 #Region "Keyboard and Mouse - Buttons and Menus - Calls"
 
-    Public Sub CallSaveToFavorites()
+    Public Sub CallSaveToFavorites() Implements IGenericTerminalProtocol.CallSaveToFavorites
         ' Does nothing until a connection has set the last properties. The password is passed
         ' separately from the properties.
         If _lastAXConnectionProperties IsNot Nothing Then
@@ -818,16 +818,16 @@ Partial Public Class RDPControl
     ''' fixed-pixel mode passes DesktopWidth and DesktopHeight; the pane-size and full-screen
     ''' modes pass 0, 0.
     ''' </summary>
-    Public Sub CallReconnect()
+    Public Sub CallReconnect() Implements IGenericTerminalProtocol.CallReconnect
         HideConnectTo()
 
         'Re-set the screen size to what it was during construction.
-        If _lastAXConnectionProperties.DesktopDisplayMode = DisplayMode.AutoResizeByPaneSize Then
-            SetAXScreenSizeSettings(DisplayMode.AutoResizeByPaneSize, _lastAXConnectionProperties.HideStatusBar, 0, 0)
-        ElseIf _lastAXConnectionProperties.DesktopDisplayMode = DisplayMode.FullScreen Then
-            SetAXScreenSizeSettings(DisplayMode.FullScreen, _lastAXConnectionProperties.HideStatusBar, 0, 0)
+        If _lastAXConnectionProperties.DesktopDisplayMode = DisplayMode.RDPAutomatic Then
+            SetAXScreenSizeSettings(DisplayMode.RDPAutomatic, _lastAXConnectionProperties.HideStatusBar, 0, 0)
+        ElseIf _lastAXConnectionProperties.DesktopDisplayMode = DisplayMode.FitAppWindow Then
+            SetAXScreenSizeSettings(DisplayMode.FitAppWindow, _lastAXConnectionProperties.HideStatusBar, 0, 0)
         Else
-            SetAXScreenSizeSettings(DisplayMode.PixelsX_Y, _lastAXConnectionProperties.HideStatusBar, _lastAXConnectionProperties.DesktopWidth, _lastAXConnectionProperties.DesktopHeight)
+            SetAXScreenSizeSettings(DisplayMode.Custom, _lastAXConnectionProperties.HideStatusBar, _lastAXConnectionProperties.DesktopWidth, _lastAXConnectionProperties.DesktopHeight)
         End If
 
         DoConnect(False)
@@ -837,7 +837,7 @@ Partial Public Class RDPControl
     ''' Does nothing while a dialog is open. Otherwise TimerConnectToAfterInitialize is stopped
     ''' before the connect is started by hand.
     ''' </summary>
-    Public Sub CallConnect()
+    Public Sub CallConnect() Implements IGenericTerminalProtocol.CallConnect
         If Not _isDialogOpen Then
             TimerConnectToAfterInitialize.Stop()
             HideConnectTo()
@@ -849,7 +849,7 @@ Partial Public Class RDPControl
     ''' Priority: a live session is disconnected, otherwise a pending redial is cancelled,
     ''' otherwise a connect attempt is cancelled. In any other state nothing happens.
     ''' </summary>
-    Public Sub CallDisconnect()
+    Public Sub CallDisconnect() Implements IGenericTerminalProtocol.CallDisconnect
         If IsConnected Then
             DoDisconnect()
         ElseIf MultilabelConnecting.Items("CancelRedialButton").Enabled AndAlso MultilabelConnecting.Items("CancelRedialButton").Visible Then
@@ -859,11 +859,11 @@ Partial Public Class RDPControl
         End If
     End Sub
 
-    Public Sub CallClose()
+    Public Sub CallClose() Implements IGenericTerminalProtocol.CallClose
         RaiseEvent CloseTabClicked(Me, EventArgs.Empty)
     End Sub
 
-    Public Sub CallScreenCapture()
+    Public Sub CallScreenCapture() Implements IGenericTerminalProtocol.CallScreenCapture
         ' Captures need both the allow flag and the Connected state; Connecting or a redial in
         ' progress does not qualify.
         If _allowedToScreenCaptureOrChangeDisplayName AndAlso _connectionState = RDPConnectionState.Connected Then
@@ -871,7 +871,7 @@ Partial Public Class RDPControl
         End If
     End Sub
 
-    Public Sub CallScreenRegionCapture()
+    Public Sub CallScreenRegionCapture() Implements IGenericTerminalProtocol.CallScreenRegionCapture
         CallScreenRegionCapture(Rectangle.Empty)
     End Sub
 

@@ -187,12 +187,12 @@ Partial Public Class RDPControl
         MultilabelItem1.Image = Nothing
         MultilabelItem1.IsButton = False
         MultilabelItem1.LastMouseHovering = False
-        MultilabelItem1.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItem1.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItem1.Location = New System.Drawing.Point(0, 0)
         MultilabelItem1.Name = "TitleBG"
         MultilabelItem1.Size = New System.Drawing.Size(599, 27)
         MultilabelItem1.Text = ""
-        MultilabelItem1.Type = NorveTec.Controls.MultilabelItem.LabelType.Box
+        MultilabelItem1.Type = NorveTec.Controls.MultilabelItem.LabelType.Rectangle
         MultilabelItem1.Visible = True
         MultilabelItem2.Align = System.Drawing.ContentAlignment.TopCenter
         MultilabelItem2.BackColor = System.Drawing.Color.Transparent
@@ -208,7 +208,7 @@ Partial Public Class RDPControl
         MultilabelItem2.Image = Nothing
         MultilabelItem2.IsButton = False
         MultilabelItem2.LastMouseHovering = False
-        MultilabelItem2.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItem2.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItem2.Location = New System.Drawing.Point(3, 2)
         MultilabelItem2.Name = "Title"
         MultilabelItem2.Size = New System.Drawing.Size(599, 25)
@@ -229,7 +229,7 @@ Partial Public Class RDPControl
         MultilabelItem3.Image = Nothing
         MultilabelItem3.IsButton = False
         MultilabelItem3.LastMouseHovering = False
-        MultilabelItem3.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItem3.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItem3.Location = New System.Drawing.Point(0, 0)
         MultilabelItem3.Name = "ErrorIcon"
         MultilabelItem3.Size = New System.Drawing.Size(32, 32)
@@ -250,12 +250,12 @@ Partial Public Class RDPControl
         MultilabelItem4.Image = Nothing
         MultilabelItem4.IsButton = False
         MultilabelItem4.LastMouseHovering = False
-        MultilabelItem4.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItem4.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItem4.Location = New System.Drawing.Point(0, 24)
         MultilabelItem4.Name = "Box"
         MultilabelItem4.Size = New System.Drawing.Size(599, 120)
         MultilabelItem4.Text = ""
-        MultilabelItem4.Type = NorveTec.Controls.MultilabelItem.LabelType.Box
+        MultilabelItem4.Type = NorveTec.Controls.MultilabelItem.LabelType.Rectangle
         MultilabelItem4.Visible = True
         MultilabelItem5.Align = System.Drawing.ContentAlignment.MiddleCenter
         MultilabelItem5.BackColor = System.Drawing.Color.Transparent
@@ -271,7 +271,7 @@ Partial Public Class RDPControl
         MultilabelItem5.Image = Nothing
         MultilabelItem5.IsButton = False
         MultilabelItem5.LastMouseHovering = False
-        MultilabelItem5.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItem5.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItem5.Location = New System.Drawing.Point(3, 24)
         MultilabelItem5.Name = "Message"
         MultilabelItem5.Size = New System.Drawing.Size(599, 120)
@@ -292,12 +292,12 @@ Partial Public Class RDPControl
         MultilabelItem6.Image = Nothing
         MultilabelItem6.IsButton = False
         MultilabelItem6.LastMouseHovering = False
-        MultilabelItem6.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItem6.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItem6.Location = New System.Drawing.Point(0, 145)
         MultilabelItem6.Name = "Control"
         MultilabelItem6.Size = New System.Drawing.Size(599, 240)
         MultilabelItem6.Text = ""
-        MultilabelItem6.Type = NorveTec.Controls.MultilabelItem.LabelType.Box
+        MultilabelItem6.Type = NorveTec.Controls.MultilabelItem.LabelType.Rectangle
         MultilabelItem6.Visible = False
         Me.MultilabelConnectTo.Items.Add(MultilabelItem1)
         Me.MultilabelConnectTo.Items.Add(MultilabelItem2)
@@ -312,7 +312,7 @@ Partial Public Class RDPControl
         Me.MultilabelConnectTo.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.Default
         Me.MultilabelConnectTo.TabIndex = 1
         Me.MultilabelConnectTo.TextRenderingHint = System.Drawing.Text.TextRenderingHint.SystemDefault
-        Me.MultilabelConnectTo.TextRenderMode = NorveTec.Controls.Multilabel.TextRenderingMode.GDIPlus
+        Me.MultilabelConnectTo.TextRenderMode = NorveTec.Controls.Multilabel.TextRenderingMode.GDI
         Me.MultilabelConnectTo.UseSelfDoubleBuffer = False
         Me.MultilabelConnectTo.UseSystemDoubleBuffer = False
         '
@@ -368,7 +368,7 @@ Partial Public Class RDPControl
         MultilabelItemCancelButton.Image = Nothing
         MultilabelItemCancelButton.IsButton = True
         MultilabelItemCancelButton.LastMouseHovering = False
-        MultilabelItemCancelButton.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItemCancelButton.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItemCancelButton.Location = New System.Drawing.Point(90, 320)
         MultilabelItemCancelButton.Name = "CancelButton"
         MultilabelItemCancelButton.Size = New System.Drawing.Size(206, 30)
@@ -389,12 +389,12 @@ Partial Public Class RDPControl
         MultilabelItemReconnectingCover.Image = Nothing
         MultilabelItemReconnectingCover.IsButton = False
         MultilabelItemReconnectingCover.LastMouseHovering = False
-        MultilabelItemReconnectingCover.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItemReconnectingCover.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItemReconnectingCover.Location = New System.Drawing.Point(0, 0)
         MultilabelItemReconnectingCover.Name = "ReconnectingCover"
         MultilabelItemReconnectingCover.Size = New System.Drawing.Size(386, 356)
         MultilabelItemReconnectingCover.Text = ""
-        MultilabelItemReconnectingCover.Type = NorveTec.Controls.MultilabelItem.LabelType.Box
+        MultilabelItemReconnectingCover.Type = NorveTec.Controls.MultilabelItem.LabelType.Rectangle
         MultilabelItemReconnectingCover.Visible = False
         MultilabelItem15.Align = System.Drawing.ContentAlignment.MiddleCenter
         MultilabelItem15.BackColor = System.Drawing.Color.Transparent
@@ -410,7 +410,7 @@ Partial Public Class RDPControl
         MultilabelItem15.Image = Nothing
         MultilabelItem15.IsButton = False
         MultilabelItem15.LastMouseHovering = False
-        MultilabelItem15.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItem15.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItem15.Location = New System.Drawing.Point(0, 35)
         MultilabelItem15.Name = "LastResult"
         MultilabelItem15.Size = New System.Drawing.Size(385, 275)
@@ -431,7 +431,7 @@ Partial Public Class RDPControl
         MultilabelItem16.Image = Nothing
         MultilabelItem16.IsButton = False
         MultilabelItem16.LastMouseHovering = False
-        MultilabelItem16.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItem16.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItem16.Location = New System.Drawing.Point(0, 8)
         MultilabelItem16.Name = "ReconnectingText"
         MultilabelItem16.Size = New System.Drawing.Size(386, 60)
@@ -452,7 +452,7 @@ Partial Public Class RDPControl
         MultilabelItem17.Image = Nothing
         MultilabelItem17.IsButton = True
         MultilabelItem17.LastMouseHovering = False
-        MultilabelItem17.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItem17.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItem17.Location = New System.Drawing.Point(90, 320)
         MultilabelItem17.Name = "CancelRedialButton"
         MultilabelItem17.Size = New System.Drawing.Size(206, 30)
@@ -473,7 +473,7 @@ Partial Public Class RDPControl
         MultilabelItem18.Image = Nothing
         MultilabelItem18.IsButton = False
         MultilabelItem18.LastMouseHovering = False
-        MultilabelItem18.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItem18.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItem18.Location = New System.Drawing.Point(0, 0)
         MultilabelItem18.Name = "DisconnectingText"
         MultilabelItem18.Size = New System.Drawing.Size(386, 356)
@@ -494,7 +494,7 @@ Partial Public Class RDPControl
         Me.MultilabelConnecting.TabIndex = 1
         Me.MultilabelConnecting.TabStop = False
         Me.MultilabelConnecting.TextRenderingHint = System.Drawing.Text.TextRenderingHint.ClearTypeGridFit
-        Me.MultilabelConnecting.TextRenderMode = NorveTec.Controls.Multilabel.TextRenderingMode.D3D
+        Me.MultilabelConnecting.TextRenderMode = NorveTec.Controls.Multilabel.TextRenderingMode.Forms
         Me.MultilabelConnecting.UseSelfDoubleBuffer = True
         Me.MultilabelConnecting.UseSystemDoubleBuffer = False
         '
@@ -516,7 +516,7 @@ Partial Public Class RDPControl
         WaitCircle.Image = Nothing
         WaitCircle.IsButton = False
         WaitCircle.LastMouseHovering = False
-        WaitCircle.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        WaitCircle.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         WaitCircle.Location = New System.Drawing.Point(143, 0)
         WaitCircle.Name = "WaitCircle"
         WaitCircle.Size = New System.Drawing.Size(100, 100)
@@ -537,7 +537,7 @@ Partial Public Class RDPControl
         MultilabelItem13.Image = Nothing
         MultilabelItem13.IsButton = False
         MultilabelItem13.LastMouseHovering = False
-        MultilabelItem13.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.Up
+        MultilabelItem13.LastMouseState = NorveTec.Controls.MultilabelItem.MouseState.None
         MultilabelItem13.Location = New System.Drawing.Point(0, 0)
         MultilabelItem13.Name = "ConnectingText"
         MultilabelItem13.Size = New System.Drawing.Size(385, 100)
@@ -554,7 +554,7 @@ Partial Public Class RDPControl
         Me.MultilabelConnectingCircle.TabIndex = 4
         Me.MultilabelConnectingCircle.TabStop = False
         Me.MultilabelConnectingCircle.TextRenderingHint = System.Drawing.Text.TextRenderingHint.ClearTypeGridFit
-        Me.MultilabelConnectingCircle.TextRenderMode = NorveTec.Controls.Multilabel.TextRenderingMode.D3D
+        Me.MultilabelConnectingCircle.TextRenderMode = NorveTec.Controls.Multilabel.TextRenderingMode.Forms
         Me.MultilabelConnectingCircle.UseSelfDoubleBuffer = True
         Me.MultilabelConnectingCircle.UseSystemDoubleBuffer = False
         '

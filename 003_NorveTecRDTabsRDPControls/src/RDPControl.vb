@@ -29,7 +29,7 @@ Partial Class RDPControl
 	Public Const MinScreenY As Integer = 200
 	Private MinScrollConnectToX As Integer
 	Private MinScrollConnectToY As Integer
-	Private _connectionGUID As Guid
+	Private _connectionGUID As Guid = Guid.NewGuid()
 	Private _desktopSize As Size
 	Private _desktopAspectRatio As Double
 	Private _statusbarResolutionWidth As Integer
@@ -66,7 +66,7 @@ Partial Class RDPControl
 	Private _disableMRUUpdating As Boolean
 	Private _changeDisplayNameControl As ChangeDisplayName
 	Private _terminalVisibility As Boolean
-	Private _history As List(Of ConnectionHistoryItem)
+	Private _history As New List(Of ConnectionHistoryItem)
 	Private _useRDTabsAutoReconnect As Boolean
 	Private _statusBarVisibility As Boolean
 	Private _tsGatewayIsSupported As Boolean
@@ -84,10 +84,10 @@ Partial Class RDPControl
 
 	'Declaration of the Properties control
 	Protected PropertiesControl As ConnectionPropertiesControl
-	Private _lastAXConnectionProperties As RDPConnectionProperties
+	Private _lastAXConnectionProperties As New RDPConnectionProperties
 	Private _currentAXConnectionProperties As RDPConnectionProperties
 	Private _pcSelectedTab As Integer
-	Private _pcFocusedControl As String
+	Private _pcFocusedControl As String = String.Empty
 
 	''' <summary>
 	''' Shared, so every tab in the process uses this one value. It stays Nothing until a size
@@ -169,16 +169,26 @@ Partial Class RDPControl
 	''' </summary>
 	Private Const SW_MINIMIZE As Integer = &H6
 	Private Const SW_RESTORE As Integer = &H9
+	Private Enum ShowWindowCommands
+		SW_MINIMIZE = &H6
+		SW_RESTORE = &H9
+	End Enum
 	''' <summary>
 	''' The return value tells whether the window was visible before the call, not whether the
-	''' call worked.
+	''' call worked. user32 is absent under Mono, so this is done in managed code: minimizing
+	''' the child window hides it, restoring shows it again.
 	''' </summary>
-	Declare Auto Function ShowWindow Lib "user32" (ByVal hwnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
+	Private Shared Function ShowWindow(ByVal hwnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
+		Dim window As Control = Control.FromHandle(hwnd)
+		If window Is Nothing Then Return False
+		ShowWindow = window.Visible
+		window.Visible = (nCmdShow <> SW_MINIMIZE)
+	End Function
 
 	Public Sub New()
 		' The Windows Forms designer needs a public parameterless constructor. This one passes
 		' False and an Unknown RDP version to the full overload.
-		Me.New(False, RDPVersionType.Unknown)
+		Me.New(False, RDPVersionType.NotAvailable)
 	End Sub
 
 End Class

@@ -24,34 +24,12 @@ Public Class RegionSelection
 
 #Region "Helper Methods"
 
-    Const R2_NOT As Integer = 6
     Private _whiteAlphaBrush As New SolidBrush(Color.FromArgb(190, 255, 255, 255))
     Private _isMouseInsideControl As Boolean = False
     Private _isMouseDown As Boolean = False
     Private _mouseDownPoint As Point = New Point(0, 0)
     Private _selectionRectangle As Rectangle = Rectangle.Empty
     Private _isNotInteractive As Boolean = False
-
-    <StructLayout(LayoutKind.Sequential)> _
-    Private Structure POINTAPI
-        Public x As Integer
-        Public y As Integer
-    End Structure
-
-    <DllImport("gdi32.dll", CharSet:=CharSet.Auto, SetLastError:=True)> _
-    Private Shared Function SetROP2(ByVal hDC As IntPtr, ByVal nDrawMode As Integer) _
-    As Integer
-    End Function
-
-    <DllImport("gdi32.dll", CharSet:=CharSet.Auto, SetLastError:=True)> _
-    Private Shared Function MoveToEx(ByVal hDC As IntPtr, ByVal x As Integer, ByVal y As Integer, ByRef lpPoint As POINTAPI) _
-    As Boolean
-    End Function
-
-    <DllImport("gdi32.dll", CharSet:=CharSet.Auto, SetLastError:=True)> _
-    Private Shared Function LineTo(ByVal hDC As IntPtr, ByVal x As Integer, ByVal y As Integer) _
-    As Boolean
-    End Function
 
 #End Region
 
@@ -260,50 +238,31 @@ Public Class RegionSelection
             e.Graphics.DrawString("(" & x & ", " & y & ")", SystemFonts.SmallCaptionFont, Brushes.Black, x + 7, y + 7)
 
             If _selectionRectangle = Rectangle.Empty Then
-                Dim p As POINTAPI
-
-                Try
-                    Dim hdc As IntPtr = IntPtr.Zero
-                    Try
-                        hdc = e.Graphics.GetHdc()
-                        ' R2_NOT inverts the pixels under each line, so the lines stay visible on
-                        ' any background.
-                        SetROP2(hdc, R2_NOT)
-                        ' Before a press, this draws a crosshair with a 20-pixel gap around the
-                        ' cursor. While dragging, it draws the outline from the press point to the
-                        ' cursor.
-                        If Not _isMouseDown Then
-                            'Draw vertical lines
-                            MoveToEx(hdc, x, 0, p)
-                            LineTo(hdc, x, y - 20)
-                            MoveToEx(hdc, x, y + 20, p)
-                            LineTo(hdc, x, Height + 1)
-                            'Draw horizontal lines
-                            MoveToEx(hdc, 0, y, p)
-                            LineTo(hdc, x - 20, y)
-                            MoveToEx(hdc, x + 20, y, p)
-                            LineTo(hdc, Width + 1, y)
-                        Else
-                            'Draw horizontal lines
-                            MoveToEx(hdc, _mouseDownPoint.X, _mouseDownPoint.Y, p)
-                            LineTo(hdc, x, _mouseDownPoint.Y)
-                            MoveToEx(hdc, _mouseDownPoint.X, y, p)
-                            LineTo(hdc, x, y)
-                            'Draw vertical lines
-                            MoveToEx(hdc, _mouseDownPoint.X, _mouseDownPoint.Y, p)
-                            LineTo(hdc, _mouseDownPoint.X, y)
-                            MoveToEx(hdc, x, _mouseDownPoint.Y, p)
-                            LineTo(hdc, x, y)
-                        End If
-                    Finally
-                        ' The HDC must be released before the Graphics object is used again, so
-                        ' the release sits in Finally.
-                        If hdc <> IntPtr.Zero Then
-                            e.Graphics.ReleaseHdc(hdc)
-                        End If
-                    End Try
-                Catch
-                End Try
+                ' A white line under a dashed black one stays visible on any background.
+                Using whitePen As New Pen(Color.White), blackPen As New Pen(Color.Black) With {.DashStyle = DashStyle.Dash}
+                    Dim drawLine = Sub(x1 As Integer, y1 As Integer, x2 As Integer, y2 As Integer)
+                                       e.Graphics.DrawLine(whitePen, x1, y1, x2, y2)
+                                       e.Graphics.DrawLine(blackPen, x1, y1, x2, y2)
+                                   End Sub
+                    ' Before a press, this draws a crosshair with a 20-pixel gap around the
+                    ' cursor. While dragging, it draws the outline from the press point to the
+                    ' cursor.
+                    If Not _isMouseDown Then
+                        'Draw vertical lines
+                        drawLine(x, 0, x, y - 20)
+                        drawLine(x, y + 20, x, Height + 1)
+                        'Draw horizontal lines
+                        drawLine(0, y, x - 20, y)
+                        drawLine(x + 20, y, Width + 1, y)
+                    Else
+                        'Draw horizontal lines
+                        drawLine(_mouseDownPoint.X, _mouseDownPoint.Y, x, _mouseDownPoint.Y)
+                        drawLine(_mouseDownPoint.X, y, x, y)
+                        'Draw vertical lines
+                        drawLine(_mouseDownPoint.X, _mouseDownPoint.Y, _mouseDownPoint.X, y)
+                        drawLine(x, _mouseDownPoint.Y, x, y)
+                    End If
+                End Using
             Else
                 Dim alphaBrush As New SolidBrush(Color.FromArgb(120, 255, 255, 255))
                 e.Graphics.FillRectangle(alphaBrush, _selectionRectangle)

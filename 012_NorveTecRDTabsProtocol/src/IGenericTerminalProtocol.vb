@@ -89,4 +89,19 @@ Optional isNewTab As Boolean = True)
     Property TerminalVisibility As Boolean
 
     Function GetConnectionWindowSize() As Size
+
+    Sub UpdateMRU()
+    ReadOnly Property IsInputFocusOnThisSession As Object
+    Function GetStatusBarHeight() As Integer
+    Sub GetRDPDevices(ByRef curDevices As SelectRedirectDevices.DeviceInfoCollection)
+    ReadOnly Property CurrentTabColorHue As Integer
+    ReadOnly Property ConnectionGUID As String
+    ReadOnly Property CurrentConnectionState As Enums.RDPConnectionState
+    ReadOnly Property RDPVersion As Enums.RDPVersionType
+    ReadOnly Property RDPVersionString As String
+    Property AllowedToFocus As Boolean
+    Property ForceScaledView As Boolean
+    Property ForceStatusBarInvisible As Boolean
+    Property StatusBarVisible As Boolean
+    Property AllowedToScreenCaptureOrChangeDisplayName As Boolean
 End Interface
