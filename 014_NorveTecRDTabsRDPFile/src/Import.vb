@@ -124,9 +124,9 @@ Public Class Import
 									Dim tempValue As Integer = Integer.Parse(currentRow(2))
 									' Any value other than 1, 0 included, means full screen.
 									If tempValue = 1 Then
-										_conn.DesktopDisplayMode = Enums.DisplayMode.displayWindowed
+										_conn.DesktopDisplayMode = Enums.DisplayMode.Custom
 									Else
-										_conn.DesktopDisplayMode = Enums.DisplayMode.displayFullScreen
+										_conn.DesktopDisplayMode = Enums.DisplayMode.FitAppWindow
 									End If
 								Case "desktopwidth"
 									_conn.DesktopWidth = Integer.Parse(currentRow(2))
@@ -135,25 +135,25 @@ Public Class Import
 								Case "session bpp"
 									Dim tempValue As Integer = Integer.Parse(currentRow(2))
 									Select Case tempValue
-										Case 8 : _conn.BitDepth = Enums.RDPColorDepth.cd8Bit
-										Case 15 : _conn.BitDepth = Enums.RDPColorDepth.cd15Bit
-										Case 16 : _conn.BitDepth = Enums.RDPColorDepth.cd16Bit
-										Case 24 : _conn.BitDepth = Enums.RDPColorDepth.cd24Bit
-										Case 32 : _conn.BitDepth = Enums.RDPColorDepth.cd32Bit
+										Case 8 : _conn.BitDepth = Enums.RDPColorDepth.EightBit
+										Case 15 : _conn.BitDepth = Enums.RDPColorDepth.FifteenBit
+										Case 16 : _conn.BitDepth = Enums.RDPColorDepth.SixteenBit
+										Case 24 : _conn.BitDepth = Enums.RDPColorDepth.TwentyFourBit
+										Case 32 : _conn.BitDepth = Enums.RDPColorDepth.ThirtyTwoBit
 									End Select
 								Case "keyboardhook"
 									Dim tempValue As Integer = Integer.Parse(currentRow(2))
 									Select Case tempValue
-										Case 0 : _conn.KeyboardHookMode = Enums.RDPKeyboardHookMode.khmLocal
-										Case 1 : _conn.KeyboardHookMode = Enums.RDPKeyboardHookMode.khmRemote
-										Case 2 : _conn.KeyboardHookMode = Enums.RDPKeyboardHookMode.khmLocal
+										Case 0 : _conn.KeyboardHookMode = Enums.RDPKeyboardHookMode.OnlyLocal
+										Case 1 : _conn.KeyboardHookMode = Enums.RDPKeyboardHookMode.AlwaysRemote
+										Case 2 : _conn.KeyboardHookMode = Enums.RDPKeyboardHookMode.OnlyLocal
 									End Select
 								Case "audiomode"
 									Dim tempValue As Integer = Integer.Parse(currentRow(2))
 									Select Case tempValue
-										Case 0 : _conn.AudioRedirectionMode = Enums.RDPAudioRedirection.armRedirect
-										Case 1 : _conn.AudioRedirectionMode = Enums.RDPAudioRedirection.armPlayOnRemote
-										Case 2 : _conn.AudioRedirectionMode = Enums.RDPAudioRedirection.armDoNotPlay
+										Case 0 : _conn.AudioRedirectionMode = Enums.RDPAudioRedirection.RedirectToClient
+										Case 1 : _conn.AudioRedirectionMode = Enums.RDPAudioRedirection.PlayAtRemote
+										Case 2 : _conn.AudioRedirectionMode = Enums.RDPAudioRedirection.DisableSound
 									End Select
 								Case "redirectdrives"
 									Dim tempValue As Integer = Integer.Parse(currentRow(2))
@@ -247,9 +247,9 @@ Public Class Import
 								Case "authentication level"
 									Dim tempValue As Integer = Integer.Parse(currentRow(2))
 									Select Case tempValue
-										Case 0 : _conn.AuthenticationLevel = Enums.RDPAuthLevel.alNoAuth
-										Case 1 : _conn.AuthenticationLevel = Enums.RDPAuthLevel.alAuthRequired
-										Case 2 : _conn.AuthenticationLevel = Enums.RDPAuthLevel.alWarnOnFailedAuth
+										Case 0 : _conn.AuthenticationLevel = Enums.RDPAuthLevel.None
+										Case 1 : _conn.AuthenticationLevel = Enums.RDPAuthLevel.Require
+										Case 2 : _conn.AuthenticationLevel = Enums.RDPAuthLevel.Attempt
 									End Select
 								Case "autoreconnection enabled"
 									Dim tempValue As Integer = Integer.Parse(currentRow(2))
@@ -281,9 +281,9 @@ Public Class Import
 								Case "gatewaycredentialssource"
 									Dim tempValue As Integer = Integer.Parse(currentRow(2))
 									Select Case tempValue
-										Case 0 : _conn.TSGatewayLogonAuthMethod = Enums.TSGatewayLogonMethod.TSGateway_Password
-										Case 1 : _conn.TSGatewayLogonAuthMethod = Enums.TSGatewayLogonMethod.TSGateway_SmartCard
-										Case Else : _conn.TSGatewayLogonAuthMethod = Enums.TSGatewayLogonMethod.TSGateway_NotConfigured
+										Case 0 : _conn.TSGatewayLogonAuthMethod = Enums.TSGatewayLogonMethod.NTLM
+										Case 1 : _conn.TSGatewayLogonAuthMethod = Enums.TSGatewayLogonMethod.SmartCard
+										Case Else : _conn.TSGatewayLogonAuthMethod = Enums.TSGatewayLogonMethod.SelectLater
 									End Select
 							End Select
 						Catch
