@@ -37,7 +37,7 @@ Partial Public Class Options
     Friend WithEvents CheckBoxDPIMode As System.Windows.Forms.CheckBox
     Friend WithEvents LinkLabelDPIMode As System.Windows.Forms.LinkLabel
 
-    Private Sub Options_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Options_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Apply starts disabled and _disableApply stays True until loading ends, so filling the
         ' controls below does not mark the dialog as changed or show the reconnect notice.
@@ -121,7 +121,7 @@ Partial Public Class Options
 
         '==Save application settings
         Settings.Save()
-        Favorites.Save()
+        AppSettings.Favorites.Save()
 
         'Ask the application to update itself after the dialog is closed.
         If Settings.Properties.EnableKeyboardHook <> _oldKeyboardHookState Then My.Application.KeyboardHookChanged = True
@@ -263,7 +263,7 @@ Partial Public Class Options
         form.Text = "Select Default Folder"
 
         ' Cancelling leaves the current folder text unchanged.
-        If form.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        If form.ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
 
         Dim s As String
         s = RDPConnectionProperties.EncodePathArray(form.GetPathArray)
@@ -295,7 +295,7 @@ Partial Public Class Options
     Private Sub ButtonSelectFavorite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSelectFavorite.Click
         ' The favorite picker lists only the folder currently typed in TextBoxStartupFolder.
         Dim form As New SelectFavoritesFromFolder(TextBoxStartupFolder.Text)
-        If form.ShowDialog = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        If form.ShowDialog = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
         TextBoxStartupFavorite.Text = form.SelectedFavorite
 
     End Sub
