@@ -8,7 +8,7 @@ Public Class RDPScreenCap
                 My.Computer.Clipboard.SetImage(bmp)
             End If
         Catch ex As ExternalException
-            Windows.Forms.MessageBox.Show("RD Tabs was unable to save a snapshot of the screen onto the clipboard.  The clipboard may be busy copying or pasting in another application at this time.  Please try again in a few moments.", "Cannot perform screen capture", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+            System.Windows.Forms.MessageBox.Show("RD Tabs was unable to save a snapshot of the screen onto the clipboard.  The clipboard may be busy copying or pasting in another application at this time.  Please try again in a few moments.", "Cannot perform screen capture", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Sub
 

@@ -60,11 +60,11 @@ Public Class PageGroupSplitter
             TabPanelSplitContainerMain.SplitterDistance = CInt((Math.Round((TabPanelSplitContainerMain.Width / 2), 0, MidpointRounding.AwayFromZero))) - 2
         End If
     End Sub
-    Public Property Orientation As Windows.Forms.Orientation
+    Public Property Orientation As System.Windows.Forms.Orientation
         Get
             Return TabPanelSplitContainerMain.Orientation
         End Get
-        Set(value As Windows.Forms.Orientation)
+        Set(value As System.Windows.Forms.Orientation)
             TabPanelSplitContainerMain.Orientation = value
         End Set
     End Property
@@ -279,7 +279,7 @@ Public Class PageGroupSplitter
             End If
         End If
     End Sub
-    Public Sub RemoveHandlersFromControlCollection(ByVal controlsToProcess As Windows.Forms.Control.ControlCollection)
+    Public Sub RemoveHandlersFromControlCollection(ByVal controlsToProcess As System.Windows.Forms.Control.ControlCollection)
         ' An error on one statement is skipped and the next one runs, so one failing RemoveHandler
         ' does not stop the rest.
         On Error Resume Next

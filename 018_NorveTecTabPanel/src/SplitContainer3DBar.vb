@@ -8,7 +8,7 @@ Public Class SplitContainer3DBar
         ' Fills the whole clip area, not just the splitter, because background painting is
         ' suppressed below; without it the area would be left uncleared.
         e.Graphics.FillRectangle(SystemBrushes.Control, e.ClipRectangle)
-        If Me.Orientation = Windows.Forms.Orientation.Horizontal Then
+        If Me.Orientation = System.Windows.Forms.Orientation.Horizontal Then
             ' Light edge on top and dark edge at the bottom give a raised bar. Right and Bottom
             ' lie one pixel outside the rectangle, hence the -1.
             e.Graphics.DrawLine(SystemPens.ControlLightLight, Me.SplitterRectangle.Left, Me.SplitterRectangle.Top, Me.SplitterRectangle.Right - 1, Me.SplitterRectangle.Top)
