@@ -485,13 +485,14 @@ Partial Public Class RDPControl
                 AddressOf PropertiesControl_RequestScriptName,
                 AddressOf PropertiesControl_RequestSelectScript)
 
-            PropertiesControl.FillControlFromProperties(_currentAXConnectionProperties)
-
             'Copy existing TSGW support into properties control.
             PropertiesControl.TSGatewayIsSupported = _tsGatewayIsSupported
 
             'Copy RDP version displayed on properties screen into properties control.
+            ' Both come before the fill, which offers 24/32-bit colour and TLS only by version.
             PropertiesControl.RDPVersion = _RDPVersion
+
+            PropertiesControl.FillControlFromProperties(_currentAXConnectionProperties)
 
             'Set selected tab.
             PropertiesControl.TabControlConnectTo.SelectedIndex = _pcSelectedTab

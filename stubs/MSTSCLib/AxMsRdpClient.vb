@@ -5,8 +5,8 @@
 ' Connected = 1 and raises OnConnected. A name that does not resolve (reason 260), a refused or
 ' unreachable port (516) or a time-out (264) raises OnDisconnected with that reason, whose text
 ' GetErrorDescription gives. Disconnect() closes the socket, sets Connected = 0 and raises
-' OnDisconnected (reason 1); the remote side closing the socket raises it with reason 3 (4 when
-' the connection breaks). It speaks no RDP: its surface shows the server, the state and the
+' OnDisconnected (reason 1); the remote side closing or breaking the socket raises it with
+' reason 2308 (connection lost), or OnAutoReconnecting first when EnableAutoReconnect is set. It speaks no RDP: its surface shows the server, the state and the
 ' socket's end points instead of a remote desktop. Events are raised on the thread that called
 ' Connect() (the UI thread), through its synchronization context, while that thread pumps messages.
 Imports System.ComponentModel
@@ -211,9 +211,7 @@ Namespace AxMSTSCLib
             Select Case disconnectReason
                 Case 0UI : Return "An internal error occurred."
                 Case 1UI : Return "The session was ended on this computer."
-                Case 2UI : Return "The session was ended by the remote user."
-                Case 3UI : Return "The remote computer closed the connection."
-                Case 4UI : Return "The connection to the remote computer was lost."
+                Case 2308UI : Return "The connection to the remote computer was lost (closed or broken by the other side)."
                 Case 260UI : Return "The remote computer's name could not be resolved to an address."
                 Case 264UI : Return "The connection attempt timed out."
                 Case 516UI : Return "The remote computer could not be reached on this port (connection refused or unreachable)."
@@ -309,22 +307,21 @@ Namespace AxMSTSCLib
         Private Sub Watch(attempt As Integer, client As TcpClient)
             Dim stream As NetworkStream = client.GetStream()
             Task.Run(Sub()
-                         Dim reason As Integer = 3
                          Try
                              Dim buffer(4095) As Byte
                              While stream.Read(buffer, 0, buffer.Length) > 0
                              End While
                          Catch ex As Exception
-                             reason = 4
                          End Try
-                         _ui.Post(Sub(state) Lost(attempt, reason), Nothing)
+                         _ui.Post(Sub(state) Lost(attempt), Nothing)
                      End Sub)
         End Sub
 
-        Private Sub Lost(attempt As Integer, reason As Integer)
+        Private Sub Lost(attempt As Integer)
             If attempt <> _attempt OrElse IsDisposed Then Exit Sub
+            Const reason As Integer = 2308
             CloseSocket()
-            If reason = 4 AndAlso _advanced.EnableAutoReconnect Then
+            If _advanced.EnableAutoReconnect Then
                 Dim e As New IMsTscAxEvents_OnAutoReconnectingEvent(reason, 1)
                 RaiseEvent OnAutoReconnecting(Me, e)
                 If e.pArcContinueStatus = AutoReconnectContinueState.autoReconnectContinueAutomatic Then
