@@ -213,7 +213,7 @@ Partial Class EditRunPowerShellScript
         Me.FlowLayoutPanelBottomRight.Location = New System.Drawing.Point(0, 0)
         Me.FlowLayoutPanelBottomRight.Margin = New System.Windows.Forms.Padding(0)
         Me.FlowLayoutPanelBottomRight.Name = "FlowLayoutPanelBottomRight"
-        Me.FlowLayoutPanelBottomRight.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.FlowLayoutPanelBottomRight.FlowDirection = System.Windows.Forms.FlowDirection.RightToLeft
         Me.FlowLayoutPanelBottomRight.Size = New System.Drawing.Size(884, 28)
         Me.FlowLayoutPanelBottomRight.TabIndex = 7
         '

@@ -3,10 +3,6 @@ Imports NorveTec.RDTabs.PowerShell.Engine
 
 Public Class EditRunPowerShellScript
 
-    <DllImport("user32.dll", CharSet:=CharSet.Auto, SetLastError:=True)>
-    Private Shared Function PostMessage(hWnd As IntPtr, Msg As UInteger, wParam As IntPtr, lParam As IntPtr) As Boolean
-    End Function
-
     Public Sub New()
         Me.InitializeComponent()
 
@@ -189,7 +185,7 @@ Public Class EditRunPowerShellScript
     Private Sub ButtonSave_Click(sender As Object, e As EventArgs) Handles ButtonSave.Click
         ' ButtonSave's designer DialogResult is Cancel. OK here lets the caller tell Save apart
         ' from Close.
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 
@@ -209,9 +205,9 @@ Public Class EditRunPowerShellScript
     End Sub
 
     Public Sub Restore()
-        ' Posts WM_SYSCOMMAND with SC_RESTORE, so a minimized or maximized window is restored.
-        ' Posting returns at once, without waiting for the window to handle it.
-        PostMessage(Me.Handle, &H112, New IntPtr(&HF120), New IntPtr(0))
+        ' Restores a minimized or maximized window. BeginInvoke returns at once, without waiting
+        ' for the window to handle it.
+        Me.BeginInvoke(New MethodInvoker(Sub() Me.WindowState = FormWindowState.Normal))
     End Sub
 
     Private Sub TextBoxScript_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBoxScript.KeyDown

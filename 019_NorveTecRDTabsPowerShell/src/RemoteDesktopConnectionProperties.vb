@@ -1,6 +1,8 @@
 Imports NorveTec.RDTabs.ConnectionProperties
 Imports NorveTec.RDTabs.ConnectionProperties.Enums
 
+Namespace Global.NorveTec.RDTabs.ConnectionProperties
+
 ''' <summary>
 ''' Class implements the remote desktop connection properties interface for usage in the powershell module. It
 ''' is based on the remote desktop connection properties of the connection tab implemented in 
@@ -652,3 +654,4 @@ Public Class RemoteDesktopConnectionProperties
         Me._prop.SetTSGatewayPassword(pw)
     End Sub
 End Class
+End Namespace
