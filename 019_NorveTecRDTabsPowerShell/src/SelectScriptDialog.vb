@@ -87,7 +87,8 @@ Public Class SelectScriptDialog
         Dim sfi As AppSettings.Scripts.ScriptFileItem = SelectedScript
         If sfi Is Nothing Then Return
         If MessageBox.Show("Are you sure you want to delete script " & ListViewScripts.SelectedItems(0).Text & "?", "Delete?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-            AppSettings.RDTScriptFile.DeleteFile(sfi.FilePath)
+            ' The path is rebuilt the way DeleteFile expects its folder part.
+            AppSettings.RDTScriptFile.DeleteFile(AppSettings.Scripts.ScriptNameToFullPath(IO.Path.GetFileName(sfi.FilePath)))
             FillList()
         End If
     End Sub
