@@ -54,7 +54,10 @@ Public Class CommandLine
         For Each arg As String In _args
             If arg Is Nothing OrElse arg.Trim = "" Then Continue For
             arg = arg.Trim
-            If arg.StartsWith("/") OrElse arg.StartsWith("-") Then
+            ' An existing .rdp file is checked first, since a path may itself start with "/".
+            If arg.EndsWith(".rdp", StringComparison.OrdinalIgnoreCase) AndAlso IO.File.Exists(arg) Then
+                AddRDPFile(arg)
+            ElseIf arg.StartsWith("/") OrElse arg.StartsWith("-") Then
                 Dim name As String = arg.Substring(1)
                 Dim value As String = ""
                 Dim colon As Integer = name.IndexOf(":"c)
@@ -81,8 +84,6 @@ Public Class CommandLine
                     Case Else
                         WriteConsole("Unknown argument """ & arg & """ ignored. Use /? to list the arguments.")
                 End Select
-            ElseIf arg.EndsWith(".rdp", StringComparison.OrdinalIgnoreCase) AndAlso IO.File.Exists(arg) Then
-                AddRDPFile(arg)
             Else
                 AddServer(arg)
             End If
