@@ -55,6 +55,25 @@ Public Class RDPPropertiesEditor
         Close()
     End Sub
 
+    ''' <summary>
+    ''' The script picker of part 019; the choice comes back through the ByRef arguments, which
+    ''' stay as they are when none is made.
+    ''' </summary>
+    Private Sub EditorControl_RequestSelectScript(sender As Object, ByRef scriptFileName As String, ByRef scriptName As String) Handles EditorControl.RequestSelectScript
+        Dim picker As New PowerShell.SelectScriptDialog(True)
+        picker.ShowDialog(Me)
+        If picker.ScriptFileName IsNot Nothing Then
+            scriptFileName = picker.ScriptFileName
+            scriptName = picker.ScriptName
+        End If
+    End Sub
+
+    Private Sub EditorControl_RequestScriptNames(sender As Object, scriptFileName As String, ByRef scriptName As String) Handles EditorControl.RequestScriptNames
+        If String.IsNullOrEmpty(scriptFileName) Then Return
+        Dim script As AppSettings.Scripts.ScriptFileItem = AppSettings.Scripts.GetScriptByFileName(scriptFileName)
+        If script IsNot Nothing Then scriptName = script.Name
+    End Sub
+
     Private Sub EditorControl_CancelButtonClicked(sender As Object, e As EventArgs) Handles EditorControl.CancelButtonClicked
         DialogResult = DialogResult.Cancel
         Close()
