@@ -8,11 +8,10 @@ Public Class ConfigInit
 
 	''' <summary>
 	''' Only the first call with both arguments non-null takes effect, and later calls are
-	''' ignored. The base folder must already exist; the config subfolder is created if missing.
+	''' ignored. The base folder and the config subfolder are created if missing.
 	''' </summary>
 	Public Shared Sub Init(basePath As String, appConfigPath As String)
 		If _configPath Is Nothing And basePath IsNot Nothing AndAlso appConfigPath IsNot Nothing Then
-			If Not Directory.Exists(basePath) Then Throw New BadConfigBasePathException
 			_configPath = Path.Combine(basePath, appConfigPath)
 			Directory.CreateDirectory(_configPath)
 		End If

@@ -67,10 +67,10 @@ Public Class MRU
     ''' <summary>
     ''' Save MRU list
     ''' </summary>
-    Public Shared Sub Save()
+    Public Overloads Shared Sub Save()
         ' Only code locking the same Type object is excluded while saving.
         SyncLock GetType(Global.NorveTec.RDTabs.MRU.MRUCollection)
-            DirectCast(_mru, RDTConfigFileBase).Save(MRU_FILENAME, MRU_NODE_TITLE, MRU_VERSION, _mru)
+            _mru.Save(MRU_FILENAME, MRU_NODE_TITLE, MRU_VERSION, _mru)
         End SyncLock
     End Sub
 

@@ -21,6 +21,8 @@ Public MustInherit Class RDTConfigFileBase
 		Backup
 		History
 		Legacy
+		' Nothing was found and the passed-in defaults were used.
+		Defaults = None
 	End Enum
 
 	<XmlIgnore()> Public ReadOnly Property LoadedFrom As SettingsLoadedFrom

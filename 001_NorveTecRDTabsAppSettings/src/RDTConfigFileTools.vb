@@ -271,7 +271,7 @@ Public Class RDTConfigFileTools
         Try
 
             Dim ocfs = New List(Of OldConfigFile)
-            For Each dir In My.Computer.FileSystem.GetDirectories(path)
+            For Each dir As String In My.Computer.FileSystem.GetDirectories(path)
                 Dim ocf = New OldConfigFile
                 Dim potentialVersion = Mid(dir, dir.LastIndexOf("\") + 2)
                 If (potentialVersion.Split("."c).Length = 4) Then

@@ -16,6 +16,13 @@ Public Class FavoritesFolder
     End Sub
 
     ''' <summary>
+    ''' A folder without a parent, such as the root.
+    ''' </summary>
+    Public Sub New (ByVal myName As String)
+        _folderName = myName
+    End Sub
+
+    ''' <summary>
     ''' The folder is merged by name. If a same-named folder already exists, nothing is added
     ''' and newChild's subfolders are dropped. Moved subfolders keep their old Parent until
     ''' RestoreParents runs.
@@ -127,7 +134,10 @@ Public Class FavoritesFolder
         Next
     End Sub
 
-    Private Sub New ()
+    ''' <summary>
+    ''' Used by XmlSerializer and Clone.
+    ''' </summary>
+    Public Sub New ()
     End Sub
 
     <XmlArray ("Subfolders"), XmlArrayItem ("FavoritesFolder", Type:=GetType (FavoritesFolder))>

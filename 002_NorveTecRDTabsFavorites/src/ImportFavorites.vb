@@ -32,10 +32,10 @@ Public Class ImportFavorites
         ' the loop test, so cancelling the file dialog never tries to load.
         Do
             Try
-                If OpenFileDialogImport.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
+                If OpenFileDialogImport.ShowDialog() <> System.Windows.Forms.DialogResult.Cancel Then
                     TextBoxImportFile.Text = OpenFileDialogImport.FileName
                 Else
-                    Me.DialogResult = Windows.Forms.DialogResult.Cancel
+                    Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
                     Me.Close()
                     Exit Do
                 End If
@@ -51,7 +51,7 @@ Public Class ImportFavorites
 
     Private Sub ButtonCancel_Click(sender As Object, e As EventArgs) Handles ButtonCancel.Click
 
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
 
     End Sub
@@ -99,7 +99,7 @@ Public Class ImportFavorites
                     _overwriteMode = FavoriteOverwriteMode.AskEachTime
                 End If
                 ' The caller reads FavoritesToImport and OverwriteMode after this result.
-                Me.DialogResult = Windows.Forms.DialogResult.OK
+                Me.DialogResult = System.Windows.Forms.DialogResult.OK
                 Me.Close()
             End If
         Catch ex As Exception
@@ -260,11 +260,11 @@ Public Class ImportFavorites
                 RaiseEvent GetDefaultConnectionProperties(Me, getPropEventArgs)
                 importCSVDialog.DefaultConnectionProperties = getPropEventArgs.DefaultConnectionProperties
                 importCSVDialog.ImportCSVFile(OpenFileDialogImport.FileName)
-                If importCSVDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                If importCSVDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                     Dim selectFolderEventArgs As New SelectFavoriteFolder_EventArgs
                     RaiseEvent SelectFavoriteFolder(Me, selectFolderEventArgs)
                     If selectFolderEventArgs.Cancel Then
-                        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+                        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
                         Me.Close()
                     End If
 
@@ -300,7 +300,7 @@ Public Class ImportFavorites
 
                     Next
                 Else
-                    Me.DialogResult = Windows.Forms.DialogResult.Cancel
+                    Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
                     Me.Close()
                 End If
             Else

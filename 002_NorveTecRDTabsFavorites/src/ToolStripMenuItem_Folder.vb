@@ -109,7 +109,7 @@ Public Class ToolStripMenuItem_Folder : Inherits ToolStripMenuItem
     Private Sub InitializeComponent()
         components = New System.ComponentModel.Container()
         Me.ContextMenuStripFavorite = New System.Windows.Forms.ContextMenuStrip(components)
-        Me.LabelToolStripMenuItem = New NorveTec.Controls.ToolStripMenuItem_BlackEnabled()
+        Me.LabelToolStripMenuItem = New ToolStripMenuItem_BlackEnabled()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.OpenInNewTabInActiveTabPaneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator7 = New System.Windows.Forms.ToolStripSeparator()
