@@ -27,6 +27,14 @@ Public Class ManageFavorites
         _newFavoriteOnShow = newFavorite
     End Sub
 
+    ''' <summary>
+    ''' A form shown again (such as the My.Forms default instance) shows the favorites as they are
+    ''' now.
+    ''' </summary>
+    Private Sub ManageFavorites_VisibleChanged(sender As Object, e As EventArgs) Handles MyBase.VisibleChanged
+        If Visible Then RefreshTree(Nothing)
+    End Sub
+
     Private Sub ManageFavorites_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         If _newFavoriteOnShow IsNot Nothing Then
             Dim fav As RDPConnectionProperties = _newFavoriteOnShow
