@@ -51,7 +51,7 @@ Public Class ConnectionPropertiesEditorControl
         PropertiesControl.FillPropertiesFromControl(p)
         Dim r As New RDPFile.Import(p)
         If r.ShowDialog() = DialogResult.OK Then
-            PropertiesControl.FillControlFromProperties(p)
+            PropertiesControl.FillControlFromProperties(r.ConnectionProperties)
         End If
     End Sub
 
