@@ -252,15 +252,15 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 
 			' A borderless form counts as full screen whatever its WindowState, so this test has
 			' to come before the Maximized and Normal tests.
-			If My.Application.MainFormReference.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
+			If My.Application.MainFormReference.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None Then
 				Return Enumerations.WindowState.FullScreen
 			Else
-				If My.Application.MainFormReference.WindowState = Windows.Forms.FormWindowState.Maximized Then
+				If My.Application.MainFormReference.WindowState = System.Windows.Forms.FormWindowState.Maximized Then
 					Return Enumerations.WindowState.Maximized
-				ElseIf My.Application.MainFormReference.WindowState = Windows.Forms.FormWindowState.Normal Then
+				ElseIf My.Application.MainFormReference.WindowState = System.Windows.Forms.FormWindowState.Normal Then
 					Return Enumerations.WindowState.Normal
 				Else
-					Dim temp As Windows.Forms.FormWindowState = My.Application.MainFormReference.WindowState
+					Dim temp As System.Windows.Forms.FormWindowState = My.Application.MainFormReference.WindowState
 					' NOTE: have to use this complex routine because Form.WindowState never seems to return Minimized.
 					Return Enumerations.WindowState.Minimized
 				End If
@@ -271,15 +271,15 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 			End If
 
 			' Floating panels follow the same border-first rule as the main form.
-			If tempAwc.ActiveFloatingPanel.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
+			If tempAwc.ActiveFloatingPanel.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None Then
 				Return Enumerations.WindowState.FullScreen
 			Else
-				If tempAwc.ActiveFloatingPanel.WindowState = Windows.Forms.FormWindowState.Maximized Then
+				If tempAwc.ActiveFloatingPanel.WindowState = System.Windows.Forms.FormWindowState.Maximized Then
 					Return Enumerations.WindowState.Maximized
-				ElseIf tempAwc.ActiveFloatingPanel.WindowState = Windows.Forms.FormWindowState.Normal Then
+				ElseIf tempAwc.ActiveFloatingPanel.WindowState = System.Windows.Forms.FormWindowState.Normal Then
 					Return Enumerations.WindowState.Normal
 				Else
-					Dim temp As Windows.Forms.FormWindowState = tempAwc.ActiveFloatingPanel.WindowState
+					Dim temp As System.Windows.Forms.FormWindowState = tempAwc.ActiveFloatingPanel.WindowState
 					' NOTE: have to use this complex routine because Form.WindowState never seems to return Minimized.
 					Return Enumerations.WindowState.Minimized
 				End If
@@ -290,12 +290,12 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 			End If
 
 			' Floating tabs have no border check, so for them FullScreen is never reported.
-			If tempAwc.ActiveFloatingTab.WindowState = Windows.Forms.FormWindowState.Maximized Then
+			If tempAwc.ActiveFloatingTab.WindowState = System.Windows.Forms.FormWindowState.Maximized Then
 				Return Enumerations.WindowState.Maximized
-			ElseIf tempAwc.ActiveFloatingTab.WindowState = Windows.Forms.FormWindowState.Normal Then
+			ElseIf tempAwc.ActiveFloatingTab.WindowState = System.Windows.Forms.FormWindowState.Normal Then
 				Return Enumerations.WindowState.Normal
 			Else
-				Dim temp As Windows.Forms.FormWindowState = tempAwc.ActiveFloatingTab.WindowState
+				Dim temp As System.Windows.Forms.FormWindowState = tempAwc.ActiveFloatingTab.WindowState
 				' NOTE: have to use this complex routine because Form.WindowState never seems to return Minimized.
 				Return Enumerations.WindowState.Minimized
 			End If
@@ -324,46 +324,46 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 					If state = Enumerations.WindowState.FullScreen Then
 						' FullScreen(True) runs only when the form still has a border, so
 						' repeating a FullScreen request changes nothing.
-						If My.Application.MainFormReference.FormBorderStyle <> Windows.Forms.FormBorderStyle.None Then
+						If My.Application.MainFormReference.FormBorderStyle <> System.Windows.Forms.FormBorderStyle.None Then
 							My.Application.MainFormReference.FullScreen(True)
 						End If
 					ElseIf state = Enumerations.WindowState.Maximized Then
 						' Full screen is left before WindowState is set. Otherwise the form stays
 						' borderless and GetWindowState would still report FullScreen.
-						If My.Application.MainFormReference.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
+						If My.Application.MainFormReference.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None Then
 							My.Application.MainFormReference.FullScreen(False)
 						End If
-						My.Application.MainFormReference.WindowState = Windows.Forms.FormWindowState.Maximized
+						My.Application.MainFormReference.WindowState = System.Windows.Forms.FormWindowState.Maximized
 					ElseIf state = Enumerations.WindowState.Normal Then
-						If My.Application.MainFormReference.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
+						If My.Application.MainFormReference.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None Then
 							My.Application.MainFormReference.FullScreen(False)
 						End If
-						My.Application.MainFormReference.WindowState = Windows.Forms.FormWindowState.Normal
+						My.Application.MainFormReference.WindowState = System.Windows.Forms.FormWindowState.Normal
 					ElseIf state = Enumerations.WindowState.Minimized Then
 						' Minimized minimizes the form. GetWindowState reports it as Minimized
 						' again because any state other than Maximized or Normal maps there.
-						My.Application.MainFormReference.WindowState = Windows.Forms.FormWindowState.Minimized
+						My.Application.MainFormReference.WindowState = System.Windows.Forms.FormWindowState.Minimized
 					End If
 				End If
 			ElseIf isFloatingFlag AndAlso tempAwc.IsFloatingPanel Then
 				' With no active floating panel, the request is silently ignored.
 				If tempAwc.ActiveFloatingPanel IsNot Nothing Then
 					If state = Enumerations.WindowState.FullScreen Then
-						If tempAwc.ActiveFloatingPanel.FormBorderStyle <> Windows.Forms.FormBorderStyle.None Then
+						If tempAwc.ActiveFloatingPanel.FormBorderStyle <> System.Windows.Forms.FormBorderStyle.None Then
 							tempAwc.ActiveFloatingPanel.FullScreen(True)
 						End If
 					ElseIf state = Enumerations.WindowState.Maximized Then
-						If tempAwc.ActiveFloatingPanel.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
+						If tempAwc.ActiveFloatingPanel.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None Then
 							tempAwc.ActiveFloatingPanel.FullScreen(False)
 						End If
-						tempAwc.ActiveFloatingPanel.WindowState = Windows.Forms.FormWindowState.Maximized
+						tempAwc.ActiveFloatingPanel.WindowState = System.Windows.Forms.FormWindowState.Maximized
 					ElseIf state = Enumerations.WindowState.Normal Then
-						If tempAwc.ActiveFloatingPanel.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
+						If tempAwc.ActiveFloatingPanel.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None Then
 							tempAwc.ActiveFloatingPanel.FullScreen(False)
 						End If
-						tempAwc.ActiveFloatingPanel.WindowState = Windows.Forms.FormWindowState.Normal
+						tempAwc.ActiveFloatingPanel.WindowState = System.Windows.Forms.FormWindowState.Normal
 					ElseIf state = Enumerations.WindowState.Minimized Then
-						tempAwc.ActiveFloatingPanel.WindowState = Windows.Forms.FormWindowState.Minimized
+						tempAwc.ActiveFloatingPanel.WindowState = System.Windows.Forms.FormWindowState.Minimized
 					End If
 				End If
 			ElseIf isFloatingFlag AndAlso tempAwc.IsFloatingTab Then
@@ -374,11 +374,11 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 						' the exception rather than a silent no-op.
 						Throw New PowerShellAutomationRuntimeException("Floating tabs cannot be set to a Full Screen window state.")
 					ElseIf state = Enumerations.WindowState.Maximized Then
-						tempAwc.ActiveFloatingTab.WindowState = Windows.Forms.FormWindowState.Maximized
+						tempAwc.ActiveFloatingTab.WindowState = System.Windows.Forms.FormWindowState.Maximized
 					ElseIf state = Enumerations.WindowState.Normal Then
-						tempAwc.ActiveFloatingTab.WindowState = Windows.Forms.FormWindowState.Normal
+						tempAwc.ActiveFloatingTab.WindowState = System.Windows.Forms.FormWindowState.Normal
 					ElseIf state = Enumerations.WindowState.Minimized Then
-						tempAwc.ActiveFloatingTab.WindowState = Windows.Forms.FormWindowState.Minimized
+						tempAwc.ActiveFloatingTab.WindowState = System.Windows.Forms.FormWindowState.Minimized
 					End If
 				End If
 			End If

@@ -407,14 +407,14 @@ Partial Public Class RDTabsMain
     End Sub
 
 #Region "Menu management"
-    Private Sub MenuStripTop_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub MenuStripTop_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MenuStripTop.KeyUp
         If e.KeyCode = System.Windows.Forms.Keys.Escape Then
             If Me._isMenuHidden Then
                 System.Windows.Forms.SendKeys.Send("{ESC}")
             End If
         End If
     End Sub
-    Private Sub MenuStripTop_MenuActivate(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuStripTop_MenuActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripTop.MenuActivate
         ' The thumbnail chooser closes before any menu opens, and the Tabs menu is refreshed on
         ' every activation.
         Me.ThumbnailChooseMain_DoClose()
@@ -502,7 +502,7 @@ Partial Public Class RDTabsMain
     End Sub
 
 #Region "KeyHook"
-    Private Sub TabManagerMain_SplitStatusChanged(ByVal sender As Object, ByVal e As TabPanel.PageGroupSplitStatusChangedEventArgs)
+    Private Sub TabManagerMain_SplitStatusChanged(ByVal sender As Object, ByVal e As TabPanel.PageGroupSplitStatusChangedEventArgs) Handles TabManagerMain.SplitStatusChanged
         ' The tab bar toggle is disabled while split, and splitting forces every group's tabs
         ' visible.
         Me.ShowHideTabsBarToolStripMenuItem.Enabled = Not (e.IsSplit)
@@ -511,7 +511,7 @@ Partial Public Class RDTabsMain
         End If
     End Sub
 
-    Private Sub TabManagerMain_ConnectionMenuChanged(sender As Object, e As RDPControlEventArgs_ConnectionMenuChanged)
+    Private Sub TabManagerMain_ConnectionMenuChanged(sender As Object, e As RDPControlEventArgs_ConnectionMenuChanged) Handles TabManagerMain.ConnectionMenuChanged
         Me.ReconnectTheActiveTabToolStripMenuItem.Enabled = e.Reconnect
         Me.ScreenCaptureActiveTabToClipboardToolStripMenuItem.Enabled = e.ScreenCapture
         Me.ScreenCaptureRegionOfActiveTabToClipboardToolStripMenuItem.Enabled = e.ScreenCapture
@@ -525,7 +525,7 @@ Partial Public Class RDTabsMain
 
 #End Region
 
-    Private Sub TabManagerMain_UpdateFavoritesMenu(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TabManagerMain_UpdateFavoritesMenu(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabManagerMain.UpdateFavoritesMenu
         Me.RebuildFavoritesMenu()
 
         Dim tempfloatingpanel As FloatingPanel
@@ -537,7 +537,7 @@ Partial Public Class RDTabsMain
 
 #Region "Toolbar menu"
 
-    Private Sub TabManagerMain_MainWindowActiveTabChanged(ByVal sender As Object, ByRef title As String)
+    Private Sub TabManagerMain_MainWindowActiveTabChanged(ByVal sender As Object, ByRef title As String) Handles TabManagerMain.MainWindowActiveTabChanged
         Me.Text = title & " - RD Tabs"
     End Sub
     Private Sub ShowHideTabsBarToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShowHideTabsBarToolStripMenuItem.Click

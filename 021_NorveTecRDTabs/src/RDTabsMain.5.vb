@@ -55,7 +55,7 @@ Partial Public Class RDTabsMain
     ''' Closing the other tabs only makes sense with at least two tabs in the active pane, so the
     ''' item is enabled on hover.
     ''' </summary>
-    Private Sub ToolStripMenuItemConnectionTopLevel_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItemConnectionTopLevel_MouseEnter(sender As Object, e As EventArgs) Handles ToolStripMenuItemConnectionTopLevel.MouseEnter
         If Me.TabManagerMain.ActivePanePageCount > 1 Then
             Me.CloseAllTabsInActivePaneExceptActiveTabToolStripMenuItem.Enabled = True
         Else
@@ -78,25 +78,25 @@ Partial Public Class RDTabsMain
         frm.ShowCurrentSysKeys()
     End Sub
 
-    Private Sub SaveActiveTabToFavoritesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub SaveActiveTabToFavoritesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SaveActiveTabToFavoritesToolStripMenuItem.Click
         If Me.TabManagerMain.ActivePage IsNot Nothing AndAlso Me.TabManagerMain.ActivePage.RDPRef IsNot Nothing Then
             Me.TabManagerMain.ActivePage.RDPRef.CallSaveToFavorites()
         End If
     End Sub
 
-    Private Sub ReconnectTheActiveTabToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub ReconnectTheActiveTabToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ReconnectTheActiveTabToolStripMenuItem.Click
         If Me.TabManagerMain.ActivePage IsNot Nothing AndAlso Me.TabManagerMain.ActivePage.RDPRef IsNot Nothing Then
             Me.TabManagerMain.ActivePage.RDPRef.CallReconnect()
         End If
     End Sub
 
-    Private Sub DisconnectFromActiveTabToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub DisconnectFromActiveTabToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DisconnectFromActiveTabToolStripMenuItem.Click
         If Me.TabManagerMain.ActivePage IsNot Nothing AndAlso Me.TabManagerMain.ActivePage.RDPRef IsNot Nothing Then
             Me.TabManagerMain.ActivePage.RDPRef.CallDisconnect()
         End If
     End Sub
 
-    Private Sub OptionsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub OptionsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OptionsToolStripMenuItem.Click
         ' Cleared before the modal Options dialog opens.
         Me._KEYHOOK_SysKey = False
 
@@ -136,7 +136,7 @@ Partial Public Class RDTabsMain
         End If
     End Sub
 
-    Private Sub DefaultConnectionPropertiesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub DefaultConnectionPropertiesToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DefaultConnectionPropertiesToolStripMenuItem.Click
         Dim frmProperties As New RDPPropertiesEditor(AppSettings.Favorites.DefaultConnection, True, False, False)
         If frmProperties.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' The edited properties replace the default connection and are saved only on OK.
@@ -146,13 +146,13 @@ Partial Public Class RDTabsMain
         End If
     End Sub
 
-    Private Sub RDTabsUpdateToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub RDTabsUpdateToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RDTabsUpdateToolStripMenuItem.Click
         Dim cAppVersion As Version = New Version(Application.ProductVersion)
         Dim frmUpdate As New Update.CheckForUpdate(cAppVersion.Major, cAppVersion.Minor, cAppVersion.Build, My.Settings.UpdateURL, My.Application.CompiledPlatform)
         frmUpdate.ShowDialog()
     End Sub
 
-    Private Sub RDTabsForumsTechnicalSupportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub RDTabsForumsTechnicalSupportToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RDTabsForumsTechnicalSupportToolStripMenuItem.Click
         Try
             ' Process.Start hands the URL to the default browser. If that fails, the message shows
             ' the URL for manual entry.
@@ -162,7 +162,7 @@ Partial Public Class RDTabsMain
         End Try
     End Sub
 
-    Private Sub NorveTecToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub NorveTecToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles NorveTecToolStripMenuItem.Click
         Try
             System.Diagnostics.Process.Start("https://www.norvetec.com")
         Catch
@@ -170,7 +170,7 @@ Partial Public Class RDTabsMain
         End Try
     End Sub
 
-    Private Sub DonateToSupportRDTabsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub DonateToSupportRDTabsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DonateToSupportRDTabsToolStripMenuItem.Click
         Try
             System.Diagnostics.Process.Start("https://www.norvetec.com/Go.aspx?Donate")
         Catch
@@ -178,7 +178,7 @@ Partial Public Class RDTabsMain
         End Try
     End Sub
 
-    Private Sub RDTabsWebsiteToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub RDTabsWebsiteToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RDTabsWebsiteToolStripMenuItem.Click
         Try
             System.Diagnostics.Process.Start("https://www.norvetec.com/Software/Tools/RDTabs")
         Catch
@@ -220,11 +220,11 @@ Partial Public Class RDTabsMain
         If cProperties.Count > 0 Then
             Select Case e.OpenWhere
                 ' Each favorite goes through CreateTab with no target group.
-                Case Favorites.EventArgsLaunchFolder.RDPOpenWhere.NewWindow
+                Case Favorites.EventArgsLaunchFolder.RDPOpenWhere.NewTabInActivePane
                     For Each Properties As RDPConnectionProperties In cProperties
                         Me.TabManagerMain.CreateTab(Nothing, False, Properties, Settings.Properties.Favorites_AutoConnect)
                     Next
-                Case Favorites.EventArgsLaunchFolder.RDPOpenWhere.TabSplitVertical
+                Case Favorites.EventArgsLaunchFolder.RDPOpenWhere.NewPaneToTheRight
                     For Each Properties As RDPConnectionProperties In cProperties
                         ' Only the first favorite splits the active pane. The rest are added as
                         ' tabs to the new pane, so a folder of five gives one new pane with five
@@ -246,7 +246,7 @@ Partial Public Class RDTabsMain
                             Me.TabManagerMain.CreateTab(cCreatedPageGroup, False, Properties, Settings.Properties.Favorites_AutoConnect)
                         End If
                     Next
-                Case Favorites.EventArgsLaunchFolder.RDPOpenWhere.TabSplitVerticalFlip
+                Case Favorites.EventArgsLaunchFolder.RDPOpenWhere.NewPaneToTheLeft
                     For Each Properties As RDPConnectionProperties In cProperties
                         If cCreatedPageGroup Is Nothing Then
                             If Me.TabManagerMain.ActivePage IsNot Nothing AndAlso Me.TabManagerMain.ActivePage.MyParentPageGroup IsNot Nothing Then
@@ -261,7 +261,7 @@ Partial Public Class RDTabsMain
                             Me.TabManagerMain.CreateTab(cCreatedPageGroup, False, Properties, Settings.Properties.Favorites_AutoConnect)
                         End If
                     Next
-                Case Favorites.EventArgsLaunchFolder.RDPOpenWhere.TabSplitHorizontal
+                Case Favorites.EventArgsLaunchFolder.RDPOpenWhere.NewPaneAbove
                     For Each Properties As RDPConnectionProperties In cProperties
                         If cCreatedPageGroup Is Nothing Then
                             If Me.TabManagerMain.ActivePage IsNot Nothing AndAlso Me.TabManagerMain.ActivePage.MyParentPageGroup IsNot Nothing Then
@@ -276,7 +276,7 @@ Partial Public Class RDTabsMain
                             Me.TabManagerMain.CreateTab(cCreatedPageGroup, False, Properties, Settings.Properties.Favorites_AutoConnect)
                         End If
                     Next
-                Case Favorites.EventArgsLaunchFolder.RDPOpenWhere.TabSplitHorizontalFlip
+                Case Favorites.EventArgsLaunchFolder.RDPOpenWhere.NewPaneBelow
                     For Each Properties As RDPConnectionProperties In cProperties
                         If cCreatedPageGroup Is Nothing Then
                             If Me.TabManagerMain.ActivePage IsNot Nothing AndAlso Me.TabManagerMain.ActivePage.MyParentPageGroup IsNot Nothing Then
@@ -299,7 +299,7 @@ Partial Public Class RDTabsMain
         Me.ThumbnailChooseMain_DoClose()
 
         Select Case e.OpenWhere
-            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.OpenDefaultMode
+            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.[Default]
                 Dim cOpenInActiveTab As Boolean = False
                 ' With new-tab mode off, a favorite always goes into the active tab.
                 If Settings.Properties.Favorites_OpenInNewTab Then
@@ -355,7 +355,7 @@ Partial Public Class RDTabsMain
                     Exit Select
                 End If
 
-            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.TabActive
+            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.ActiveTab
                 If Me.TabManagerMain.ActivePage IsNot Nothing AndAlso Me.TabManagerMain.ActivePage.RDPRef IsNot Nothing Then
                     ' Same test as in the default mode: no prompt when warnings are off or the tab
                     ' is not connected, and anything but No continues.
@@ -370,36 +370,36 @@ Partial Public Class RDTabsMain
                     End If
                 End If
 
-            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.TabNew
+            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.NewTabInActivePane
                 Me.TabManagerMain.CreateTab(Nothing, False, e.FavoriteProperties, Settings.Properties.Favorites_AutoConnect)
 
             ' Each split case needs an active page in a group. Otherwise the request does nothing.
-            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.TabSplitVertical
+            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.NewPaneToTheRight
                 If Me.TabManagerMain.ActivePage IsNot Nothing AndAlso Me.TabManagerMain.ActivePage.MyParentPageGroup IsNot Nothing Then
                     ' The target group is read before the new tab is created.
                     Dim cPageGroup As PageGroup = Me.TabManagerMain.ActivePage.MyParentPageGroup
                     Dim NewPage As Page = Me.TabManagerMain.CreateTab(Nothing, False, e.FavoriteProperties, Settings.Properties.Favorites_AutoConnect, True)
                     cPageGroup.NewTabAndPaneToTheRight(NewPage)
                 End If
-            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.TabSplitVerticalFlip
+            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.NewPaneToTheLeft
                 If Me.TabManagerMain.ActivePage IsNot Nothing AndAlso Me.TabManagerMain.ActivePage.MyParentPageGroup IsNot Nothing Then
                     Dim cPageGroup As PageGroup = Me.TabManagerMain.ActivePage.MyParentPageGroup
                     Dim NewPage As Page = Me.TabManagerMain.CreateTab(Nothing, False, e.FavoriteProperties, Settings.Properties.Favorites_AutoConnect, True)
                     cPageGroup.NewTabAndPaneToTheLeft(NewPage)
                 End If
-            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.TabSplitHorizontal
+            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.NewPaneAbove
                 If Me.TabManagerMain.ActivePage IsNot Nothing AndAlso Me.TabManagerMain.ActivePage.MyParentPageGroup IsNot Nothing Then
                     Dim cPageGroup As PageGroup = Me.TabManagerMain.ActivePage.MyParentPageGroup
                     Dim NewPage As Page = Me.TabManagerMain.CreateTab(Nothing, False, e.FavoriteProperties, Settings.Properties.Favorites_AutoConnect, True)
                     cPageGroup.NewTabAndPaneAbove(NewPage)
                 End If
-            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.TabSplitHorizontalFlip
+            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.NewPaneBelow
                 If Me.TabManagerMain.ActivePage IsNot Nothing AndAlso Me.TabManagerMain.ActivePage.MyParentPageGroup IsNot Nothing Then
                     Dim cPageGroup As PageGroup = Me.TabManagerMain.ActivePage.MyParentPageGroup
                     Dim NewPage As Page = Me.TabManagerMain.CreateTab(Nothing, False, e.FavoriteProperties, Settings.Properties.Favorites_AutoConnect, True)
                     cPageGroup.NewTabAndPaneBelow(NewPage)
                 End If
-            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.NewWindow
+            Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.Detached
                 ' A floating window is created directly and needs no active page.
                 Me.TabManagerMain.CreateNewFloatingTab(e.FavoriteProperties, Settings.Properties.Favorites_AutoConnect, True)
 
@@ -433,24 +433,24 @@ Partial Public Class RDTabsMain
         Me.TabManagerMain.CreateTab(Nothing, False, Nothing, False, False, True)
     End Sub
 
-    Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click
         Application.Exit()
     End Sub
 
-    Private Sub AboutRemoteDesktopTabsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub AboutRemoteDesktopTabsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AboutRemoteDesktopTabsToolStripMenuItem.Click
 
         Dim cRDPversionString As String = ""
         ' Each known client version maps to a label. Any other value is shown with its raw number
         ' in brackets so it can still be identified.
         Select Case My.Application.RDPVersion
-            Case RDPVersionType.Client90 : cRDPversionString = "Client 9"
-            Case RDPVersionType.Client80 : cRDPversionString = "Client 8"
-            Case RDPVersionType.Client70 : cRDPversionString = "Client 7"
-            Case RDPVersionType.Client60 : cRDPversionString = "Client 6"
-            Case RDPVersionType.Client50 : cRDPversionString = "Client 5"
-            Case RDPVersionType.Client40 : cRDPversionString = "Client 4"
-            Case RDPVersionType.Client30 : cRDPversionString = "Client 3"
-            Case RDPVersionType.Client20 : cRDPversionString = "Client 2"
+            Case RDPVersionType.AX9 : cRDPversionString = "Client 9"
+            Case RDPVersionType.AX8 : cRDPversionString = "Client 8"
+            Case RDPVersionType.AX7 : cRDPversionString = "Client 7"
+            Case RDPVersionType.AX6 : cRDPversionString = "Client 6"
+            Case RDPVersionType.AX5 : cRDPversionString = "Client 5"
+            Case RDPVersionType.AX4 : cRDPversionString = "Client 4"
+            Case RDPVersionType.AX3 : cRDPversionString = "Client 3"
+            Case RDPVersionType.AX2 : cRDPversionString = "Client 2"
             Case Else : cRDPversionString = "Unknown (" & My.Application.RDPVersion & ")"
         End Select
 
@@ -460,18 +460,18 @@ Partial Public Class RDTabsMain
         frmAbout.ShowDialog()
 
     End Sub
-    Private Sub FullScreenToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub FullScreenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FullScreenToolStripMenuItem.Click
         Me.ToggleFullScreen()
     End Sub
 
-    Private Sub CloseActiveTabToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CloseActiveTabToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CloseActiveTabToolStripMenuItem1.Click
         If Me.TabManagerMain.ActivePage IsNot Nothing AndAlso Me.TabManagerMain.ActivePage.RDPRef IsNot Nothing Then
             ' Closing goes through the RDP control, so the tab's own close handling runs.
             Me.TabManagerMain.ActivePage.RDPRef.CallClose()
         End If
     End Sub
 
-    Private Sub HelpToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub HelpToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HelpToolStripMenuItem.Click
         Try
             ' The help file is expected next to the executable and opens with its associated
             ' viewer. The exception text is shown on failure.
@@ -497,7 +497,7 @@ Partial Public Class RDTabsMain
     ''' The menu is rebuilt on every opening so names, states and the bold active entry are current.
     ''' Handlers are detached before Clear so discarded items keep no subscription to this form.
     ''' </summary>
-    Private Sub TabsToolStripMenuItem_DropDownOpening(sender As System.Object, e As System.EventArgs)
+    Private Sub TabsToolStripMenuItem_DropDownOpening(sender As System.Object, e As System.EventArgs) Handles TabsToolStripMenuItem.DropDownOpening
 
         For Each item As System.Windows.Forms.ToolStripItem In Me.TabsToolStripMenuItem.DropDownItems
             ' This is an exact type match, so items of a derived type would keep their handler.

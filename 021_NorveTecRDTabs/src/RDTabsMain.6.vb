@@ -39,7 +39,7 @@ Partial Public Class RDTabsMain
 
     End Sub
 
-    Private Sub RemoteComputerInformationToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub RemoteComputerInformationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RemoteComputerInformationToolStripMenuItem.Click
 
         ' The dialog runs modally on its own thread, so the main window keeps processing
         ' input. The thread is a foreground thread by default, so the process stays alive
@@ -58,7 +58,7 @@ Partial Public Class RDTabsMain
     ''' <summary>
     ''' Handles the click event of the "Close all tabs and tab panes" menu item.
     ''' </summary>
-    Private Sub CloseAllTabsAndTabPanesToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CloseAllTabsAndTabPanesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CloseAllTabsAndTabPanesToolStripMenuItem.Click
         TabManagerMain.CloseAllTabs()
     End Sub
 
@@ -556,7 +556,7 @@ Partial Public Class RDTabsMain
     ''' This undoes everything the open path changed: it hides the chooser, reactivates the
     ''' remembered pages, and re-enables and raises the tab manager.
     ''' </summary>
-    Private Sub ThumbnailChooserMain_Closing(sender As Object, e As EventArgs)
+    Private Sub ThumbnailChooserMain_Closing(sender As Object, e As EventArgs) Handles ThumbnailChooserMain.Closing
 
         ThumbnailChooserMain.Enabled = False
         ThumbnailChooserMain.Visible = False
@@ -579,7 +579,7 @@ Partial Public Class RDTabsMain
 
     End Sub
 
-    Private Sub ThumbnailChooserMain_ThumbnailClicked(sender As Object, e As EventArgs)
+    Private Sub ThumbnailChooserMain_ThumbnailClicked(sender As Object, e As EventArgs) Handles ThumbnailChooserMain.ThumbnailClicked
 
         'Before we do anything, we must make sure that we are clicking on the REAL thumbnail and NOT just the polygon filling the default image when loading...
         If sender.GetType Is GetType(QuickView.ThumbnailItem) Then
@@ -629,7 +629,7 @@ Partial Public Class RDTabsMain
 
         ' The timer keeps polling until a version has been detected. It stops first, so the
         ' warning below is shown at most once.
-        If My.Application.RDPVersion <> RDPVersionType.NotSet Then
+        If My.Application.RDPVersion <> RDPVersionType.NotAvailable Then
             TimerDetectLatestRDP.Stop()
 
             If CInt(My.Application.RDPVersion) < 5 Then
@@ -640,7 +640,7 @@ Partial Public Class RDTabsMain
 
     End Sub
 
-    Private Sub TimerAutoCheck_Tick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TimerAutoCheck_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles TimerAutoCheck.Tick
 
         Try
             'This is ONLY RUN if we need to recall an automatic update pass.
@@ -675,7 +675,7 @@ Partial Public Class RDTabsMain
 
     End Sub
 
-    Private Sub TimerHideEscapeNotify_Tick(sender As Object, e As EventArgs)
+    Private Sub TimerHideEscapeNotify_Tick(sender As Object, e As EventArgs) Handles TimerHideEscapeNotify.Tick
 
         TimerHideEscapeNotify.Stop()
 
@@ -700,7 +700,7 @@ Partial Public Class RDTabsMain
     ''' <remarks>
     ''' 3.0.3.3: re-calculates DPI settings - to address some rare issues with Windows RDP sessions not sizing unless connectinos are closed
     ''' </remarks>
-    Private Sub TimerPostLoadOptions_Tick(sender As Object, e As EventArgs)
+    Private Sub TimerPostLoadOptions_Tick(sender As Object, e As EventArgs) Handles TimerPostLoadOptions.Tick
 
         ' The timer is stopped before DoEvents is pumped below, so a second tick can't
         ' re-enter this method. The post-load work runs only once.
@@ -892,7 +892,7 @@ Partial Public Class RDTabsMain
         OptionsToolStripMenuItem_Click(sender, e)
     End Sub
 
-    Private Sub NIShowRDTabsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub NIShowRDTabsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NIShowRDTabsToolStripMenuItem.Click
         NotifyIconOpen()
     End Sub
 
@@ -900,7 +900,7 @@ Partial Public Class RDTabsMain
         ToggleFullScreen()
     End Sub
 
-    Private Sub NINotifyIconRDTabs_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub NINotifyIconRDTabs_MouseDoubleClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles NotifyIconRDTabs.MouseDoubleClick
         NotifyIconOpen()
 
     End Sub

@@ -1,6 +1,52 @@
 Partial Class RDTabsMain
     Inherits System.Windows.Forms.Form
 
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    Friend WithEvents AboutRemoteDesktopTabsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CloseActiveTabToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents CloseAllTabsAndTabPanesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ContextMenuStripNotifyIcon As ContextMenuStrip
+    Friend WithEvents DefaultConnectionPropertiesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DisconnectFromActiveTabToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DonateToSupportRDTabsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents FullScreenToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NIShowRDTabsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NewTabToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NorveTecToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OptionsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RDTabsForumsTechnicalSupportToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RDTabsUpdateToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RDTabsWebsiteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ReconnectTheActiveTabToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RemoteComputerInformationToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SaveActiveTabToFavoritesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator10 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator11 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator9 As ToolStripSeparator
+    Friend WithEvents ToolTipMain As ToolTip
+    Friend WithEvents ToolToolStripMenuItem As ToolStripMenuItem
+
+
     Friend WithEvents NIExitRDTabsToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents CloseAllTabsInActivePaneExceptActiveTabToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents CloseAllTabsInActivePaneToolStripMenuItem As ToolStripMenuItem
