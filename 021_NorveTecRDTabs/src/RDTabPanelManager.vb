@@ -28,8 +28,7 @@ Public Class RDTabPanelManager
     Private ReadOnly _tabCache As New ListQueue(Of RDPControl)
     Private _activePage As Page = Nothing
     Private _isPrimaryPanelActivated As Boolean = False
-    Private _sharedPropertiesControl As ConnectionPropertiesControl = Nothing
-    Private _sharedPropertiesOwner As RDPControl = Nothing
+    Private Shared _gatewayWarningShown As Boolean = False
 
     Public Sub New()
         _rootSplitter = New PageGroupSplitter(NewPageGroupOptions())
@@ -243,43 +242,21 @@ Public Class RDTabPanelManager
         Return New RDPControl(False, RDPVersionType.NotAvailable)
     End Function
 
+    Private ReadOnly _withPropertiesControl As New HashSet(Of RDPControl)
+
     ''' <summary>
-    ''' Each tab gets its own connection properties panel when properties are cached; otherwise
-    ''' one panel moves to whichever tab is active.
+    ''' Gives a new RDPControl its connection properties panel (the fields of the connect screen);
+    ''' a reused one keeps the panel it has.
     ''' </summary>
     Private Sub AttachPropertiesControl(ByVal rdp As RDPControl)
-        If rdp Is Nothing Then Return
-        If AppSettings.Settings.Properties.CacheConnectionProperties Then
-            If _sharedPropertiesOwner Is rdp Then Return
-            If Not _ownPropertiesControls.Contains(rdp) Then
-                rdp.AttachConnectionPropertiesControl(New ConnectionPropertiesControl())
-                _ownPropertiesControls.Add(rdp)
-            End If
-        Else
-            If _sharedPropertiesOwner Is rdp OrElse _ownPropertiesControls.Contains(rdp) Then Return
-            If _sharedPropertiesControl Is Nothing Then _sharedPropertiesControl = New ConnectionPropertiesControl()
-            If _sharedPropertiesOwner IsNot Nothing Then _sharedPropertiesOwner.DetachConnectionPropertiesControl()
-            rdp.AttachConnectionPropertiesControl(_sharedPropertiesControl)
-            _sharedPropertiesOwner = rdp
+        If rdp IsNot Nothing AndAlso _withPropertiesControl.Add(rdp) Then
+            rdp.AttachConnectionPropertiesControl(New ConnectionPropertiesControl())
         End If
     End Sub
-
-    Private ReadOnly _ownPropertiesControls As New HashSet(Of RDPControl)
-
-    Private Sub DetachPropertiesControl(ByVal rdp As RDPControl)
-        If rdp Is _sharedPropertiesOwner Then
-            rdp.DetachConnectionPropertiesControl()
-            _sharedPropertiesOwner = Nothing
-        ElseIf _ownPropertiesControls.Remove(rdp) Then
-            rdp.DetachConnectionPropertiesControl()
-        End If
-    End Sub
-
     Private Sub SetActivePage(ByVal p As Page)
         If p Is Nothing OrElse p.IsDisposed Then Return
         Dim changed As Boolean = p IsNot _activePage
         _activePage = p
-        AttachPropertiesControl(p.RDPRef)
         If changed Then
             If p.RDPRef IsNot Nothing Then p.RDPRef.RaiseConnectionMenuChanged()
             RaiseTitleOfMainWindow()
@@ -554,6 +531,7 @@ Public Class RDTabPanelManager
         While _tabCache.Count > 0
             Dim rdp As RDPControl = _tabCache.Dequeue()
             UnhookRDPControl(rdp)
+            _withPropertiesControl.Remove(rdp)
             rdp.Dispose()
         End While
     End Sub
@@ -566,12 +544,12 @@ Public Class RDTabPanelManager
         Dim rdp As RDPControl = p.RDPRef
         If _activePage Is p Then _activePage = Nothing
         If rdp Is Nothing Then Return
-        DetachPropertiesControl(rdp)
         If p.Controls.Contains(rdp) Then p.Controls.Remove(rdp)
         _tabCache.Enqueue(rdp)
         While _tabCache.Count > MaxCachedTabs
             Dim oldest As RDPControl = _tabCache.Dequeue()
             UnhookRDPControl(oldest)
+            _withPropertiesControl.Remove(oldest)
             oldest.Dispose()
         End While
         If _activePage Is Nothing Then
@@ -700,14 +678,18 @@ Public Class RDTabPanelManager
 
     ''' <summary>
     ''' The size a session that fits the application window takes: the client area of the window
-    ''' the tab is in.
+    ''' the tab is in, and the part of it around the tab (menu bar, tab strip), which the session
+    ''' leaves free.
     ''' </summary>
     Private Sub Splitter_RequestAppWindowSize(ByVal sender As Object, ByVal e As RDPControlEventArgs_RequestAppWindowSize)
         Dim c As Control = TryCast(sender, Control)
         Dim f As Form = If(c IsNot Nothing, c.FindForm(), Nothing)
         If f Is Nothing Then f = FindForm()
-        If f IsNot Nothing Then e.AppWindowSize = f.ClientSize
-        e.OuterTabPanelSize = Me.Size
+        If f Is Nothing Then Return
+        e.AppWindowSize = f.ClientSize
+        Dim p As Page = If(TypeOf sender Is Page, DirectCast(sender, Page), PageOf(sender))
+        Dim inner As Control = If(p IsNot Nothing, CType(p, Control), Me)
+        e.OuterTabPanelSize = New Size(Math.Max(0, f.ClientSize.Width - inner.Width), Math.Max(0, f.ClientSize.Height - inner.Height))
     End Sub
 
     Private Sub Splitter_RequestPageGroupOptions(ByVal sender As Object, ByVal e As PageGroupOptionsEventArgs)
@@ -864,8 +846,13 @@ Public Class RDTabPanelManager
     End Sub
 
     Private Sub RDP_TSGatewayDisableWarning(ByVal sender As Object, ByVal e As EventArgs)
-        If AppSettings.Settings.Properties.WarnTSGatewayDisabled Then
-            MessageBox.Show("This connection uses a Remote Desktop Gateway, which the Remote Desktop client on this computer does not support. The gateway settings are ignored.", "Remote Desktop Gateway not supported", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        ' Every tab reports it, so the warning is shown once per run; the user may turn it off.
+        If AppSettings.Settings.Properties.WarnTSGatewayDisabled AndAlso Not _gatewayWarningShown Then
+            _gatewayWarningShown = True
+            If MessageBox.Show("The Remote Desktop client on this computer does not support Remote Desktop Gateway, so connections through a gateway are not possible." & vbNewLine & vbNewLine & "Show this warning again?", "Remote Desktop Gateway not supported", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.No Then
+                AppSettings.Settings.Properties.WarnTSGatewayDisabled = False
+                AppSettings.Settings.Save()
+            End If
         End If
     End Sub
 
