@@ -1,5 +1,8 @@
 Imports System.IO
+Imports System.IO.Compression
+Imports System.Security.Cryptography
 Imports NorveTec.RDTabs.ConnectionProperties
+Imports NorveTec.RDTabs.ImportExport
 Imports NorveTec.RDTabs.RDPFile
 Imports Xunit
 
@@ -61,5 +64,81 @@ Public Class RDPFileImportTests
         Using r As New Import(New RDPConnectionProperties())
             Assert.Throws(Of FileNotFoundException)(Sub() r.ImportSettings(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".rdp")))
         End Using
+    End Sub
+End Class
+
+Public Class RDTSXArchiveTests
+
+    ''' <summary>Saves scripts in the program's config folder (as Main inits it) and returns their file names.</summary>
+    Private Shared Function SaveScripts(ParamArray names As String()) As List(Of String)
+        Dim appData As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
+        Directory.CreateDirectory(appData)
+        NorveTec.RDTabs.AppSettings.ConfigInit.Init(appData, "NorveTec\RD Tabs")
+        Directory.CreateDirectory(NorveTec.RDTabs.AppSettings.ConfigInit.ConfigPath & "\Scripts")
+        Dim result As New List(Of String)
+        For Each n As String In names
+            Dim s = NorveTec.RDTabs.AppSettings.RDTScriptFile.NewFile()
+            s.Name = n
+            s.Source = "Write-Output '" & n & "'"
+            s.Save()
+            result.Add(NorveTec.RDTabs.AppSettings.Scripts.ScriptPathToNameOnly(s.FilePath))
+        Next
+        Return result
+    End Function
+
+    Private Shared Function Build(password As String, scripts As List(Of String)) As String
+        Dim fn As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".rdtsx")
+        Dim b As New RDTSXBuilder(fn)
+        For Each s In scripts
+            b.AddScript(s)
+        Next
+        b.Commit(password)
+        Return fn
+    End Function
+
+    <Fact>
+    Public Sub ArchiveIsReadBackWithItsPassword()
+        Dim scripts = SaveScripts("Backup job")
+        Dim fn As String = Build("pa55 wörd", scripts)
+        Using r As New RDTSXReader(fn, "pa55 wörd")
+            Assert.Equal(1, r.RDTSXFormatVersion)
+            Dim toc = r.GetTOC()
+            Assert.Single(toc)
+            Assert.Equal(RDTSXReader.EntryType.Script, toc(0).Type)
+            Assert.Equal(scripts(0) & ".rdtscr", toc(0).FileName)
+            Assert.Equal("Backup job", toc(0).DisplayName)
+            Dim outFile As String = Path.GetTempFileName()
+            r.WriteEntryToFile(outFile, toc(0))
+            Dim original As String = NorveTec.RDTabs.AppSettings.Scripts.ScriptNameToFullPath(scripts(0))
+            Assert.Equal(File.ReadAllBytes(original), File.ReadAllBytes(outFile))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WrongPasswordCannotDecryptTheEntries()
+        ' Three entries: a wrong key passes the padding check of all three only by rare chance.
+        Dim fn As String = Build("right", SaveScripts("One", "Two", "Three"))
+        Using r As New RDTSXReader(fn, "wrong")
+            Assert.ThrowsAny(Of CryptographicException)(Sub() r.GetTOC())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnknownScriptStopsTheBuildAndLeavesNoFile()
+        Dim fn As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".rdtsx")
+        SaveScripts()
+        Dim b As New RDTSXBuilder(fn)
+        b.AddScript("no-such-script")
+        Assert.Throws(Of RDTSXExceptions.RDTSXInvalidBuilderDataException)(Sub() b.Commit("pw"))
+        Assert.False(File.Exists(fn))
+    End Sub
+
+    <Fact>
+    Public Sub ZipWithoutTheFormatIdIsRefused()
+        Dim fn As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".rdtsx")
+        Using z As New ZipArchive(File.Create(fn), ZipArchiveMode.Create)
+            z.CreateEntry("Version")
+        End Using
+        Assert.Throws(Of RDTSXExceptions.InvalidRDTSXFileException)(Sub() Call New RDTSXReader(fn, "pw").Dispose())
     End Sub
 End Class
