@@ -53,10 +53,14 @@ Public Class ThumbnailItem
     Private Sub TakeSnapshot()
         If _page Is Nothing OrElse Me.IsDisposed Then Return
         Dim bmp As Bitmap = Nothing
+        ' The page shows its session scaled, without status bar, and takes no focus meanwhile.
+        _page.PrepareForScreenShot = True
         Try
             bmp = RDPScreenCap.GetSnapshotOfTabPane(_page)
         Catch ex As Exception
             NorveTec.RDTabs.AppSettings.DebugLog.WriteToLogFile("ThumbnailItem: no snapshot of " & _label & ": " & ex.Message)
+        Finally
+            _page.PrepareForScreenShot = False
         End Try
         If bmp Is Nothing Then Return
         Dim scale As Double = Math.Min(_imageSize.Width / bmp.Width, _imageSize.Height / bmp.Height)
