@@ -54,7 +54,8 @@ Namespace My
         ''' one's SingleInstanceHandler and gets False, and Main then ends it.
         ''' </summary>
         Public Shadows Function StartUp(ByVal args As ReadOnlyCollection(Of String)) As Boolean
-            Dim tracker As New SingleInstanceTracker(SingleInstanceName, _singleInstanceHandler)
+            ' Copies that use another settings folder (another profile) run side by side.
+            Dim tracker As New SingleInstanceTracker(SingleInstanceName & "|" & AppSettings.ConfigInit.ConfigPath, _singleInstanceHandler)
             If tracker.IsFirstInstance Then
                 _tracker = tracker
                 Return True

@@ -1,0 +1,140 @@
+Imports System.Collections.ObjectModel
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+Imports Microsoft.VisualBasic.ApplicationServices
+Imports NorveTec.RDTabs
+Imports NorveTec.RDTabs.AppSettings
+Imports Xunit
+
+''' <summary>
+''' The main window (021) started as Main starts it, driven through its menus and its tab manager.
+''' </summary>
+Public Class MainProgramTests
+
+    ''' <summary>
+    ''' Opens RDTabsMain with settings that ask no questions and waits until it has loaded.
+    ''' </summary>
+    Private Shared Function StartMain() As RDTabsMain
+        ConfigInit.Init(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "NorveTec\RD Tabs")
+        ' The test runner's own arguments are not the program's.
+        GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance).
+            SetValue(NorveTec.RDTabs.My.MyProject.Application, New ReadOnlyCollection(Of String)(New String() {}))
+        Settings.Load()
+        With Settings.Properties
+            .HideSplashScreen = True
+            .AutoUpdateCheck = False
+            .WarnTSGatewayDisabled = False
+            .WarnClosingApplication = False
+            .WarnClosingTab = False
+            .WarnBeforeClosingAllTabsEverywhere = False
+            .AutomaticallyShowConsoleWindowOnOutput = False
+        End With
+        Settings.Save()
+        Dim f As New RDTabsMain()
+        f.Show()
+        WaitFor(Function() f.IsLoaded)
+        Return f
+    End Function
+
+    Private Shared Sub WaitFor(condition As Func(Of Boolean))
+        Dim until As Date = Date.Now.AddSeconds(20)
+        While Not condition() AndAlso Date.Now < until
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+        Assert.True(condition())
+    End Sub
+
+    <Fact>
+    Public Sub StartCreatesOneNewTab()
+        Using f As RDTabsMain = StartMain()
+            Assert.Equal(1, f.TabManagerMain.NumberOfOpenTabs)
+            Assert.Equal("New Connection", f.TabManagerMain.ActivePage.Name)
+            Assert.Equal("New Connection - RD Tabs", f.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TabConnectsToLocalListenerAndDisconnects()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
+        Using f As RDTabsMain = StartMain()
+            f.StartNewTabsFromCommandLine(New ReadOnlyCollection(Of String)(New String() {"127.0.0.1:" & port}))
+            WaitFor(Function() f.TabManagerMain.ActivePage.RDPRef.IsConnected)
+            Assert.True(listener.Pending())
+            Assert.True(f.DisconnectFromActiveTabToolStripMenuItem.Enabled)
+            f.DisconnectFromActiveTabToolStripMenuItem.PerformClick()
+            WaitFor(Function() Not f.TabManagerMain.ActivePage.RDPRef.IsConnected)
+        End Using
+        listener.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub NewPaneSplitsAndClosingItMerges()
+        Using f As RDTabsMain = StartMain()
+            Dim first As TabPanel.Page = f.TabManagerMain.ActivePage
+            f.InNewPaneToTheRightToolStripMenuItem.PerformClick()
+            Assert.True(f.TabManagerMain.PageGroupSplitter1.IsSplit)
+            Assert.False(f.ShowHideTabsBarToolStripMenuItem.Enabled)
+            Dim second As TabPanel.Page = f.TabManagerMain.OpenPages.Single(Function(p) p IsNot first)
+            Assert.NotSame(first.MyParentPageGroup, second.MyParentPageGroup)
+
+            second.RDPRef.CallClose()
+            WaitFor(Function() Not f.TabManagerMain.PageGroupSplitter1.IsSplit)
+            Assert.Equal(1, f.TabManagerMain.NumberOfOpenTabs)
+            Assert.Equal(1, f.TabManagerMain.NumberOfCachedTabs)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ActiveTabDetachesAndDocksAgain()
+        Using f As RDTabsMain = StartMain()
+            f.InActivePaneToolStripMenuItem.PerformClick()
+            Dim page As TabPanel.Page = f.TabManagerMain.ActivePage
+
+            f.TabManagerMain.ToggleDetachedDocked()
+            Assert.Single(f.TabManagerMain.FloatingTabs)
+            Assert.Same(page, f.TabManagerMain.FloatingTabs(0).Page)
+            Assert.Single(f.TabManagerMain.PageGroupSplitter1.PagesInThisPageGroupSplitter)
+
+            f.TabManagerMain.ToggleDetachedDocked()
+            Assert.Empty(f.TabManagerMain.FloatingTabs)
+            Assert.Equal(2, f.TabManagerMain.PageGroupSplitter1.PagesInThisPageGroupSplitter.Count)
+            Assert.Same(page.MyParentPageGroup, f.TabManagerMain.FindFirstPageGroup())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CloseAllClosesTabsInEveryWindow()
+        Using f As RDTabsMain = StartMain()
+            f.InActivePaneToolStripMenuItem.PerformClick()
+            f.DetachedFloatingToolStripMenuItem.PerformClick()
+            Assert.Equal(3, f.TabManagerMain.NumberOfOpenTabs)
+
+            f.CloseAllTabsAndTabPanesToolStripMenuItem.PerformClick()
+            WaitFor(Function() f.TabManagerMain.NumberOfOpenTabs = 0)
+            Assert.Empty(f.TabManagerMain.FloatingTabs)
+            Assert.Equal(3, f.TabManagerMain.NumberOfCachedTabs)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SecondStartHandsItsArgumentsToTheFirst()
+        Dim app = NorveTec.RDTabs.My.MyProject.Application
+        Using f As RDTabsMain = StartMain()
+            Assert.True(app.StartUp(New ReadOnlyCollection(Of String)(New String() {})))
+            Try
+                Assert.False(app.StartUp(New ReadOnlyCollection(Of String)(New String() {"127.0.0.1:3390", "/noconnect"})))
+                WaitFor(Function() f.TabManagerMain.NumberOfOpenTabs = 2)
+                Assert.Equal("127.0.0.1", f.TabManagerMain.ActivePage.Name)
+            Finally
+                app.EXIT_RD_TABS(False)
+            End Try
+        End Using
+    End Sub
+
+End Class
