@@ -45,7 +45,11 @@ Module Main
             DebugLog.EnableLogging(Path.Combine(ConfigInit.ConfigPath, "DebugLogs"))
             AddHandler AppDomain.CurrentDomain.FirstChanceException, AddressOf My.Application.FirstChanceException
             ' Once set to True, monitoring stays on for the rest of the process.
-            AppDomain.MonitoringIsEnabled = True
+            Try
+                AppDomain.MonitoringIsEnabled = True
+            Catch ex As NotImplementedException
+                ' Mono has no AppDomain resource monitoring; the debug log is kept without it.
+            End Try
         End If
 
         If My.Application.StartUp(My.Application.CommandLineArgs) Then
