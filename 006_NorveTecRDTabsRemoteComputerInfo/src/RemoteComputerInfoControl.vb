@@ -63,6 +63,16 @@ Public Class RemoteComputerInfoControl
     Handles Me.Disposed
         ' Aborts every worker when the control is disposed.
         KillThreads()
+        ' After a session scan, the next first scan waits for the clean-up delay from now.
+        If Not _firstRun Then
+            Try
+                NorveTec.RDTabs.AppSettings.RemoteComputerInfo.Properties.DelayNeeded = True
+                NorveTec.RDTabs.AppSettings.RemoteComputerInfo.Properties.LastExitTimeStamp = DateTime.Now
+                NorveTec.RDTabs.AppSettings.RemoteComputerInfo.Save()
+            Catch
+                'Settings not available
+            End Try
+        End If
     End Sub
 
     ''' <summary>
@@ -217,6 +227,7 @@ Public Class RemoteComputerInfoControl
             ' Runs once per instance. On the first scan it waits until
             ' SessionScanCleanupDelayValue ms have passed since LastExitTimeStamp.
             If _firstRun Then
+                NorveTec.RDTabs.AppSettings.RemoteComputerInfo.Load()
                 'Need to evaluate the need for a cleanup delay
                 If NorveTec.RDTabs.AppSettings.RemoteComputerInfo.Properties.DelayNeeded = True AndAlso _
                 My.Settings.EnableSessionScanCleanupDelay = True Then
@@ -426,18 +437,20 @@ Public Class RemoteComputerInfoControl
     ''' </summary>
     Private Sub ThreadTSScanPanels(ByVal errorVisible As Boolean, ByVal scanningVisible As Boolean, ByVal threadCount As Integer)
         On Error Resume Next
-        PanelError.Invoke(New DelegateInvokeTSScanPanel(AddressOf InvokeTSScanPanel), PanelError, errorVisible, threadCount)
-        PanelScanning.Invoke(New DelegateInvokeTSScanPanel(AddressOf InvokeTSScanPanel), PanelScanning, scanningVisible, threadCount)
+        ' The panels are updated through the control itself: under Mono an Invoke through a
+        ' hidden panel can be lost, and the worker then waits for ever.
+        Me.Invoke(New DelegateInvokeTSScanPanel(AddressOf InvokeTSScanPanel), PanelError, errorVisible, threadCount)
+        Me.Invoke(New DelegateInvokeTSScanPanel(AddressOf InvokeTSScanPanel), PanelScanning, scanningVisible, threadCount)
 
     End Sub
 
     Private Sub ThreadTSScanPanelsElevateNeeded(ByVal threadCount As Integer)
         On Error Resume Next
-        PanelError.Invoke(New DelegateInvokeTSScanPanel(AddressOf InvokeTSScanPanel), PanelError, False, threadCount)
-        PanelScanning.Invoke(New DelegateInvokeTSScanPanel(AddressOf InvokeTSScanPanel), PanelScanning, False, threadCount)
+        Me.Invoke(New DelegateInvokeTSScanPanel(AddressOf InvokeTSScanPanel), PanelError, False, threadCount)
+        Me.Invoke(New DelegateInvokeTSScanPanel(AddressOf InvokeTSScanPanel), PanelScanning, False, threadCount)
         ' PanelVistaUAC sits on the control itself rather than in GroupBox2, and BringToFront puts
         ' it above the other panels.
-        PanelVistaUAC.Invoke(New DelegateInvokeTSScanPanel(AddressOf InvokeTSScanPanel), PanelVistaUAC, True, threadCount)
+        Me.Invoke(New DelegateInvokeTSScanPanel(AddressOf InvokeTSScanPanel), PanelVistaUAC, True, threadCount)
 
     End Sub
 

@@ -11,6 +11,8 @@ Public Class RemoteComputerInfoDialog
 
     Dim impersonateUser As Boolean = False
     Dim _requestComputerOnLoad As Boolean = True
+    Dim _server As String = ""
+    Dim _port As Integer = 3389
 
     Public Sub New()
         ' This call is required by the designer.
@@ -21,13 +23,17 @@ Public Class RemoteComputerInfoDialog
         Me.New()
         ' The computer is already known, so the prompt is not shown on load.
         Me._requestComputerOnLoad = False
-        Me.Reset(server, port)
+        ' Scanned once the window is up: the scan reports through Invoke.
+        Me._server = server
+        Me._port = port
     End Sub
 
     Public Sub RemoteComputerInfoDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If Me._requestComputerOnLoad Then
             ' The 1 ms timer defers the prompt until the form has finished loading.
             TimerGetComputerInfo.Start()
+        Else
+            Me.BeginInvoke(New Action(Sub() Me.Reset(_server, _port)))
         End If
     End Sub
 

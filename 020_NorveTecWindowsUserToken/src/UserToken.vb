@@ -49,11 +49,16 @@ Public Class UserToken
 
     Public Function UserLogon(username As String, domain As String, password As String) As IntPtr
         ' LogonUser writes the new handle straight into _token through the ByRef argument.
-        If Not LogonUser(username, domain, password,
-                         LOGON32_LOGON_INTERACTIVE, LOGON32_PROVIDER_DEFAULT,
-                         _token) Then
+        Try
+            If Not LogonUser(username, domain, password,
+                             LOGON32_LOGON_INTERACTIVE, LOGON32_PROVIDER_DEFAULT,
+                             _token) Then
+                Return IntPtr.Zero
+            End If
+        Catch ex As DllNotFoundException
+            ' No advapi32 (Mono on Linux): the logon fails.
             Return IntPtr.Zero
-        End If
+        End Try
         Return _token
     End Function
 
