@@ -195,7 +195,8 @@ Public Class OptionsTests
 
         Using frm As New Options()
             frm.Show()
-            frm.NumericUpDownMRUServers.Value = frm.NumericUpDownMRUServers.Value - 1
+            Dim mru As NumericUpDown = frm.NumericUpDownMRUServers
+            mru.Value = If(mru.Value > mru.Minimum, mru.Value - 1, mru.Value + 1)
             frm.ButtonApply.PerformClick()
             AppSettings.Settings.Properties.MRULength = 99
             frm.ButtonCancel.PerformClick()
