@@ -87,16 +87,16 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 					' The page is created with no group, then the existing group places it beside
 					' itself in a new pane.
 					Dim tempPage As TabPanel.Page = _manager.CreateTab(Nothing, False, newRDP, autoConnect, True, True)
-					tempPG.NewTabAndPaneAbove(tempPage)
+					tempPG.NewTabAndPaneBelow(tempPage)
 				Case TabPaneRelativeLocation.Above
 					Dim tempPage As TabPanel.Page = _manager.CreateTab(Nothing, False, newRDP, autoConnect, True, True)
-					tempPG.NewTabAndPaneBelow(tempPage)
+					tempPG.NewTabAndPaneAbove(tempPage)
 				Case TabPaneRelativeLocation.ToTheRight
 					Dim tempPage As TabPanel.Page = _manager.CreateTab(Nothing, False, newRDP, autoConnect, True, True)
-					tempPG.NewTabAndPaneToTheLeft(tempPage)
+					tempPG.NewTabAndPaneToTheRight(tempPage)
 				Case TabPaneRelativeLocation.ToTheLeft
 					Dim tempPage As TabPanel.Page = _manager.CreateTab(Nothing, False, newRDP, autoConnect, True, True)
-					tempPG.NewTabAndPaneToTheRight(tempPage)
+					tempPG.NewTabAndPaneToTheLeft(tempPage)
 				Case TabPaneRelativeLocation.Detached
 					' A floating tab ignores the group found above.
 					_manager.CreateNewFloatingTab(newRDP, autoConnect, True)

@@ -43,8 +43,9 @@ Partial Public Class RDTabsMain
 
         ' The dialog runs modally on its own thread, so the main window keeps processing
         ' input. The thread is a foreground thread by default, so the process stays alive
-        ' until the dialog closes.
+        ' until the dialog closes. Windows Forms needs it to be a single-threaded apartment.
         Dim CriticalInfoThread As New Thread(AddressOf ThreadRemoteComputerInfoLaunch)
+        CriticalInfoThread.SetApartmentState(ApartmentState.STA)
         CriticalInfoThread.Start()
 
     End Sub
