@@ -153,6 +153,8 @@ Public Class AppSettingsFavoritesTests
         Assert.Equal("42", PersistentStorage.Variables("answer"))
         Assert.Equal(RDTConfigFileBase.SettingsLoadedFrom.Normal, RemoteComputerInfo.LoadedFrom)
         Assert.True(RemoteComputerInfo.Properties.DelayNeeded)
+        RemoteComputerInfo.Properties.DelayNeeded = False
+        RemoteComputerInfo.Save()
     End Sub
 
     <Fact>
