@@ -183,7 +183,7 @@ Partial Public Class RDTabsMain
                 log.AppendLine("RDTabsMain.New: No favorites folders found - generating defaults.")
                 AppSettings.Favorites.Folders = _
                     New FavoritesFolder(RDPConnectionProperties.GetDefaultRootPath()(0))
-                AppSettings.Settings.Save()
+                AppSettings.Favorites.Save()
             Else
                 log.AppendLine("RDTabsMain.New: Restoring favorite folder path parents.")
                 ' Only loaded folder trees go through parent restoration; a freshly created
@@ -196,7 +196,7 @@ Partial Public Class RDTabsMain
             If AppSettings.Favorites.DefaultConnection Is Nothing Then
                 log.AppendLine("RDTabsMain.New: No default connection properties found; Creating default connection properties.")
                 AppSettings.Favorites.DefaultConnection = New RDPConnectionProperties()
-                AppSettings.Settings.Save()
+                AppSettings.Favorites.Save()
             End If
             log.AppendLine("RDTabsMain.New: Finished configuring default connection properties.")
 
@@ -204,7 +204,7 @@ Partial Public Class RDTabsMain
             If AppSettings.Favorites.Collection Is Nothing Then
                 log.AppendLine("RDTabsMain.New: No favorites found; creating empty collection.")
                 AppSettings.Favorites.Collection = New NorveTec.RDTabs.Favorites.Favorites
-                AppSettings.Settings.Save()
+                AppSettings.Favorites.Save()
             End If
             log.AppendLine("RDTabsMain.New: Favorites initialized.")
 

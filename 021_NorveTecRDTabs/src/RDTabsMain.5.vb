@@ -142,7 +142,7 @@ Partial Public Class RDTabsMain
             ' The edited properties replace the default connection and are saved only on OK.
             ' Cancel leaves both untouched.
             AppSettings.Favorites.DefaultConnection = frmProperties.Properties(Nothing)
-            Settings.Save()
+            AppSettings.Favorites.Save()
         End If
     End Sub
 
