@@ -114,7 +114,8 @@ Partial Public Class RDTabsMain
         Try
             ' The utility is looked for next to the executable first, then under Program
             ' Files. A message is shown only if both starts fail.
-            Process.Start(My.Application.Info.DirectoryPath & "\rdprofclean.exe")
+            ' Path.Combine keeps the path plain, so the utility finds its .exe.config under Mono too.
+            Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "rdprofclean.exe"))
 
         Catch ex As Exception
             'Try evaluating from Program Files...
