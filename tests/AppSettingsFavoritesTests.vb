@@ -108,6 +108,8 @@ Public Class AppSettingsFavoritesTests
         DeleteConfigFiles("Favorites")
         Favorites.Collection.Clear()
         Favorites.Collection.Add(Favorite("Web", "web01", "", "s3cret"))
+        ' Earlier tests may have left folders behind.
+        Favorites.Folders = New NorveTec.RDTabs.Favorites.FavoritesFolder(RDPConnectionProperties.GetDefaultRootPath()(0))
         Favorites.Folders.AddChild("Work")
         Favorites.Save()
         Favorites.Collection.Clear()
