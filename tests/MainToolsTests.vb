@@ -101,6 +101,7 @@ Public Class MainToolsTests
             Assert.True(f.NotifyIconUpdate.Visible)
             Assert.Contains("silent=true", received.Single())
             Assert.Equal("http://127.0.0.1/rdtabs-new.msi", Settings.Properties.Update_LastUpdateURL)
+            ' Mono's balloon, left up, breaks the runner's shutdown once the display is gone.
             f.NotifyIconUpdate.Visible = False
         End Using
     End Sub
@@ -162,21 +163,21 @@ Public Class MainToolsTests
     Public Sub ConnectionScriptRunsAfterConnect()
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
         listener.Start()
-        Scripts.GetScriptList()
-        Dim script As RDTScriptFile = RDTScriptFile.NewFile()
-        script.Name = "AfterConnect"
-        script.Source = "$RDTabs.GlobalVariables.AddOrUpdate('connectedTo', $RDTabs.ExecutingTabConnectionProperties.ServerName)"
-        script.Save()
         Using f As RDTabsMain = StartMain()
+            Scripts.GetScriptList()
+            Dim script As RDTScriptFile = RDTScriptFile.NewFile()
+            script.Name = "AfterConnect"
+            script.Source = "$RDTabs.ExecutingTabConnectionProperties.Notes = 'after connect'"
+            script.Save()
             Dim props As New ConnectionProperties.RDPConnectionProperties(Favorites.DefaultConnection)
             props.ServerName = "127.0.0.1"
             props.RDPPort = CType(listener.LocalEndpoint, IPEndPoint).Port
             props.ScriptAfterConnected = IO.Path.GetFileName(script.FilePath)
             props.ScriptEnabledAfterConnected = True
             f.TabManagerMain.CreateTab(Nothing, False, props, True)
-            WaitFor(Function() RDTabsPSVariables.GlobalVariables.Dictionary.ContainsKey("connectedTo"))
+            ' The script changes the tab's connection properties; the tab's sheet shows them when it ends.
+            WaitFor(Function() f.TabManagerMain.ActivePage.RDPRef.GetPropertiesFromConnectToDialog().Notes = "after connect")
             Assert.True(f.TabManagerMain.ActivePage.RDPRef.IsConnected)
-            Assert.Equal("127.0.0.1", RDTabsPSVariables.GlobalVariables.Get("connectedTo"))
         End Using
         listener.Stop()
     End Sub
