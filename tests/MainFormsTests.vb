@@ -106,6 +106,20 @@ Public Class ManageFavoritesTests
     End Sub
 
     <Fact>
+    Public Sub TheFolderPickerAnswersTheFolderPickedBeforeOk()
+        ResetFavorites()
+        AppSettings.Favorites.Folders.AddChild("Test")
+        Using picker As New ManageFavorites_Move()
+            AddHandler picker.Shown, Sub()
+                                         picker.SelectPath({"ROOT", "Test"})
+                                         picker.ButtonOK.PerformClick()
+                                     End Sub
+            Assert.Equal(DialogResult.OK, picker.ShowDialog())
+            Assert.Equal({"ROOT", "Test"}, picker.GetPathArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheStartUpFavoritePickerListsOnlyTheFavoritesOfItsFolder()
         ResetFavorites()
         AppSettings.Favorites.Collection.Add(NewFavorite("b", "Beta", "ROOT\Work"))
@@ -202,6 +216,24 @@ Public Class OptionsTests
             frm.ButtonCancel.PerformClick()
         End Using
         Assert.NotEqual(99, AppSettings.Settings.Properties.MRULength)
+    End Sub
+
+    <Fact>
+    Public Sub OkTrimsTheServerListToTheMRULengthAndSavesIt()
+        ResetFavorites()
+        AppSettings.MRU.Servers.ChangeSize(0)
+        For i As Integer = 1 To 13
+            AppSettings.MRU.Servers.Add("srv" & i)
+        Next
+        Using frm As New Options()
+            frm.Show()
+            frm.NumericUpDownMRUServers.Value = 10
+            frm.ButtonOK.PerformClick()
+        End Using
+        AppSettings.MRU.Load()
+        Assert.Equal(10, AppSettings.MRU.Servers.MaxSize)
+        Assert.Equal(10, AppSettings.MRU.Servers.MRUList.Count)
+        Assert.Equal("srv13", AppSettings.MRU.Servers.MRUList(0))
     End Sub
 End Class
 

@@ -74,6 +74,21 @@ Public Class MainProgramTests
     End Sub
 
     <Fact>
+    Public Sub ATabOpenedAfterAClosedOneConnects()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Using f As RDTabsMain = StartMain()
+            f.InActivePaneToolStripMenuItem.PerformClick()
+            f.TabManagerMain.ActivePage.RDPRef.CallClose()
+            WaitFor(Function() f.TabManagerMain.NumberOfCachedTabs = 1)
+            f.StartNewTabsFromCommandLine(New ReadOnlyCollection(Of String)(New String() {"127.0.0.1:" & CType(listener.LocalEndpoint, IPEndPoint).Port}))
+            Assert.Equal(0, f.TabManagerMain.NumberOfCachedTabs)
+            WaitFor(Function() f.TabManagerMain.ActivePage.RDPRef.IsConnected)
+        End Using
+        listener.Stop()
+    End Sub
+
+    <Fact>
     Public Sub NewPaneSplitsAndClosingItMerges()
         Using f As RDTabsMain = StartMain()
             Dim first As TabPanel.Page = f.TabManagerMain.ActivePage

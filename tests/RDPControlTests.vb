@@ -81,6 +81,20 @@ Public Class RDPControlTests
     End Sub
 
     <Fact>
+    Public Sub ServerTypedWithItsPortConnectsToThatPort()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Using h As New RDPTabHost(RDPTabHost.Props("", FreePort()))
+            ' Enter connects without leaving the box, so the port is still in its text.
+            h.Sheet.ComboBoxComputer.Text = "127.0.0.1:" & CType(listener.LocalEndpoint, IPEndPoint).Port
+            h.Tab.CallConnect()
+            h.WaitFor(Function() h.Tab.IsConnected)
+            Assert.True(listener.Pending())
+        End Using
+        listener.Stop()
+    End Sub
+
+    <Fact>
     Public Sub RefusedPortReachesBadConnectionWithItsText()
         Using h As New RDPTabHost(RDPTabHost.Props("127.0.0.1", FreePort()))
             h.Tab.CallConnect()

@@ -133,7 +133,7 @@ Partial Public Class ConnectionPropertiesControl
         prop.RDPPort = Decimal.ToInt32(NumericUpDownPort.Value)
         prop.ConnectToConsole = CheckBoxConnectConsole.Checked
         prop.FavoriteName = TextBoxDisplayName.Text
-        prop.ServerName = ComboBoxComputer.Text
+        prop.ServerName = Computer
         prop.UserName = TextBoxUsername.Text
         ' Both passwords go through setter methods rather than property assignment.
         prop.SetPassword(TextBoxPassword.Text)

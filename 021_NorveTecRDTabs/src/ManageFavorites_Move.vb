@@ -24,11 +24,18 @@ Public Class ManageFavorites_Move
         Next
     End Sub
 
+    ' The folder selected when the dialog closed with OK; Mono clears the selection on closing.
+    Private _chosenNode As TreeNode
+
+    Private Sub ManageFavorites_Move_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If DialogResult = DialogResult.OK Then _chosenNode = TreeViewFolders.SelectedNode
+    End Sub
+
     ''' <summary>
     ''' The path of the selected folder (the top folder when nothing is selected).
     ''' </summary>
     Public Function GetPathArray() As String()
-        Dim node As TreeNodeFolder = TryCast(TreeViewFolders.SelectedNode, TreeNodeFolder)
+        Dim node As TreeNodeFolder = TryCast(If(_chosenNode, TreeViewFolders.SelectedNode), TreeNodeFolder)
         If node Is Nothing Then node = DirectCast(TreeViewFolders.Nodes(0), TreeNodeFolder)
         Return node.GetFolderReference().PathArray()
     End Function

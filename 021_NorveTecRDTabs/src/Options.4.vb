@@ -13,7 +13,7 @@ Partial Public Class Options
     ' Every System Key Shortcut that RDTabsMain's keyboard hook handles. [KEY] stands for the
     ' first key stroke and is replaced by its name when shown.
     Private _allSysKeys As String =
-        "Press and release [KEY], then press one of these keys:" & vbCrLf & vbCrLf &
+        "Hold [KEY] down and press one of these keys:" & vbCrLf & vbCrLf &
         "[KEY], T" & vbTab & "Close the Quick View and return to the active tab" & vbCrLf &
         "[KEY], F2" & vbTab & "Show this list of System Key Shortcuts" & vbCrLf &
         "[KEY], F8" & vbTab & "Disconnect the active tab" & vbCrLf &

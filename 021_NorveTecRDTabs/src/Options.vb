@@ -122,6 +122,8 @@ Partial Public Class Options
         '==Save application settings
         Settings.Save()
         AppSettings.Favorites.Save()
+        AppSettings.MRU.Servers.ChangeSize(Settings.Properties.MRULength)
+        AppSettings.MRU.Save()
 
         'Ask the application to update itself after the dialog is closed.
         If Settings.Properties.EnableKeyboardHook <> _oldKeyboardHookState Then My.Application.KeyboardHookChanged = True

@@ -245,8 +245,8 @@ Public Class RDTabPanelManager
     Private ReadOnly _withPropertiesControl As New HashSet(Of RDPControl)
 
     ''' <summary>
-    ''' Gives a new RDPControl its connection properties panel (the fields of the connect screen);
-    ''' a reused one keeps the panel it has.
+    ''' Gives an RDPControl without one its connection properties panel (the fields of the connect
+    ''' screen); closing a tab detaches the panel of the RDPControl that is kept for reuse.
     ''' </summary>
     Private Sub AttachPropertiesControl(ByVal rdp As RDPControl)
         If rdp IsNot Nothing AndAlso _withPropertiesControl.Add(rdp) Then
@@ -545,6 +545,7 @@ Public Class RDTabPanelManager
         If _activePage Is p Then _activePage = Nothing
         If rdp Is Nothing Then Return
         If p.Controls.Contains(rdp) Then p.Controls.Remove(rdp)
+        _withPropertiesControl.Remove(rdp)
         _tabCache.Enqueue(rdp)
         While _tabCache.Count > MaxCachedTabs
             Dim oldest As RDPControl = _tabCache.Dequeue()

@@ -225,6 +225,8 @@ Public Class SettingsImport
 
                 ' finished_with_warnings stays True only when no property raised a warning.
                 If proceed Then
+                    AppSettings.MRU.Servers.ChangeSize(AppSettings.Settings.Properties.MRULength)
+                    AppSettings.MRU.Save()
                     If finished_with_warnings Then
                         mb.Display("Settings were successfully imported.", "Import Settings", MessageBoxButtons.OK, MessageBoxIcon.Information, True)
                     Else
