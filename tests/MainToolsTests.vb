@@ -147,6 +147,28 @@ Public Class MainToolsTests
     End Sub
 
     <Fact>
+    Public Sub RDPNotRegisteredStartsTheSelfRepairProgram()
+        ' An error report dialog instead would be closed, so the test fails rather than waits.
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of ErrorReporter.SendReportDialog).ToList().ForEach(Sub(d) d.Close())
+        NorveTec.RDTabs.My.MyProject.Application.UnhandledThreadException(Nothing, New ThreadExceptionEventArgs(New RDPControls.RDPNotRegisteredException()))
+        t.Dispose()
+        ' Under Mono the started program is "mono <path> REGISTER_AUTO"; it waits on a message box, so it is ended here.
+        Dim expected As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NorveTecRDTabsSelfRepair.exe") & vbNullChar & "REGISTER_AUTO" & vbNullChar
+        Dim repair As Process = Nothing
+        WaitFor(Function()
+                    For Each p As Process In Process.GetProcesses()
+                        Try
+                            If IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").EndsWith(expected) Then repair = p
+                        Catch ex As IO.IOException ' the process has ended meanwhile
+                        End Try
+                    Next
+                    Return repair IsNot Nothing
+                End Function)
+        repair.Kill()
+    End Sub
+
+    <Fact>
     Public Sub ScriptCreatesATabToTheRightThroughAutomation()
         Using f As RDTabsMain = StartMain()
             Dim first As TabPanel.Page = f.TabManagerMain.ActivePage

@@ -184,12 +184,22 @@ Namespace My
         End Sub
 
         ''' <summary>
-        ''' Logs the exception and offers to send an error report.
+        ''' Logs the exception and offers to send an error report. An RDPNotRegisteredException (the
+        ''' user chose the repair utility, or RDPControl's breadcrumb holds it as InnerException)
+        ''' starts the self-repair program elevated instead.
         ''' </summary>
         Private Sub ReportException(ByVal ex As Exception)
             If ex Is Nothing Then Return
             AppSettings.DebugLog.WriteToLogFile("Unhandled exception: " & ex.ToString)
             Console.Error.WriteLine(ex.ToString)
+            If TypeOf ex Is RDPControls.RDPNotRegisteredException OrElse TypeOf ex.InnerException Is RDPControls.RDPNotRegisteredException Then
+                Try
+                    Process.Start(New ProcessStartInfo(IO.Path.Combine(Info.DirectoryPath, "NorveTecRDTabsSelfRepair.exe"), "REGISTER_AUTO") With {.Verb = "runas"})
+                Catch startEx As Exception
+                    Console.Error.WriteLine("The repair utility could not be started: " & startEx.Message)
+                End Try
+                Return
+            End If
             Try
                 Dim dialog As New ErrorReporter.SendReportDialog(Settings.ErrorReportURL, "RD Tabs", ex, New Version(System.Windows.Forms.Application.ProductVersion), Info.LoadedAssemblies)
                 dialog.ShowDialog()
