@@ -142,7 +142,7 @@ Partial Public Class RDTabsMain
         MicrosoftTerminalServicesManagerToolStripMenuItem.Click
 
         Dim tProc As New Process
-        tProc.StartInfo.FileName = "Launch Remote Desktop Services Manager.exe"
+        tProc.StartInfo.FileName = IO.Path.Combine(My.Application.Info.DirectoryPath, "Launch Remote Desktop Services Manager.exe")
         ' The "runas" verb asks the shell to start the launcher elevated. The elevation prompt
         ' appears before the process starts.
         tProc.StartInfo.Verb = "runas"
