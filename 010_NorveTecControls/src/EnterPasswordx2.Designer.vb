@@ -122,7 +122,6 @@ Partial Class EnterPasswordx2
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.CancelButton = Me.ButtonCancel
         Me.ClientSize = New System.Drawing.Size(339, 103)
-        Me.ControlBox = False
         Me.Controls.Add(Me.LabelNA)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.Label3)
@@ -136,6 +135,7 @@ Partial Class EnterPasswordx2
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Enter Password"
+        Me.ControlBox = False
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

@@ -1547,7 +1547,6 @@ Partial Class Options
         Me.AutoSize = True
         Me.CancelButton = Me.ButtonCancel
         Me.ClientSize = New System.Drawing.Size(584, 467)
-        Me.ControlBox = False
         Me.Controls.Add(Me.PanelTop)
         Me.Controls.Add(Me.PanelBottom)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -1560,6 +1559,7 @@ Partial Class Options
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "RD Tabs Options"
+        Me.ControlBox = False
         Me.TabControlSettings.ResumeLayout(False)
         Me.TabPageGeneral.ResumeLayout(False)
         Me.GroupBoxInputHooks.ResumeLayout(False)
