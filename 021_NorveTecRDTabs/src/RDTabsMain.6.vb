@@ -668,6 +668,7 @@ Partial Public Class RDTabsMain
             ' Each tick replaces the field with a new thread. The check runs at lowest
             ' priority so it doesn't compete with the sessions.
             _autoCheckThread.Priority = ThreadPriority.Lowest
+            _autoCheckThread.IsBackground = True
             _autoCheckThread.Start()
 
         Catch
