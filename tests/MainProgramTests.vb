@@ -1,52 +1,15 @@
 Imports System.Collections.ObjectModel
 Imports System.Net
 Imports System.Net.Sockets
-Imports System.Reflection
-Imports System.Threading
 Imports System.Windows.Forms
-Imports Microsoft.VisualBasic.ApplicationServices
 Imports NorveTec.RDTabs
-Imports NorveTec.RDTabs.AppSettings
 Imports Xunit
+Imports NorveTec.Tests.MainToolsTests
 
 ''' <summary>
 ''' The main window (021) started as Main starts it, driven through its menus and its tab manager.
 ''' </summary>
 Public Class MainProgramTests
-
-    ''' <summary>
-    ''' Opens RDTabsMain with settings that ask no questions and waits until it has loaded.
-    ''' </summary>
-    Private Shared Function StartMain() As RDTabsMain
-        ConfigInit.Init(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "NorveTec\RD Tabs")
-        ' The test runner's own arguments are not the program's.
-        GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance).
-            SetValue(NorveTec.RDTabs.My.MyProject.Application, New ReadOnlyCollection(Of String)(New String() {}))
-        Settings.Load()
-        With Settings.Properties
-            .HideSplashScreen = True
-            .AutoUpdateCheck = False
-            .WarnTSGatewayDisabled = False
-            .WarnClosingApplication = False
-            .WarnClosingTab = False
-            .WarnBeforeClosingAllTabsEverywhere = False
-            .AutomaticallyShowConsoleWindowOnOutput = False
-        End With
-        Settings.Save()
-        Dim f As New RDTabsMain()
-        f.Show()
-        WaitFor(Function() f.IsLoaded)
-        Return f
-    End Function
-
-    Private Shared Sub WaitFor(condition As Func(Of Boolean))
-        Dim until As Date = Date.Now.AddSeconds(20)
-        While Not condition() AndAlso Date.Now < until
-            Application.DoEvents()
-            Thread.Sleep(10)
-        End While
-        Assert.True(condition())
-    End Sub
 
     <Fact>
     Public Sub StartCreatesOneNewTab()

@@ -23,7 +23,10 @@ Public Class MainToolsTests
         _listener.Close()
     End Sub
 
-    Private Shared Function StartMain(Optional settingsChange As Action(Of Settings) = Nothing) As RDTabsMain
+    ''' <summary>
+    ''' Opens RDTabsMain with settings that ask no questions (settingsChange may alter them) and waits until it has loaded.
+    ''' </summary>
+    Friend Shared Function StartMain(Optional settingsChange As Action(Of Settings) = Nothing) As RDTabsMain
         ConfigInit.Init(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "NorveTec\RD Tabs")
         GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance).
             SetValue(NorveTec.RDTabs.My.MyProject.Application, New ReadOnlyCollection(Of String)(New String() {}))
@@ -45,7 +48,7 @@ Public Class MainToolsTests
         Return f
     End Function
 
-    Private Shared Sub WaitFor(condition As Func(Of Boolean))
+    Friend Shared Sub WaitFor(condition As Func(Of Boolean))
         Dim until As Date = Date.Now.AddSeconds(20)
         While Not condition() AndAlso Date.Now < until
             Application.DoEvents()

@@ -178,7 +178,9 @@ Public Class RDTabPanelManager
             AddPageToGroup(pg, page)
         End If
 
-        AttachPropertiesControl(rdp)
+        ' Every tab gets its own connection properties panel (the fields of the connect screen); a
+        ' reused RDPControl lost its panel when its tab closed.
+        rdp.AttachConnectionPropertiesControl(New ConnectionPropertiesControl())
         If autoConnect Then rdp.CallConnect()
         Return page
     End Function
@@ -242,17 +244,6 @@ Public Class RDTabPanelManager
         Return New RDPControl(False, RDPVersionType.NotAvailable)
     End Function
 
-    Private ReadOnly _withPropertiesControl As New HashSet(Of RDPControl)
-
-    ''' <summary>
-    ''' Gives an RDPControl without one its connection properties panel (the fields of the connect
-    ''' screen); closing a tab detaches the panel of the RDPControl that is kept for reuse.
-    ''' </summary>
-    Private Sub AttachPropertiesControl(ByVal rdp As RDPControl)
-        If rdp IsNot Nothing AndAlso _withPropertiesControl.Add(rdp) Then
-            rdp.AttachConnectionPropertiesControl(New ConnectionPropertiesControl())
-        End If
-    End Sub
     Private Sub SetActivePage(ByVal p As Page)
         If p Is Nothing OrElse p.IsDisposed Then Return
         Dim changed As Boolean = p IsNot _activePage
@@ -531,7 +522,6 @@ Public Class RDTabPanelManager
         While _tabCache.Count > 0
             Dim rdp As RDPControl = _tabCache.Dequeue()
             UnhookRDPControl(rdp)
-            _withPropertiesControl.Remove(rdp)
             rdp.Dispose()
         End While
     End Sub
@@ -545,12 +535,10 @@ Public Class RDTabPanelManager
         If _activePage Is p Then _activePage = Nothing
         If rdp Is Nothing Then Return
         If p.Controls.Contains(rdp) Then p.Controls.Remove(rdp)
-        _withPropertiesControl.Remove(rdp)
         _tabCache.Enqueue(rdp)
         While _tabCache.Count > MaxCachedTabs
             Dim oldest As RDPControl = _tabCache.Dequeue()
             UnhookRDPControl(oldest)
-            _withPropertiesControl.Remove(oldest)
             oldest.Dispose()
         End While
         If _activePage Is Nothing Then
