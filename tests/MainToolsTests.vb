@@ -152,9 +152,11 @@ Public Class MainToolsTests
     <Fact>
     Public Sub RDPNotRegisteredStartsTheSelfRepairProgram()
         ' An error report dialog instead would be closed, so the test fails rather than waits.
+        ' Start-up wraps the exception in two breadcrumbs.
         Dim t As New System.Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
         AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of ErrorReporter.SendReportDialog).ToList().ForEach(Sub(d) d.Close())
-        NorveTec.RDTabs.My.MyProject.Application.UnhandledThreadException(Nothing, New ThreadExceptionEventArgs(New RDPControls.RDPNotRegisteredException()))
+        NorveTec.RDTabs.My.MyProject.Application.UnhandledThreadException(Nothing, New ThreadExceptionEventArgs(
+            New Exception("start-up breadcrumb", New Exception("RDPControl.New breadcrumb", New RDPControls.RDPNotRegisteredException()))))
         t.Dispose()
         ' Under Mono the started program is "mono <path> REGISTER_AUTO"; it waits on a message box, so it is ended here.
         Dim expected As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NorveTecRDTabsSelfRepair.exe") & vbNullChar & "REGISTER_AUTO" & vbNullChar

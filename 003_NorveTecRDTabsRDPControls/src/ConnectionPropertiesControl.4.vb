@@ -991,14 +991,17 @@ Partial Public Class ConnectionPropertiesControl
     Private Sub ThreadRemoteComputerInfoLaunch()
         ' This reads the server and port stored in the fields, and
         ' _threadLaunchRemoteComputerInfoServer must not be Nothing. An empty name opens the
-        ' dialog with no server preset. ShowDialog blocks until the dialog closes.
+        ' dialog with no server preset. ShowDialog blocks until the dialog closes, and Dispose
+        ' then stops the dialog's scan and ping threads.
         If _threadLaunchRemoteComputerInfoServer.Length > 0 Then
             Dim rci As New RemoteComputerInfo.RemoteComputerInfoDialog(_threadLaunchRemoteComputerInfoServer,
                                                                        _threadLaunchRemoteComputerInfoPort)
             rci.ShowDialog()
+            rci.Dispose()
         Else
             Dim rci As New RemoteComputerInfo.RemoteComputerInfoDialog
             rci.ShowDialog()
+            rci.Dispose()
         End If
     End Sub
 

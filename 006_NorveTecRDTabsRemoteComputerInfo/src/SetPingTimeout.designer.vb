@@ -76,7 +76,6 @@ Partial Class SetPingTimeout
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.CancelButton = Me.ButtonCancel
         Me.ClientSize = New System.Drawing.Size(185, 86)
-        Me.ControlBox = False
         Me.Controls.Add(Me.ButtonOK)
         Me.Controls.Add(Me.ButtonCancel)
         Me.Controls.Add(Me.Label1)
@@ -88,6 +87,7 @@ Partial Class SetPingTimeout
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Set Ping Timeout"
+        Me.ControlBox = False
         CType(Me.NumericUpDown1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()

@@ -77,7 +77,6 @@ Partial Class RDSelfRepair
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.ClientSize = New System.Drawing.Size(356, 97)
-        Me.ControlBox = False
         Me.Controls.Add(Me.ProgressBar1)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.ButtonClose)
@@ -86,6 +85,7 @@ Partial Class RDSelfRepair
         Me.Opacity = 0R
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "RD Tabs"
+        Me.ControlBox = False
         Me.ResumeLayout(False)
 
     End Sub

@@ -67,7 +67,6 @@ Partial Class EnterPassword
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.CancelButton = Me.ButtonCancel
         Me.ClientSize = New System.Drawing.Size(320, 74)
-        Me.ControlBox = False
         Me.Controls.Add(Me.ButtonOK)
         Me.Controls.Add(Me.ButtonCancel)
         Me.Controls.Add(Me.TextBoxPassword)
@@ -76,6 +75,7 @@ Partial Class EnterPassword
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Enter Password"
+        Me.ControlBox = False
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

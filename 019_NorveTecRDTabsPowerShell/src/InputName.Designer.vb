@@ -60,7 +60,6 @@ Partial Class InputName
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.ButtonCancel
         Me.ClientSize = New System.Drawing.Size(284, 72)
-        Me.ControlBox = False
         Me.Controls.Add(Me.ButtonCancel)
         Me.Controls.Add(Me.ButtonOK)
         Me.Controls.Add(Me.TextBox1)
@@ -69,6 +68,7 @@ Partial Class InputName
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Script Name"
+        Me.ControlBox = False
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

@@ -203,6 +203,10 @@ Partial Public Class RDTabsMain
 
         If My.Application.ShuttingDown Then
             SaveWindowSize()
+            ' Application.Exit does not dispose the form under Mono, and a tray icon left to the
+            ' finalizer waits on the ended UI thread, so both icons are removed here.
+            Me.NotifyIconRDTabs.Dispose()
+            Me.NotifyIconUpdate.Dispose()
             My.Application.MainFormReference = Nothing
             My.Application.EXIT_RD_TABS(False)
         End If
@@ -464,9 +468,9 @@ Partial Public Class RDTabsMain
         'If an update was found, turn on all of the update UI controls
         If Settings.Properties.Update_LastUpdateReady Then
             ' This method runs off the UI thread, so the controls are changed through Invoke on
-            ' LinkLabelUpdate.
+            ' the form, whose handle exists (the hidden link may have none yet).
             Dim tmpDelegate As New EnableAndVisibleUpdateButtonDelegate(AddressOf EnableAndVisibleUpdateButton)
-            Me.LinkLabelUpdate.Invoke(tmpDelegate)
+            Me.Invoke(tmpDelegate)
         End If
     End Sub
     ''' <summary>

@@ -53,6 +53,8 @@ Partial Public Class RDTabsMain
     Private Sub ThreadRemoteComputerInfoLaunch()
         Dim InfoF As New RemoteComputerInfo.RemoteComputerInfoDialog
         InfoF.ShowDialog()
+        ' ShowDialog leaves the dialog undisposed; disposing it stops its scan and ping threads.
+        InfoF.Dispose()
 
     End Sub
 

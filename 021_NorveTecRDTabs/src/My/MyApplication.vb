@@ -184,15 +184,19 @@ Namespace My
         End Sub
 
         ''' <summary>
-        ''' Logs the exception and offers to send an error report. An RDPNotRegisteredException (the
-        ''' user chose the repair utility, or RDPControl's breadcrumb holds it as InnerException)
-        ''' starts the self-repair program elevated instead.
+        ''' Logs the exception and offers to send an error report. An RDPNotRegisteredException
+        ''' anywhere in the InnerException chain (the user chose the repair utility, or breadcrumbs
+        ''' of RDPControl and of the start-up wrap it) starts the self-repair program elevated instead.
         ''' </summary>
         Private Sub ReportException(ByVal ex As Exception)
             If ex Is Nothing Then Return
             AppSettings.DebugLog.WriteToLogFile("Unhandled exception: " & ex.ToString)
             Console.Error.WriteLine(ex.ToString)
-            If TypeOf ex Is RDPControls.RDPNotRegisteredException OrElse TypeOf ex.InnerException Is RDPControls.RDPNotRegisteredException Then
+            Dim inner As Exception = ex
+            Do Until inner Is Nothing OrElse TypeOf inner Is RDPControls.RDPNotRegisteredException
+                inner = inner.InnerException
+            Loop
+            If inner IsNot Nothing Then
                 Try
                     Process.Start(New ProcessStartInfo(IO.Path.Combine(Info.DirectoryPath, "NorveTecRDTabsSelfRepair.exe"), "REGISTER_AUTO") With {.Verb = "runas"})
                 Catch startEx As Exception
