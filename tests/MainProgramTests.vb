@@ -101,6 +101,36 @@ Public Class MainProgramTests
     End Sub
 
     <Fact>
+    Public Sub FocusHandedBackToTheTabPanesKeepsTheActiveTab()
+        Using f As RDTabsMain = StartMain()
+            f.InActivePaneToolStripMenuItem.PerformClick()
+            Dim second As TabPanel.Page = f.TabManagerMain.ActivePage
+            ' What Mono does when the window gets the focus back after a dialog or a screen
+            ' capture: it focuses the tab panes, which pass it on to a page.
+            f.TabManagerMain.PageGroupSplitter1.Focus()
+            Assert.Same(second, f.TabManagerMain.ActivePage)
+            Assert.True(second.ContainsFocus)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StatusBarsComeBackAfterQuickView()
+        Using f As RDTabsMain = StartMain()
+            f.InActivePaneToolStripMenuItem.PerformClick()
+            f.ConnectionThumbnailsToolStripMenuItem.PerformClick()
+            Dim until As Date = Date.Now.AddSeconds(1)
+            While Date.Now < until
+                Application.DoEvents()
+            End While
+            f.ConnectionThumbnailsToolStripMenuItem.PerformClick()
+            For Each p As TabPanel.Page In f.TabManagerMain.OpenPages
+                p.SetMeAsActivePage()
+                Assert.True(p.RDPRef.Controls("ConnectionStatusBarRDP").Visible)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SecondStartHandsItsArgumentsToTheFirst()
         Dim app = NorveTec.RDTabs.My.MyProject.Application
         Using f As RDTabsMain = StartMain()

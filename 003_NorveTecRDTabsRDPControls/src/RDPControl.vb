@@ -68,7 +68,7 @@ Partial Class RDPControl
 	Private _terminalVisibility As Boolean
 	Private _history As New List(Of ConnectionHistoryItem)
 	Private _useRDTabsAutoReconnect As Boolean
-	Private _statusBarVisibility As Boolean
+	Private _statusBarVisibility As Boolean = True
 	Private _tsGatewayIsSupported As Boolean
 	Private _forceStatusBarInvisible As Boolean
 	Private _forceScaledView As Boolean

@@ -3,7 +3,7 @@ Imports NorveTec.RDTabs.Display
 
 ''' <summary>
 ''' One tab pane. The tab strip is painted along the top from each Page's tab data; below it an
-''' inner Panel holds the pane's pages, all docked to fill it, the active one in front.
+''' inner Panel holds the pane's pages, all docked to fill it, only the active one shown.
 ''' </summary>
 Public Class PageGroup
     Inherits UserControl
@@ -118,8 +118,10 @@ Public Class PageGroup
     End Property
 
     ''' <summary>
-    ''' Brings the page to the front of the pane. Nothing leaves no tab active (the quick view
-    ''' does this before it takes its snapshots); a page of another pane is ignored.
+    ''' Shows only this page, in front of the pane, so the focus Mono hands back to the pane (after
+    ''' a dialog or a snapshot) cannot reach a page behind it. Nothing shows every page and leaves
+    ''' no tab active (the quick view does this before it takes its snapshots); a page of another
+    ''' pane is ignored.
     ''' </summary>
     Public Property ActivePage As Page
         Get
@@ -128,6 +130,9 @@ Public Class PageGroup
         Set(value As Page)
             If value IsNot Nothing AndAlso Not _pages.Contains(value) Then Return
             _activePage = value
+            For Each p In _pages
+                p.Visible = (value Is Nothing OrElse p Is value)
+            Next
             If value IsNot Nothing Then
                 value.BringToFront()
                 EnsureTabVisible(value)
@@ -187,13 +192,13 @@ Public Class PageGroup
         If p Is Nothing OrElse _pages.Contains(p) Then Return
         _pages.Insert(Math.Max(0, Math.Min(index, _pages.Count)), p)
         p.Dock = DockStyle.Fill
-        ' A control added last sits at the back, so an inactive page stays behind the active one.
         PanelPages.Controls.Add(p)
         HookPage(p)
         Me.Padding = New Padding(0, If(_tabsVisible, StripHeight, 0), 0, 0)
         If activate OrElse _activePage Is Nothing Then
             ActivePage = p
         Else
+            p.Visible = False
             InvalidateStrip()
         End If
     End Sub
@@ -273,6 +278,7 @@ Public Class PageGroup
     Public Sub DetachToFloatingWindow(p As Page)
         If p Is Nothing OrElse Not _pages.Contains(p) Then Return
         Dim e As New TabCloseDetachEventArgs(p, True)
+        p.Visible = True
         RaiseEvent DetachTabRequested(Me, e)
         If e.Cancel Then Return
         p.Close(False, False)

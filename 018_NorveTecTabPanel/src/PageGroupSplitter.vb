@@ -534,6 +534,13 @@ Public Class PageGroupSplitter
     Public Sub SplitContainer_SplitterMoved(sender As Object, e As SplitterEventArgs) Handles TabPanelSplitContainerMain.SplitterMoved
         Me.SetFocusFromTopControl()
     End Sub
+    ''' <summary>
+    ''' Under Mono the window hands the focus back to a splitter after a dialog or a screen
+    ''' capture; once that is done, it goes on to the group last focused.
+    ''' </summary>
+    Private Sub PageGroupSplitter_GotFocus(sender As Object, e As EventArgs) Handles Me.GotFocus, TabPanelSplitContainerMain.GotFocus
+        Me.BeginInvoke(New MethodInvoker(AddressOf SetFocusFromTopControl))
+    End Sub
     Public Sub PageGroupSplitter_RequestPageGroupOptions(ByVal sender As Object, ByVal e As PageGroupOptionsEventArgs)
         RaiseEvent RequestPageGroupOptions(sender, e)
     End Sub

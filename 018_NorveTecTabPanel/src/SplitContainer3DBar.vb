@@ -3,6 +3,15 @@ Imports System.Windows.Forms
 
 Public Class SplitContainer3DBar
     Inherits SplitContainer
+
+    ''' <summary>
+    ''' Not selectable: under Mono a click on the bar would select the next page of the panes,
+    ''' which then became the active tab. SplitterMoved gives the focus back to the last pane.
+    ''' </summary>
+    Public Sub New()
+        Me.SetStyle(ControlStyles.Selectable, False)
+    End Sub
+
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
 
         ' Fills the whole clip area, not just the splitter, because background painting is
