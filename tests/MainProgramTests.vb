@@ -100,6 +100,26 @@ Public Class MainProgramTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Right Alt tapped as Mono's X11 driver reports it (lParam bit 24 set on the key-down only),
+    ''' then "=": the release ends the system-key combination and "=" is left to the session.
+    ''' </summary>
+    <Fact>
+    Public Sub ReleasingTheSystemKeyEndsTheCombination()
+        Using f As RDTabsMain = StartMain(Sub(s)
+                                              s.SysKey_UseSysKeys = True
+                                              s.SysKey_FirstKey = Keys.RMenu
+                                          End Sub)
+            Dim msgs As Message() = {Message.Create(f.Handle, &H104, New IntPtr(&H12), New IntPtr(&H616C0001)),
+                Message.Create(f.Handle, &H105, New IntPtr(&H12), New IntPtr(&HC06C0001)),
+                Message.Create(f.Handle, &H100, New IntPtr(&HBB), New IntPtr(&H150001))}
+            Assert.True(Application.FilterMessage(msgs(0)))
+            Assert.True(Application.FilterMessage(msgs(1)))
+            Assert.False(f.LabelEscapeNotify.Visible)
+            Assert.False(Application.FilterMessage(msgs(2)))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SecondStartHandsItsArgumentsToTheFirst()
         Dim app = NorveTec.RDTabs.My.MyProject.Application

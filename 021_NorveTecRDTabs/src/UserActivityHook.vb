@@ -36,6 +36,7 @@ Namespace Global.NorveTec.Windows.InputHook
         Private _mouse As Boolean
         Private _keyboard As Boolean
         Private _installed As Boolean
+        Private _keysDown As New Dictionary(Of IntPtr, Keys)
 
         Public Sub New(ByVal installMouseHook As Boolean, ByVal installKeyboardHook As Boolean)
             Start(installMouseHook, installKeyboardHook)
@@ -66,8 +67,11 @@ Namespace Global.NorveTec.Windows.InputHook
             Select Case m.Msg
                 Case WM_KEYDOWN, WM_SYSKEYDOWN, WM_KEYUP, WM_SYSKEYUP
                     If Not _keyboard Then Return False
-                    Dim e As New KeyEventArgs(SidedKey(m))
-                    If m.Msg = WM_KEYDOWN OrElse m.Msg = WM_SYSKEYDOWN Then
+                    Dim down As Boolean = m.Msg = WM_KEYDOWN OrElse m.Msg = WM_SYSKEYDOWN
+                    ' A key-up is reported as the key its key-down was (see SidedKey).
+                    If down OrElse Not _keysDown.ContainsKey(m.WParam) Then _keysDown(m.WParam) = SidedKey(m)
+                    Dim e As New KeyEventArgs(_keysDown(m.WParam))
+                    If down Then
                         RaiseEvent KeyDown(Me, e)
                     Else
                         RaiseEvent KeyUp(Me, e)
@@ -90,6 +94,8 @@ Namespace Global.NorveTec.Windows.InputHook
         ''' <summary>
         ''' The window messages name Alt, Ctrl and Shift without a side; the extended-key bit
         ''' (bit 24 of lParam) marks the right-hand Alt and Ctrl, scan code 0x36 the right Shift.
+        ''' Mono's X11 driver sets the bit while an Alt or Ctrl key is down after the message: either
+        ''' Alt or Ctrl reads as the right-hand one on its key-down and the left-hand one on its key-up.
         ''' </summary>
         Private Shared Function SidedKey(ByVal m As Message) As Keys
             Dim key As Keys = CType(CInt(m.WParam.ToInt64 And &HFFFF), Keys)
