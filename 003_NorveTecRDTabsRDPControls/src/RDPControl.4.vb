@@ -110,7 +110,8 @@ Partial Public Class RDPControl
     ''' </summary>
     ''' <returns>The status bar height if it is visible, otherwise 0.</returns>
     Public Function GetStatusBarHeight() As Integer Implements Protocol.IGenericTerminalProtocol.GetStatusBarHeight
-        If StatusBarVisible Then
+        ' A bar hidden for a screenshot (ForceStatusBarInvisible) takes no height, as in DoStatusBarWork.
+        If StatusBarVisible AndAlso Not _forceStatusBarInvisible Then
             Return ConnectionStatusBarRDP.Height
         Else
             Return 0
