@@ -27,11 +27,11 @@ Public Class MainProgramTests
         Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
         Using f As RDTabsMain = StartMain()
             f.StartNewTabsFromCommandLine(New ReadOnlyCollection(Of String)(New String() {"127.0.0.1:" & port}))
-            WaitFor(Function() f.TabManagerMain.ActivePage.RDPRef.IsConnected)
+            MainToolsTests.WaitFor(Function() f.TabManagerMain.ActivePage.RDPRef.IsConnected)
             Assert.True(listener.Pending())
             Assert.True(f.DisconnectFromActiveTabToolStripMenuItem.Enabled)
             f.DisconnectFromActiveTabToolStripMenuItem.PerformClick()
-            WaitFor(Function() Not f.TabManagerMain.ActivePage.RDPRef.IsConnected)
+            MainToolsTests.WaitFor(Function() Not f.TabManagerMain.ActivePage.RDPRef.IsConnected)
         End Using
         listener.Stop()
     End Sub
@@ -43,10 +43,10 @@ Public Class MainProgramTests
         Using f As RDTabsMain = StartMain()
             f.InActivePaneToolStripMenuItem.PerformClick()
             f.TabManagerMain.ActivePage.RDPRef.CallClose()
-            WaitFor(Function() f.TabManagerMain.NumberOfCachedTabs = 1)
+            MainToolsTests.WaitFor(Function() f.TabManagerMain.NumberOfCachedTabs = 1)
             f.StartNewTabsFromCommandLine(New ReadOnlyCollection(Of String)(New String() {"127.0.0.1:" & CType(listener.LocalEndpoint, IPEndPoint).Port}))
             Assert.Equal(0, f.TabManagerMain.NumberOfCachedTabs)
-            WaitFor(Function() f.TabManagerMain.ActivePage.RDPRef.IsConnected)
+            MainToolsTests.WaitFor(Function() f.TabManagerMain.ActivePage.RDPRef.IsConnected)
         End Using
         listener.Stop()
     End Sub
@@ -62,7 +62,7 @@ Public Class MainProgramTests
             Assert.NotSame(first.MyParentPageGroup, second.MyParentPageGroup)
 
             second.RDPRef.CallClose()
-            WaitFor(Function() Not f.TabManagerMain.PageGroupSplitter1.IsSplit)
+            MainToolsTests.WaitFor(Function() Not f.TabManagerMain.PageGroupSplitter1.IsSplit)
             Assert.Equal(1, f.TabManagerMain.NumberOfOpenTabs)
             Assert.Equal(1, f.TabManagerMain.NumberOfCachedTabs)
         End Using
@@ -94,7 +94,7 @@ Public Class MainProgramTests
             Assert.Equal(3, f.TabManagerMain.NumberOfOpenTabs)
 
             f.CloseAllTabsAndTabPanesToolStripMenuItem.PerformClick()
-            WaitFor(Function() f.TabManagerMain.NumberOfOpenTabs = 0)
+            MainToolsTests.WaitFor(Function() f.TabManagerMain.NumberOfOpenTabs = 0)
             Assert.Empty(f.TabManagerMain.FloatingTabs)
             Assert.Equal(3, f.TabManagerMain.NumberOfCachedTabs)
         End Using
@@ -118,6 +118,84 @@ Public Class MainProgramTests
             Assert.False(f.LabelEscapeNotify.Visible)
             Assert.False(Application.FilterMessage(msgs(2)))
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Key-downs of each side as Mono's X11 driver reports them (X key code in bits 16-23, bit 24
+    ''' on every Alt/Ctrl key-down) and as Windows does (scan code, bit 24 on the right Alt/Ctrl):
+    ''' only the chosen side arms the system key.
+    ''' </summary>
+    <Fact>
+    Public Sub TheSystemKeyIsTakenFromItsOwnSide()
+        Using f As RDTabsMain = StartMain(Sub(s) s.SysKey_UseSysKeys = True)
+            For Each c In {Tuple.Create(Keys.LMenu, &H12, &H61400001), Tuple.Create(Keys.RMenu, &H12, &H616C0001),
+                           Tuple.Create(Keys.LControlKey, &H11, &H41250001), Tuple.Create(Keys.RControlKey, &H11, &H41690001),
+                           Tuple.Create(Keys.LShiftKey, &H10, &H40320001), Tuple.Create(Keys.RShiftKey, &H10, &H403E0001),
+                           Tuple.Create(Keys.LMenu, &H12, &H20380001), Tuple.Create(Keys.RMenu, &H12, &H21380001),
+                           Tuple.Create(Keys.RShiftKey, &H10, &H360001)}
+                For Each chosen As Keys In {Keys.LMenu, Keys.RMenu, Keys.LControlKey, Keys.RControlKey, Keys.LShiftKey, Keys.RShiftKey}
+                    AppSettings.Settings.Properties.SysKey_FirstKey = chosen
+                    Dim down As Message = Message.Create(f.Handle, &H104, New IntPtr(c.Item2), New IntPtr(c.Item3))
+                    Dim up As Message = Message.Create(f.Handle, &H105, New IntPtr(c.Item2), New IntPtr(c.Item3 Or &HC0000000))
+                    Assert.Equal(chosen = c.Item1, Application.FilterMessage(down))
+                    Application.FilterMessage(up)
+                Next
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Hands a key message to the focused control in c, as the window's message loop does.
+    ''' </summary>
+    Private Shared Function SendKey(c As Control, msg As Integer, key As Integer) As Boolean
+        If c.Focused Then
+            Dim m As Message = Message.Create(c.Handle, msg, New IntPtr(key), IntPtr.Zero)
+            c.PreProcessMessage(m)
+            Return True
+        End If
+        Return c.Controls.Cast(Of Control)().Any(Function(child) SendKey(child, msg, key))
+    End Function
+
+    <Fact>
+    Public Sub AltShortcutOfTheConnectSheetActsOnTheActiveTab()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Using f As RDTabsMain = StartMain()
+            f.InActivePaneToolStripMenuItem.PerformClick()
+            Dim rdp As RDPControls.RDPControl = f.TabManagerMain.ActivePage.RDPRef
+            rdp.Controls.Find("ComboBoxComputer", True)(0).Text = "127.0.0.1"
+            DirectCast(rdp.Controls.Find("NumericUpDownPort", True)(0), NumericUpDown).Value = CType(listener.LocalEndpoint, IPEndPoint).Port
+            SendKey(f, &H106, AscW("o"c))
+            MainToolsTests.WaitFor(Function() rdp.IsConnected)
+        End Using
+        listener.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub EscapeCancelsARegionCapture()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Using f As RDTabsMain = StartMain()
+            f.StartNewTabsFromCommandLine(New ReadOnlyCollection(Of String)(New String() {"127.0.0.1:" & CType(listener.LocalEndpoint, IPEndPoint).Port}))
+            Dim rdp As RDPControls.RDPControl = f.TabManagerMain.ActivePage.RDPRef
+            MainToolsTests.WaitFor(Function() rdp.IsConnected)
+            ' What Mono does under a window manager when the snapshot has put the page back and
+            ' closes its staging form: it focuses the active control of the main window again.
+            Dim page As TabPanel.Page = f.TabManagerMain.ActivePage
+            Dim pane As Control = page.Parent
+            AddHandler page.ParentChanged, Sub() If page.Parent Is pane Then f.ActiveControl.Focus()
+            Clipboard.SetText("before")
+            rdp.CallScreenRegionCapture()
+            Dim overlay As Control = rdp.Controls.OfType(Of RDPControls.RegionSelection)().Single()
+            Dim until As Date = Date.Now.AddSeconds(0.5)
+            While Date.Now < until
+                Application.DoEvents()
+            End While
+            SendKey(f, &H100, Keys.Escape)
+            Assert.False(overlay.Visible)
+            Assert.Equal("before", Clipboard.GetText())
+        End Using
+        listener.Stop()
     End Sub
 
     <Fact>
@@ -157,7 +235,7 @@ Public Class MainProgramTests
             Assert.True(app.StartUp(New ReadOnlyCollection(Of String)(New String() {})))
             Try
                 Assert.False(app.StartUp(New ReadOnlyCollection(Of String)(New String() {"127.0.0.1:3390", "/noconnect"})))
-                WaitFor(Function() f.TabManagerMain.NumberOfOpenTabs = 2)
+                MainToolsTests.WaitFor(Function() f.TabManagerMain.NumberOfOpenTabs = 2)
                 Assert.Equal("127.0.0.1", f.TabManagerMain.ActivePage.Name)
             Finally
                 app.EXIT_RD_TABS(False)

@@ -335,6 +335,14 @@ Public Class Page
     End Function
 
     ''' <summary>
+    ''' Mono asks every page of the window for an Alt shortcut, and a button on a hidden page
+    ''' claims it without clicking: only a shown page answers.
+    ''' </summary>
+    Protected Overrides Function ProcessMnemonic(charCode As Char) As Boolean
+        Return Me.Visible AndAlso MyBase.ProcessMnemonic(charCode)
+    End Function
+
+    ''' <summary>
     ''' Because we need to avoid setting focus to this control when
     ''' we are busy taking a screenshot, we need to create a private keyword sub
     ''' overload for the focus sub that doesn't do anything if we are screen shotting.

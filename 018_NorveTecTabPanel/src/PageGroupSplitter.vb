@@ -536,10 +536,12 @@ Public Class PageGroupSplitter
     End Sub
     ''' <summary>
     ''' Under Mono the window hands the focus back to a splitter after a dialog or a screen
-    ''' capture; once that is done, it goes on to the group last focused.
+    ''' capture; once that is done, it goes on to the group last focused, unless it has moved on
+    ''' meanwhile (to a region selection, say).
     ''' </summary>
     Private Sub PageGroupSplitter_GotFocus(sender As Object, e As EventArgs) Handles Me.GotFocus, TabPanelSplitContainerMain.GotFocus
-        Me.BeginInvoke(New MethodInvoker(AddressOf SetFocusFromTopControl))
+        Dim c As Control = DirectCast(sender, Control)
+        Me.BeginInvoke(New MethodInvoker(Sub() If c.Focused Then SetFocusFromTopControl()))
     End Sub
     Public Sub PageGroupSplitter_RequestPageGroupOptions(ByVal sender As Object, ByVal e As PageGroupOptionsEventArgs)
         RaiseEvent RequestPageGroupOptions(sender, e)

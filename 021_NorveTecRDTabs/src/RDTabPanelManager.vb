@@ -247,8 +247,11 @@ Public Class RDTabPanelManager
     Private Sub SetActivePage(ByVal p As Page)
         If p Is Nothing OrElse p.IsDisposed Then Return
         Dim changed As Boolean = p IsNot _activePage
+        Dim old As Page = _activePage
         _activePage = p
         If changed Then
+            ' A pane draws its tab bold while painting: the one that held the old tab repaints.
+            If old IsNot Nothing AndAlso old.MyParentPageGroup IsNot Nothing Then old.MyParentPageGroup.Invalidate()
             If p.RDPRef IsNot Nothing Then p.RDPRef.RaiseConnectionMenuChanged()
             RaiseTitleOfMainWindow()
         End If

@@ -36,7 +36,6 @@ Namespace Global.NorveTec.Windows.InputHook
         Private _mouse As Boolean
         Private _keyboard As Boolean
         Private _installed As Boolean
-        Private _keysDown As New Dictionary(Of IntPtr, Keys)
 
         Public Sub New(ByVal installMouseHook As Boolean, ByVal installKeyboardHook As Boolean)
             Start(installMouseHook, installKeyboardHook)
@@ -67,11 +66,8 @@ Namespace Global.NorveTec.Windows.InputHook
             Select Case m.Msg
                 Case WM_KEYDOWN, WM_SYSKEYDOWN, WM_KEYUP, WM_SYSKEYUP
                     If Not _keyboard Then Return False
-                    Dim down As Boolean = m.Msg = WM_KEYDOWN OrElse m.Msg = WM_SYSKEYDOWN
-                    ' A key-up is reported as the key its key-down was (see SidedKey).
-                    If down OrElse Not _keysDown.ContainsKey(m.WParam) Then _keysDown(m.WParam) = SidedKey(m)
-                    Dim e As New KeyEventArgs(_keysDown(m.WParam))
-                    If down Then
+                    Dim e As New KeyEventArgs(SidedKey(m))
+                    If m.Msg = WM_KEYDOWN OrElse m.Msg = WM_SYSKEYDOWN Then
                         RaiseEvent KeyDown(Me, e)
                     Else
                         RaiseEvent KeyUp(Me, e)
@@ -92,19 +88,20 @@ Namespace Global.NorveTec.Windows.InputHook
         End Function
 
         ''' <summary>
-        ''' The window messages name Alt, Ctrl and Shift without a side; the extended-key bit
-        ''' (bit 24 of lParam) marks the right-hand Alt and Ctrl, scan code 0x36 the right Shift.
-        ''' Mono's X11 driver sets the bit while an Alt or Ctrl key is down after the message: either
-        ''' Alt or Ctrl reads as the right-hand one on its key-down and the left-hand one on its key-up.
+        ''' The window messages name Alt, Ctrl and Shift without a side. Windows puts the scan code
+        ''' in bits 16-23 and marks the right-hand Alt and Ctrl with the extended-key bit (bit 24),
+        ''' the right Shift with scan code 0x36. Mono's X11 driver puts the X key code there (right
+        ''' Alt 108, right Ctrl 105, right Shift 62) and sets bit 24 on every Alt or Ctrl key-down.
         ''' </summary>
         Private Shared Function SidedKey(ByVal m As Message) As Keys
             Dim key As Keys = CType(CInt(m.WParam.ToInt64 And &HFFFF), Keys)
             Dim lParam As Long = m.LParam.ToInt64
             Dim extended As Boolean = ((lParam >> 24) And 1) = 1
+            Dim scan As Long = (lParam >> 16) And &HFF
             Select Case key
-                Case Keys.Menu : Return If(extended, Keys.RMenu, Keys.LMenu)
-                Case Keys.ControlKey : Return If(extended, Keys.RControlKey, Keys.LControlKey)
-                Case Keys.ShiftKey : Return If(((lParam >> 16) And &HFF) = &H36, Keys.RShiftKey, Keys.LShiftKey)
+                Case Keys.Menu : Return If(scan = 108 OrElse (extended AndAlso scan = &H38), Keys.RMenu, Keys.LMenu)
+                Case Keys.ControlKey : Return If(scan = 105 OrElse (extended AndAlso scan = &H1D), Keys.RControlKey, Keys.LControlKey)
+                Case Keys.ShiftKey : Return If(scan = &H36 OrElse scan = 62, Keys.RShiftKey, Keys.LShiftKey)
             End Select
             Return key
         End Function
