@@ -161,8 +161,12 @@ Public Class MainProgramTests
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
         listener.Start()
         Using f As RDTabsMain = StartMain()
+            Dim first As TabPanel.Page = f.TabManagerMain.ActivePage
+            f.InNewPaneToTheRightToolStripMenuItem.PerformClick()
+            first.RaiseSetFocusToMeEvent()
             f.InActivePaneToolStripMenuItem.PerformClick()
             Dim rdp As RDPControls.RDPControl = f.TabManagerMain.ActivePage.RDPRef
+            Assert.Same(first.MyParentPageGroup, f.TabManagerMain.ActivePage.MyParentPageGroup)
             rdp.Controls.Find("ComboBoxComputer", True)(0).Text = "127.0.0.1"
             DirectCast(rdp.Controls.Find("NumericUpDownPort", True)(0), NumericUpDown).Value = CType(listener.LocalEndpoint, IPEndPoint).Port
             SendKey(f, &H106, AscW("o"c))

@@ -335,11 +335,12 @@ Public Class Page
     End Function
 
     ''' <summary>
-    ''' Mono asks every page of the window for an Alt shortcut, and a button on a hidden page
-    ''' claims it without clicking: only a shown page answers.
+    ''' Mono asks every page of the window for an Alt shortcut, in turn from the focus, and the
+    ''' first button that has it claims it, clicking only if shown: only the page that holds the
+    ''' focus answers, so the shortcut acts on its own sheet.
     ''' </summary>
     Protected Overrides Function ProcessMnemonic(charCode As Char) As Boolean
-        Return Me.Visible AndAlso MyBase.ProcessMnemonic(charCode)
+        Return Me.ContainsFocus AndAlso MyBase.ProcessMnemonic(charCode)
     End Function
 
     ''' <summary>
