@@ -163,6 +163,7 @@ Public Class MainProgramTests
         Using f As RDTabsMain = StartMain()
             Dim first As TabPanel.Page = f.TabManagerMain.ActivePage
             f.InNewPaneToTheRightToolStripMenuItem.PerformClick()
+            Dim right As TabPanel.Page = f.TabManagerMain.OpenPages.Single(Function(p) p IsNot first)
             first.RaiseSetFocusToMeEvent()
             f.InActivePaneToolStripMenuItem.PerformClick()
             Dim rdp As RDPControls.RDPControl = f.TabManagerMain.ActivePage.RDPRef
@@ -171,6 +172,10 @@ Public Class MainProgramTests
             DirectCast(rdp.Controls.Find("NumericUpDownPort", True)(0), NumericUpDown).Value = CType(listener.LocalEndpoint, IPEndPoint).Port
             SendKey(f, &H106, AscW("o"c))
             MainToolsTests.WaitFor(Function() rdp.IsConnected)
+            ' Close Tab (Alt+L) in the other pane; the closed quick view has a C&lose of its own.
+            right.RaiseSetFocusToMeEvent()
+            SendKey(f, &H106, AscW("l"c))
+            MainToolsTests.WaitFor(Function() f.TabManagerMain.NumberOfOpenTabs = 2 AndAlso Not f.TabManagerMain.OpenPages.Contains(right))
         End Using
         listener.Stop()
     End Sub

@@ -186,6 +186,14 @@ Public Class ThumbnailChooser
         Me.LabelLoading.Enabled = False
     End Sub
 
+    ''' <summary>
+    ''' Under Mono a button of a hidden control claims its Alt shortcut without clicking: the
+    ''' closed chooser answers none, so its C&lose leaves Alt+L to the tab's Close Tab.
+    ''' </summary>
+    Protected Overrides Function ProcessMnemonic(ByVal charCode As Char) As Boolean
+        Return Me.Visible AndAlso MyBase.ProcessMnemonic(charCode)
+    End Function
+
     '\\***************************************************************************************************************************************************
     '\\ Keystroke handlers.                                                                                                                            */
     '\\***************************************************************************************************************************************************
