@@ -60,6 +60,8 @@ Public Class MainProgramTests
             Assert.False(f.ShowHideTabsBarToolStripMenuItem.Enabled)
             Dim second As TabPanel.Page = f.TabManagerMain.OpenPages.Single(Function(p) p IsNot first)
             Assert.NotSame(first.MyParentPageGroup, second.MyParentPageGroup)
+            Assert.Same(second, f.TabManagerMain.ActivePage)
+            Assert.True(second.ContainsFocus)
 
             second.RDPRef.CallClose()
             MainToolsTests.WaitFor(Function() Not f.TabManagerMain.PageGroupSplitter1.IsSplit)

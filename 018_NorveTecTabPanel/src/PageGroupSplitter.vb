@@ -491,7 +491,8 @@ Public Class PageGroupSplitter
                     Me.IsSplit = True
                 End If
 
-                Me.SetFocusFromTopControl()
+                ' The tab in the new pane is the one asked for: it takes the focus and is active.
+                newPageGroup.Focus()
             End If
         End If
     End Sub

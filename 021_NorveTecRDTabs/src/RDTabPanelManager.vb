@@ -250,8 +250,9 @@ Public Class RDTabPanelManager
         Dim old As Page = _activePage
         _activePage = p
         If changed Then
-            ' A pane draws its tab bold while painting: the one that held the old tab repaints.
+            ' A pane draws its tab bold while painting: the panes of the old and the new tab repaint.
             If old IsNot Nothing AndAlso old.MyParentPageGroup IsNot Nothing Then old.MyParentPageGroup.Invalidate()
+            If p.MyParentPageGroup IsNot Nothing Then p.MyParentPageGroup.Invalidate()
             If p.RDPRef IsNot Nothing Then p.RDPRef.RaiseConnectionMenuChanged()
             RaiseTitleOfMainWindow()
         End If
