@@ -147,6 +147,24 @@ Public Class MainProgramTests
     End Sub
 
     ''' <summary>
+    ''' A wheel turn towards the user (delta -120 in the high word) over a pane's tab strip, as the
+    ''' message loop hands it on: the pane steps on to its next tab, from the last to the first.
+    ''' </summary>
+    <Fact>
+    Public Sub WheelDownOverATabStripStepsToTheNextTab()
+        Using f As RDTabsMain = StartMain()
+            Dim first As TabPanel.Page = f.TabManagerMain.ActivePage
+            f.InActivePaneToolStripMenuItem.PerformClick()
+            f.InActivePaneToolStripMenuItem.PerformClick()
+            MainToolsTests.WaitFor(Function() Form.ActiveForm Is f)
+            Cursor.Position = first.MyParentPageGroup.PointToScreen(New Drawing.Point(5, 5))
+            Dim wheel As Message = Message.Create(f.Handle, &H20A, New IntPtr(&HFF880000), IntPtr.Zero)
+            Assert.True(Application.FilterMessage(wheel))
+            Assert.Same(first, f.TabManagerMain.ActivePage)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Hands a key message to the focused control in c, as the window's message loop does.
     ''' </summary>
     Private Shared Function SendKey(c As Control, msg As Integer, key As Integer) As Boolean
@@ -205,6 +223,8 @@ Public Class MainProgramTests
             SendKey(f, &H100, Keys.Escape)
             Assert.False(overlay.Visible)
             Assert.Equal("before", Clipboard.GetText())
+            Assert.Same(page, f.TabManagerMain.ActivePage)
+            Assert.True(page.ContainsFocus)
         End Using
         listener.Stop()
     End Sub

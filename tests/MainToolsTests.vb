@@ -42,6 +42,8 @@ Public Class MainToolsTests
         End With
         If settingsChange IsNot Nothing Then settingsChange(Settings.Properties)
         Settings.Save()
+        ' As in a new process, no message filter of an earlier main window is left.
+        CType(GetType(Application).GetField("message_filters", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), System.Collections.IList).Clear()
         Dim f As New RDTabsMain()
         f.Show()
         WaitFor(Function() f.IsLoaded)

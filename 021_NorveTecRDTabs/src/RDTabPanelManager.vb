@@ -758,6 +758,8 @@ Public Class RDTabPanelManager
         overlay.Visible = True
         overlay.BringToFront()
         overlay.Focus()
+        ' Closing the overlay removes the focused control, so the focus goes back to its tab.
+        AddHandler overlay.Disposed, Sub() p.RaiseSetFocusToMeEvent()
     End Sub
 
     Private Sub RDP_AddToMRUServers(ByVal sender As Object, ByVal e As RDPControlEventArgs_AddToMRUServers)

@@ -77,9 +77,11 @@ Namespace Global.NorveTec.Windows.InputHook
                     If Not _mouse Then Return False
                     Dim wParam As Long = m.WParam.ToInt64
                     Dim lParam As Long = m.LParam.ToInt64
-                    Dim delta As Integer = CShort((wParam >> 16) And &HFFFF)
-                    Dim x As Integer = CShort(lParam And &HFFFF)
-                    Dim y As Integer = CShort((lParam >> 16) And &HFFFF)
+                    ' Each value is a signed 16-bit word; shifting it to the top of the Long and
+                    ' back keeps its sign, where CShort would overflow for a negative one.
+                    Dim delta As Integer = CInt((wParam << 32) >> 48)
+                    Dim x As Integer = CInt((lParam << 48) >> 48)
+                    Dim y As Integer = CInt((lParam << 32) >> 48)
                     Dim e As New MouseEventArgsX(MouseButtons.None, 0, x, y, delta)
                     RaiseEvent OnMouseActivity(Me, e)
                     Return e.Handled
