@@ -208,11 +208,7 @@ Public Class MainProgramTests
             f.StartNewTabsFromCommandLine(New ReadOnlyCollection(Of String)(New String() {"127.0.0.1:" & CType(listener.LocalEndpoint, IPEndPoint).Port}))
             Dim rdp As RDPControls.RDPControl = f.TabManagerMain.ActivePage.RDPRef
             MainToolsTests.WaitFor(Function() rdp.IsConnected)
-            ' What Mono does under a window manager when the snapshot has put the page back and
-            ' closes its staging form: it focuses the active control of the main window again.
             Dim page As TabPanel.Page = f.TabManagerMain.ActivePage
-            Dim pane As Control = page.Parent
-            AddHandler page.ParentChanged, Sub() If page.Parent Is pane Then f.ActiveControl.Focus()
             Clipboard.SetText("before")
             rdp.CallScreenRegionCapture()
             Dim overlay As Control = rdp.Controls.OfType(Of RDPControls.RegionSelection)().Single()
