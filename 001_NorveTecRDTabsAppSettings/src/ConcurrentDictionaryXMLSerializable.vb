@@ -35,9 +35,11 @@ Public Class ConcurrentDictionaryXMLSerializable
                 p = DirectCast(xs.Deserialize(reader), Pair)
                 ' TryAdd keeps the first value when a key repeats.
                 Dictionary.TryAdd(p.Key, p.Value)
-            Loop While (reader.ReadToNextSibling("Pair"))
-            ' Consumes the closing Dictionary tag. An empty Dictionary element skips this.
+            Loop While (reader.IsStartElement("Pair"))
+            ' Consumes the closing Dictionary tag. An empty Dictionary element is skipped whole.
             reader.ReadEndElement()
+        Else
+            reader.Skip()
         End If
 
     End Sub
