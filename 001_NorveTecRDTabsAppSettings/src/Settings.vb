@@ -40,7 +40,7 @@ Public Class Settings
 
     ''' <summary>
     ''' Shared initializers run in declaration order, so _settings must stay declared above this
-    ''' line. Until the first Save, Reset goes back to these construction defaults.
+    ''' line. Until the first Load or Save, Reset goes back to these construction defaults.
     ''' </summary>
     Private Shared _lastSettings As Settings = DirectCast(_settings.Clone(), Settings)
 
@@ -58,6 +58,7 @@ Public Class Settings
         ' RDTConfigFileBase. A Nothing from the legacy loader passes through the casts as
         ' Nothing.
         _settings = DirectCast(RDTConfigFileBase.Load(APP_CONFIG_FILENAME, APP_CONFIG_NODE_TITLE, APP_CONFIG_VERSION, _settings, AddressOf UpgradeSettings, Function(config As RDTConfigFileBase) DirectCast(LoadFromLegacyMysettings(DirectCast(config, Settings)), RDTConfigFileBase)), Settings)
+        _lastSettings = DirectCast(_settings.Clone(), Settings)
     End Sub
     Public Overloads Shared Sub Save()
         _settings.Save(APP_CONFIG_FILENAME, APP_CONFIG_NODE_TITLE, APP_CONFIG_VERSION, _settings)
@@ -149,7 +150,7 @@ Public Class Settings
 
         'Read in from xml file
         Try
-            Using fs As New FileStream(filePath, FileMode.Open)
+            Using fs As New FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                 Using reader As New XmlTextReader(fs)
                     ' With no resolver, DTD and external entity references in the legacy file
                     ' are not fetched.
