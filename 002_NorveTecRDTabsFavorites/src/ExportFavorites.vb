@@ -132,6 +132,10 @@ Partial Public Class ExportFavorites
             If Not (Me.SaveFileDialogExport.ShowDialog() = System.Windows.Forms.DialogResult.Cancel) Then
 
                 Me.TextBoxExportFile.Text = Me.SaveFileDialogExport.FileName
+                If Strings.Right(Me.SaveFileDialogExport.FileName, 4).ToUpper() <> ".XML" AndAlso Not Me.CheckBoxExportSavedPasswords.Enabled Then
+                    Me.CheckBoxExportSavedPasswords.Enabled = Me._savePasswords
+                    Me.CheckBoxExportSavedPasswords.Checked = Me._savePasswords
+                End If
 
             End If
 
@@ -249,6 +253,7 @@ Partial Public Class ExportFavorites
                         ' Writes the padded last block. Without it the ciphertext is cut short and
                         ' the file cannot be decrypted.
                         cryptoStreamWriter.FlushFinalBlock()
+                        filestrm.Flush()
 
                         cryptoMemStream.Close()
 
@@ -309,6 +314,8 @@ Partial Public Class ExportFavorites
                             .QuoteChar = Chr(&H27)
 
                             xmlSerializer.Serialize(xwriter, exportList)
+                            xwriter.Flush()
+                            filestrm.Flush()
 
                         End With
 
