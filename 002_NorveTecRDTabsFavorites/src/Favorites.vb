@@ -34,6 +34,7 @@ Public Class FavoritesFolder
         End If
 
         _children.Sort ()
+        Return index
     End Function
 
     ''' <summary>
