@@ -150,12 +150,13 @@ Public Class ImportFavorites
                         oRijndael.BlockSize = rijBlockSize * 8
                         oRijndael.IV = oBinaryReader.ReadBytes(rijBlockSize)
 
-                        Dim passwordEntry As New Controls.EnterPassword("Enter the password used to encrypt the file:")
-                        If passwordEntry.ShowDialog = DialogResult.Cancel Then
-                            Return False
-                        Else
-                            oRijndael.Key = Utility.StrToKey(passwordEntry.Password, rijBlockSize)
-                        End If
+                        Using passwordEntry As New Controls.EnterPassword("Enter the password used to encrypt the file:")
+                            If passwordEntry.ShowDialog = DialogResult.Cancel Then
+                                Return False
+                            Else
+                                oRijndael.Key = Utility.StrToKey(passwordEntry.Password, rijBlockSize)
+                            End If
+                        End Using
 
                         ' The decryptor wraps the same file stream at its current position, so
                         ' decryption starts right after the tag, size and IV. Reading anything
@@ -249,8 +250,11 @@ Public Class ImportFavorites
                 ' filling the existing one.
                 Dim reader As XmlSerializer = New XmlSerializer(GetType(Favorites))
                 Dim file As StreamReader = New StreamReader(OpenFileDialogImport.FileName)
-                _favoritesList = reader.Deserialize(file)
-                file.Close()
+                Try
+                    _favoritesList = reader.Deserialize(file)
+                Finally
+                    file.Close()
+                End Try
             ElseIf Strings.Right(OpenFileDialogImport.FileName, 4).ToUpper = ".CSV" Then
 
                 Dim getPropEventArgs As New GetDefaultConnectionProperties_EventArgs
