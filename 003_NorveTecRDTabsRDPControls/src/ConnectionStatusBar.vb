@@ -5,6 +5,20 @@ Public Class ConnectionStatusBar
     ''' </summary>
     Private _lastHeight As Integer = -1
 
+    ''' <summary>
+    ''' Font shared by the left-side buttons, created on each rebuild.
+    ''' </summary>
+    Private _leftFont As Drawing.Font
+
+    Private Shared Function SwapIcon(ByVal old As System.Drawing.Image, ByVal icon As System.Drawing.Icon, ByVal iconSize As Integer) As System.Drawing.Bitmap
+        If old IsNot Nothing Then old.Dispose()
+        Using icon
+            Using sized As New System.Drawing.Icon(icon, New System.Drawing.Size(iconSize, iconSize))
+                Return sized.ToBitmap
+            End Using
+        End Using
+    End Function
+
     Public Sub New()
         MyBase.New()
         InitializeComponent()
@@ -33,21 +47,21 @@ Public Class ConnectionStatusBar
 
             ' Asking the icon resource for a specific size picks its closest stored image rather
             ' than scaling one fixed bitmap.
-            ButtonConnectionStatus.Image = New System.Drawing.Icon(My.Resources.M_DropDownMenu, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
-            ButtonAddFavorite.Image = New System.Drawing.Icon(My.Resources.M_AddFavorite, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
-            ButtonHistory.Image = New System.Drawing.Icon(My.Resources.M_History, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
-            ButtonScreenshot.Image = New System.Drawing.Icon(My.Resources.M_ScreenCapture, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
-            ButtonScreenshotRegion.Image = New System.Drawing.Icon(My.Resources.M_ScreenCaptureRegion, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
-            ButtonReconnect.Image = New System.Drawing.Icon(My.Resources.M_Reconnect, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
-            ButtonDisconnect.Image = New System.Drawing.Icon(My.Resources.M_Disconnect, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
-            ButtonClose.Image = New System.Drawing.Icon(My.Resources.M_CloseTab, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
+            ButtonConnectionStatus.Image = SwapIcon(ButtonConnectionStatus.Image, My.Resources.M_DropDownMenu, iconSize)
+            ButtonAddFavorite.Image = SwapIcon(ButtonAddFavorite.Image, My.Resources.M_AddFavorite, iconSize)
+            ButtonHistory.Image = SwapIcon(ButtonHistory.Image, My.Resources.M_History, iconSize)
+            ButtonScreenshot.Image = SwapIcon(ButtonScreenshot.Image, My.Resources.M_ScreenCapture, iconSize)
+            ButtonScreenshotRegion.Image = SwapIcon(ButtonScreenshotRegion.Image, My.Resources.M_ScreenCaptureRegion, iconSize)
+            ButtonReconnect.Image = SwapIcon(ButtonReconnect.Image, My.Resources.M_Reconnect, iconSize)
+            ButtonDisconnect.Image = SwapIcon(ButtonDisconnect.Image, My.Resources.M_Disconnect, iconSize)
+            ButtonClose.Image = SwapIcon(ButtonClose.Image, My.Resources.M_CloseTab, iconSize)
 
-            ButtonAddFavorite.ImageGray = New System.Drawing.Icon(My.Resources.M_AddFavorite_Gray, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
-            ButtonHistory.ImageGray = New System.Drawing.Icon(My.Resources.M_History_Gray, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
-            ButtonScreenshot.ImageGray = New System.Drawing.Icon(My.Resources.M_ScreenCapture_Gray, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
-            ButtonScreenshotRegion.ImageGray = New System.Drawing.Icon(My.Resources.M_ScreenCaptureRegion_Gray, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
-            ButtonReconnect.ImageGray = New System.Drawing.Icon(My.Resources.M_Reconnect_Gray, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
-            ButtonDisconnect.ImageGray = New System.Drawing.Icon(My.Resources.M_Disconnect_Gray, New System.Drawing.Size(iconSize, iconSize)).ToBitmap
+            ButtonAddFavorite.ImageGray = SwapIcon(ButtonAddFavorite.ImageGray, My.Resources.M_AddFavorite_Gray, iconSize)
+            ButtonHistory.ImageGray = SwapIcon(ButtonHistory.ImageGray, My.Resources.M_History_Gray, iconSize)
+            ButtonScreenshot.ImageGray = SwapIcon(ButtonScreenshot.ImageGray, My.Resources.M_ScreenCapture_Gray, iconSize)
+            ButtonScreenshotRegion.ImageGray = SwapIcon(ButtonScreenshotRegion.ImageGray, My.Resources.M_ScreenCaptureRegion_Gray, iconSize)
+            ButtonReconnect.ImageGray = SwapIcon(ButtonReconnect.ImageGray, My.Resources.M_Reconnect_Gray, iconSize)
+            ButtonDisconnect.ImageGray = SwapIcon(ButtonDisconnect.ImageGray, My.Resources.M_Disconnect_Gray, iconSize)
 
 
             Dim rightSideWidth As Integer = 0
@@ -84,14 +98,17 @@ Public Class ConnectionStatusBar
             ' and a 25 px bar gives 13.64, which rounds to 14 px.
             charHeight = Math.Round(charHeight, 0, MidpointRounding.AwayFromZero)
 
+            Dim oldFont As Drawing.Font = _leftFont
+            _leftFont = New Drawing.Font(fontfamily, charHeight, Drawing.FontStyle.Regular, Drawing.GraphicsUnit.Pixel)
             For Each ctrl As Control In FlowLayoutPanelLeft.Controls
                 ' Divider lines are stretched as well, so they track the bar height.
                 ctrl.Height = FlowLayoutPanelLeft.Height
                 If ctrl.GetType = GetType(Controls.AvianButton) Then
                     Dim btn As Controls.AvianButton = ctrl
-                    btn.Font = New Drawing.Font(fontfamily, charHeight, Drawing.FontStyle.Regular, Drawing.GraphicsUnit.Pixel)
+                    btn.Font = _leftFont
                 End If
             Next
+            If oldFont IsNot Nothing Then oldFont.Dispose()
             ' Recorded only after the rebuild, so a later call at the same height does nothing.
             _lastHeight = Me.Height
 
