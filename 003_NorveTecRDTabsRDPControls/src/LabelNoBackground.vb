@@ -19,7 +19,9 @@ Public Class LabelNoBackground
         End Get
         Set(ByVal value As System.Drawing.Color)
             MyBase.BackColor = value
+            Dim oldBrush As SolidBrush = bgb
             bgb = New SolidBrush(value)
+            If oldBrush IsNot Nothing Then oldBrush.Dispose()
         End Set
     End Property
 
@@ -31,6 +33,11 @@ Public Class LabelNoBackground
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         e.Graphics.FillRectangle(bgb, e.ClipRectangle)
         MyBase.OnPaint(e)
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso bgb IsNot Nothing Then bgb.Dispose()
+        MyBase.Dispose(disposing)
     End Sub
 
 End Class
