@@ -361,7 +361,7 @@ Partial Public Class RDPControl
     _isReconnecting = False
     _isReconnectingUsingMSBuiltin = False
 
-    RaiseEvent TitleBarChanged(Me, New RDPControlEventArgs_TitleBarChanged(TitleXlate.Parse(trsEventArgs.Connecting, td, trsEventArgs.MaxLength)))
+    RaiseEvent TitleBarChanged(Me, New RDPControlEventArgs_TitleBarChanged(TitleXlate.Parse(trsEventArgs.Connected, td, trsEventArgs.MaxLength)))
 
     RaiseEvent ConnectionStateChanged(Me, New RDPControlEventArgs_ConnectionStateChanged(RDPControlEventArgs_ConnectionStateChanged.RDPConnectionStates.Connected))
 
