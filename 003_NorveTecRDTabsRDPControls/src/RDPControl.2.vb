@@ -88,7 +88,7 @@ Partial Public Class RDPControl
             'And we need to set the space that is left from the previous controls
             TopOfTerminalPanel += MultilabelConnectTo.Items("Box").Size.Height + (4 * DisplayProperties.DPIScaleFactorY)
 
-            MultilabelConnectTo.Items("Control").Size = New Size(PanelWidth - PanelPadding, CInt(260 * DisplayProperties.DPIScaleFactorY))
+            MultilabelConnectTo.Items("Control").Size = New Size(PanelWidth - (PanelPadding * 2), CInt(260 * DisplayProperties.DPIScaleFactorY))
             'We want some space on the left side
             MultilabelConnectTo.Items("Control").Location = New Point(PanelPadding, TopOfTerminalPanel)
 
