@@ -247,10 +247,12 @@ Partial Public Class RDPControl : Inherits System.Windows.Forms.UserControl : Im
         '-- Disconnect if, and only if, the control is connected
         If IsConnected Then
             DoDisconnect()
-            ' There is no timeout or error check here, unlike in Reset. The loop exits only when
-            ' IsConnected turns False while DoEvents pumps messages.
+            ' As in Reset, the loop exits when IsConnected turns False while DoEvents pumps
+            ' messages, or when _unableToDisconnectException becomes True.
             While IsConnected
                 System.Windows.Forms.Application.DoEvents()
+                If _unableToDisconnectException Then Exit While
+                Threading.Thread.Sleep(10)
             End While
         End If
 
