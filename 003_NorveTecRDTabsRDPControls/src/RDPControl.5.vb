@@ -409,7 +409,7 @@ Partial Public Class RDPControl
 
 
                 stp.AppendLine("RDPControl.DoConnectAfterScript: Start connecting animation.")
-                ConnectingAnimationStart(_lastAXConnectionProperties.ServerName, _lastAXConnectionProperties.ScriptEnabledBeforeConnecting)
+                ConnectingAnimationStart(_lastAXConnectionProperties.ServerName, _lastAXConnectionProperties.ScriptEnabledBeforeConnecting AndAlso Not isReconnecting)
 
                 stp.AppendLine("RDPControl.DoConnectAfterScript: Invoke DoEvents.")
                 ' Lets the animation paint before the script starts or Connect blocks. It also
@@ -437,8 +437,7 @@ Partial Public Class RDPControl
                             If _engineThreadBeforeConnecting.IsFinished Then
                                 'this wont get a chance to get it's event started
                                 _engineThreadBeforeConnecting.ThreadFinishedDelegateEvent = Nothing
-                                SetConnectToDialogFromProperties(_lastAXConnectionProperties)
-                                DoConnectAfterScript()
+                                ScriptFinishedDelegateBeforeConnecting()
 
                             End If
 
