@@ -144,6 +144,7 @@ Public Class RegionSelection
 
         Dim g As Graphics = Graphics.FromImage(InnerBoundBitmap)
         g.DrawImage(BackgroundImage, New Rectangle(0, 0, InnerBoundBitmap.Width, InnerBoundBitmap.Height), New Rectangle(smallerX, smallerY, InnerBoundBitmap.Width, InnerBoundBitmap.Height), GraphicsUnit.Pixel)
+        g.Dispose()
 
         ' A non-empty selection makes OnPaint draw the whitened highlight instead of the
         ' crosshair.
@@ -160,6 +161,7 @@ Public Class RegionSelection
         Catch ExternalEx As System.Runtime.InteropServices.ExternalException
             MessageBox.Show("RD Tabs was unable to save a snapshot of the region onto the clipboard.  The clipboard may be busy copying or pasting in another application at this time.  Please try again in a few moments.", "Cannot perform screen region capture", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+        InnerBoundBitmap.Dispose()
 
     End Sub
 
@@ -266,6 +268,7 @@ Public Class RegionSelection
             Else
                 Dim alphaBrush As New SolidBrush(Color.FromArgb(120, 255, 255, 255))
                 e.Graphics.FillRectangle(alphaBrush, _selectionRectangle)
+                alphaBrush.Dispose()
             End If
         End If
     End Sub
@@ -301,9 +304,9 @@ Public Class RegionSelection
             BottomBounds = Me.Bottom
         End If
 
-        ' The Right and Bottom values become inclusive corners in SetClipboard, so a rectangle 10
-        ' wide yields an 11-pixel-wide bitmap.
-        SetClipboard(LeftBounds, TopBounds, RightBounds, BottomBounds)
+        ' The Right and Bottom values are exclusive, so one is subtracted to give the inclusive
+        ' corners that SetClipboard expects; a rectangle 10 wide yields a 10-pixel-wide bitmap.
+        SetClipboard(LeftBounds, TopBounds, RightBounds - 1, BottomBounds - 1)
         Close()
     End Sub
 
