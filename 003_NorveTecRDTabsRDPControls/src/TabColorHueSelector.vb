@@ -11,7 +11,10 @@ Public Class TabColorHueSelector
         Static LastSize As Rectangle = Rectangle.Empty
         If LastSize.Width <> PanelGradient.Width OrElse LastSize.Height <> PanelGradient.Height Then
             LastSize = New Rectangle(0, 0, PanelGradient.Width, PanelGradient.Height)
-            BufferedGraphics = Buffer.Allocate(Me.CreateGraphics, LastSize)
+            If BufferedGraphics IsNot Nothing Then BufferedGraphics.Dispose()
+            Using TargetGraphics As Graphics = Me.CreateGraphics
+                BufferedGraphics = Buffer.Allocate(TargetGraphics, LastSize)
+            End Using
         End If
 
         Dim g As Graphics = BufferedGraphics.Graphics
@@ -21,10 +24,11 @@ Public Class TabColorHueSelector
             ' Maps each pixel column to a hue from 0 to 360; at the designed width of 360, column
             ' 180 gets hue 180.
             Dim Hue As Integer = CInt(Math.Round(360 / LastSize.Width * ix, MidpointRounding.AwayFromZero))
-            Dim bruh As New SolidBrush(Themes.HSLToColor(Hue, 98, 76))
+            Using bruh As New SolidBrush(Themes.HSLToColor(Hue, 98, 76))
             ' Each stripe is CInt(width / 360) + 1 wide (2 px at width 360), overlapping the next
             ' so no gaps show.
             g.FillRectangle(bruh, ix, 0, CInt(LastSize.Width / 360) + 1, LastSize.Height)
+            End Using
         Next
         BufferedGraphics.Render(e.Graphics)
     End Sub
