@@ -168,15 +168,16 @@ Public Class RemoteComputerInfoControl
 
             Try
                 'Try to establish a TCP/IP connection to the RDP port
-                Dim myTcpClient As New TcpClient(_scanServer, _rdpPort)
+                Using myTcpClient As New TcpClient(_scanServer, _rdpPort)
 
-                If myTcpClient.Connected Then
-                    'Capability to connect
-                    ThreadSetText(LabelServerPortStatus, "Accepting connections", threadNumber)
-                Else
-                    'No ability to connect
-                    ThreadSetText(LabelServerPortStatus, "Cannot open", threadNumber)
-                End If
+                    If myTcpClient.Connected Then
+                        'Capability to connect
+                        ThreadSetText(LabelServerPortStatus, "Accepting connections", threadNumber)
+                    Else
+                        'No ability to connect
+                        ThreadSetText(LabelServerPortStatus, "Cannot open", threadNumber)
+                    End If
+                End Using
             Catch ex As Exception
                 'No ability to connect
                 ThreadSetText(LabelServerPortStatus, "Cannot open", threadNumber)
@@ -534,7 +535,7 @@ Public Class RemoteComputerInfoControl
 
     ''' <summary>
     ''' Clears selection-dependent actions first, since the list is about to be emptied. A new
-    ''' session scan starts only when the session thread is not Running. The counter is not bumped,
+    ''' session scan starts only when the session thread is not alive. The counter is not bumped,
     ''' so the ping thread and its labels keep running.
     ''' </summary>
     Public Sub RefreshSessions()
@@ -547,7 +548,7 @@ Public Class RemoteComputerInfoControl
         Me.LogOffToolStripMenuItem.Enabled = False
 
         If (_sessionThread Is Nothing OrElse _
-        _sessionThread.ThreadState <> Threading.ThreadState.Running) Then
+        Not _sessionThread.IsAlive) Then
             ThreadClearListViewItems(Me.ListViewTSEnumeration, _threadInvokeCount)
             ThreadTSScanPanels(False, True, _threadInvokeCount)
 
@@ -831,10 +832,8 @@ Public Class RemoteComputerInfoControl
         Try
             myProcess.Start()
         Catch ex As Win32Exception
-            'Catches ERROR_CANCELLED, if the user decides *not* to elevate
-            If Runtime.InteropServices.Marshal.GetLastWin32Error = 0 Then
-                elevate = False
-            End If
+            'Catches ERROR_CANCELLED, if the user decides *not* to elevate, or a failed start
+            elevate = False
         End Try
 
         ' Close is raised so the host can drop this non-elevated view after the elevated process
