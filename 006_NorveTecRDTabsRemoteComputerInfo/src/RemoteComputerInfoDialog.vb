@@ -100,7 +100,7 @@ Public Class RemoteComputerInfoDialog
         Dim retry As Boolean = False
         Do
             retry = False
-            Dim dial As New NewComputerInput(server, port, useAlternativeCredentials, username, password, "", False)
+            Using dial As New NewComputerInput(server, port, useAlternativeCredentials, username, password, "", False)
             If dial.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 If dial.TextBoxComputerName.Text.Trim() = "" OrElse dial.TextBoxComputerName.Text.Trim().Contains(" ") Then
                     MessageBox.Show("Computer name cannot be blank and cannot contain whitespace", "Remote Computer Information", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -124,13 +124,12 @@ Public Class RemoteComputerInfoDialog
                                     UACInvokeProcess.Start()
 
                                 Catch ex As Win32Exception
-                                    ' Only a zero last Win32 error counts as a failed launch; any
-                                    ' other error leaves alreadyElevated set, and this dialog
-                                    ' closes below.
-                                    If Marshal.GetLastWin32Error() = 0 Then
-                                        alreadyElevated = False
-                                    End If
+                                    ' Any failed launch, including a cancelled elevation prompt,
+                                    ' clears alreadyElevated, so this dialog stays open for a
+                                    ' retry.
+                                    alreadyElevated = False
                                 End Try
+                                UACInvokeProcess.Dispose()
                                 If alreadyElevated = False Then
                                     retry = True
                                 End If
@@ -167,6 +166,7 @@ Public Class RemoteComputerInfoDialog
             Else
                 Return False
             End If
+            End Using
         Loop While retry
         Return True
     End Function
