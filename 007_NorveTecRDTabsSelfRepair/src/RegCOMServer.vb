@@ -24,9 +24,11 @@ Public Class RegCOMServer
         Dim l As Integer
         Try
             l = LoadLibrary(DllServerPath)
+            If l = 0 Then Return False
             If bRegister Then
                 Dim pDllRegisterServer As Integer
                 pDllRegisterServer = GetProcAddress(l, "DllRegisterServer")
+                If pDllRegisterServer = 0 Then Return False
                 ' CallWindowProc invokes the export through its raw address, with the window
                 ' arguments passed as zero. A return of 0, which is S_OK, gives True.
                 If CallWindowProc(pDllRegisterServer, 0, Nothing, Nothing, Nothing) = 0 Then
@@ -37,6 +39,7 @@ Public Class RegCOMServer
             Else
                 Dim pDllUnregisterServer As Integer
                 pDllUnregisterServer = GetProcAddress(l, "DllUnregisterServer")
+                If pDllUnregisterServer = 0 Then Return False
                 If CallWindowProc(pDllUnregisterServer, 0, Nothing, Nothing, Nothing) = 0 Then
                     Return True
                 Else
