@@ -35,7 +35,7 @@ Public Class SystemMenuExtender
         Public del As SystemMenuDelegate = Nothing
     End Class
 
-    <DllImport("user32.dll", CallingConvention:=CallingConvention.Cdecl)>
+    <DllImport("user32.dll", CallingConvention:=CallingConvention.StdCall)>
     Private Shared Function GetSystemMenu(hWnd As IntPtr, bRevert As Boolean) As IntPtr
     End Function
 
