@@ -77,7 +77,9 @@ Partial Public Class AvianButton
             _backRect = New Rectangle(0, 0, Width, Height)
             ' The buffer is sized to the control when it is allocated, so OnResize and
             ' OnVisibleChanged drop it and the next paint allocates one at the new size.
-            _buf = _bgc.Allocate(Me.CreateGraphics(), _backRect)
+            Using target As System.Drawing.Graphics = Me.CreateGraphics()
+                _buf = _bgc.Allocate(target, _backRect)
+            End Using
         End If
 
         Dim g As System.Drawing.Graphics = _buf.Graphics
@@ -204,6 +206,12 @@ Partial Public Class AvianButton
         ' Hover and press colors are six steps lighter and darker than BackColor.
         _backLight = Themes.LightenColor(_backColor, 6)
         _backDark = Themes.LightenColor(_backColor, -6)
+
+        If Not _normalBrush Is Nothing Then _normalBrush.Dispose()
+        If Not _lightBrush Is Nothing Then _lightBrush.Dispose()
+        If Not _darkBrush Is Nothing Then _darkBrush.Dispose()
+        If Not _textBrush Is Nothing Then _textBrush.Dispose()
+        If Not _borderPen Is Nothing Then _borderPen.Dispose()
 
         _normalBrush = New SolidBrush(_backColor)
         _lightBrush = New SolidBrush(_backLight)
@@ -351,6 +359,12 @@ Partial Public Class AvianButton
             _buf.Dispose()
             _buf = Nothing
         End If
+    End Sub
+
+    Protected Overrides Sub OnHandleDestroyed(ByVal e As System.EventArgs)
+        ' The next paint allocates a new buffer if the handle is created again.
+        DropGraphicsBuffer()
+        MyBase.OnHandleDestroyed(e)
     End Sub
 
     '//////////////////////////////////////////////////////////////////////////////////////////////
