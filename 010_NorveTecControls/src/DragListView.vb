@@ -78,7 +78,9 @@ Public Class DragListView
         If ((SelectedItems.Count > 0)) Then
             ' Move items.
             Dim pntClient As Point = Me.PointToClient(New Point(e.X, e.Y))
-            Dim lviAt As ListViewItem = GetItemAt(pntClient.X, pntClient.Y)
+            Dim lviAt As ListViewItem = GetItemAt(CInt(IIf(Me.View = System.Windows.Forms.View.Details, _
+                1, _
+                pntClient.X)), pntClient.Y)
 
             If lviAt Is Nothing Then
                 'this is the code that moves items to the end of the list
@@ -103,6 +105,7 @@ Public Class DragListView
                 Dim iIndex As Integer = lviAt.Index
                 Dim selectedItems2(0 To Me.SelectedItems.Count) As ListViewItem
                 Dim m As Integer
+                Dim iAfter As Integer = 0
                 For m = 0 To Me.SelectedItems.Count - 1
                     selectedItems2(m) = Me.SelectedItems(m)
                 Next
@@ -119,7 +122,8 @@ Public Class DragListView
                             ' moved stay moved, and the DragDrop event is not raised.
                             Exit Sub
                         Case Is >= iIndex
-                            iNewIndex = iIndex + m
+                            iNewIndex = iIndex + iAfter
+                            iAfter += 1
                     End Select
 
                     Dim newItem As ListViewItem = lvi.Clone
