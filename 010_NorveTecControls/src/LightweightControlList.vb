@@ -59,7 +59,9 @@ Public Class LightweightControlList(Of T) : Inherits List(Of T)
   ''' <param name="item">The item to remove.</param>
   Public Overloads Sub Remove(item As T)
     ' Raised before removal so handlers still find the item in the list.
-    RaiseEvent ItemRemoved(Me, New Item_EventArgs(Of T)(item))
+    If Me.Contains(item) Then
+      RaiseEvent ItemRemoved(Me, New Item_EventArgs(Of T)(item))
+    End If
 
     MyBase.Remove(item)
   End Sub
