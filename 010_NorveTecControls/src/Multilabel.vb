@@ -109,9 +109,9 @@ Public Class Multilabel
                         Me.Items(i).LastMouseState = whichMouse
                         RaiseEvent ItemMouseDown(Me, New MultiLabelMouseArgs(Me, Me.Items(i), i, IIf(whichMouse = StatusBarItem.MouseState.LeftDown, MouseButtons.Left, MouseButtons.Right), 1, e.X, e.Y, 0))
                         If _useSelfDoubleBuffer OrElse Me.DoubleBuffered Then
-                            Me.Invalidate(Me.Items(i).Rectangle)
-                        Else
                             TimerDelayedRepaint.Start()
+                        Else
+                            Me.Invalidate(Me.Items(i).Rectangle)
                         End If
                         Return
                     End If
@@ -181,7 +181,17 @@ Public Class Multilabel
                     _items = New LightweightControlList(Of MultilabelItem)
                 End If
             Else
+                For Each it In _items
+                    RemoveHandler it.Invalidate, AddressOf Item_Invalidate
+                    RemoveHandler it.BringThisItemToFront, AddressOf Item_BringThisItemToFront
+                    RemoveHandler it.SendThisItemToBack, AddressOf Item_SendThisItemToBack
+                Next
                 _items = value
+                For Each it In _items
+                    AddHandler it.Invalidate, AddressOf Item_Invalidate
+                    AddHandler it.BringThisItemToFront, AddressOf Item_BringThisItemToFront
+                    AddHandler it.SendThisItemToBack, AddressOf Item_SendThisItemToBack
+                Next
             End If
         End Set
     End Property
@@ -269,15 +279,16 @@ Public Class Multilabel
     End Sub
     Protected Overrides Sub OnPaint(e As System.Windows.Forms.PaintEventArgs)
         ' A VB Static local in an instance method is kept per control instance. It is rebuilt only
-        ' when the visible clip size changes. A zero-size clip gets a 10x10 bitmap, since Bitmap
+        ' when the client size changes. A zero-size client area gets a 10x10 bitmap, since Bitmap
         ' rejects zero dimensions.
         Static doubleBuffer As Bitmap = Nothing
         Dim g As Graphics
         Dim loadAnimationRunning As Boolean = False
 
         If _useSelfDoubleBuffer Then
-            If doubleBuffer Is Nothing OrElse Not doubleBuffer.Width = e.Graphics.VisibleClipBounds.Width OrElse Not doubleBuffer.Height = e.Graphics.VisibleClipBounds.Height Then
-                If e.Graphics.VisibleClipBounds.Width > 0 AndAlso e.Graphics.VisibleClipBounds.Height > 0 Then doubleBuffer = New Bitmap(CType(e.Graphics.VisibleClipBounds.Width, Integer), CType(e.Graphics.VisibleClipBounds.Height, Integer)) Else doubleBuffer = New Bitmap(10, 10)
+            If doubleBuffer Is Nothing OrElse Not doubleBuffer.Width = Me.ClientSize.Width OrElse Not doubleBuffer.Height = Me.ClientSize.Height Then
+                If doubleBuffer IsNot Nothing Then doubleBuffer.Dispose()
+                If Me.ClientSize.Width > 0 AndAlso Me.ClientSize.Height > 0 Then doubleBuffer = New Bitmap(Me.ClientSize.Width, Me.ClientSize.Height) Else doubleBuffer = New Bitmap(10, 10)
             End If
 
             g = Graphics.FromImage(doubleBuffer)
@@ -290,7 +301,9 @@ Public Class Multilabel
 
         ' The reused buffer still holds the previous frame, so it is filled with BackColor before
         ' items are drawn.
-        g.FillRectangle(New SolidBrush(Me.BackColor), Me.DisplayRectangle)
+        Using backBrush As New SolidBrush(Me.BackColor)
+            g.FillRectangle(backBrush, Me.DisplayRectangle)
+        End Using
         ' Items paint in list order, so later items cover earlier ones. Mouse hit tests walk the
         ' list backwards so the topmost item wins.
         For Each item In _items
@@ -375,12 +388,16 @@ Public Class Multilabel
                 Case MultilabelItem.LabelType.WaitCircle
                     Dim curAlpha = 0
                     For i As Integer = 140 To 0 Step -5
-                        g.FillPie(New SolidBrush(Color.FromArgb(curAlpha, item.ForeColor2.R, item.ForeColor2.G, item.ForeColor2.B)), item.Rectangle, _curLoadAngleStart2 + i, 5)
+                        Using pieBrush As New SolidBrush(Color.FromArgb(curAlpha, item.ForeColor2.R, item.ForeColor2.G, item.ForeColor2.B))
+                            g.FillPie(pieBrush, item.Rectangle, _curLoadAngleStart2 + i, 5)
+                        End Using
                         curAlpha += 2
                     Next
                     curAlpha = 0
                     For i As Integer = 0 To 140 Step 5
-                        g.FillPie(New SolidBrush(Color.FromArgb(curAlpha, item.ForeColor.R, item.ForeColor.G, item.ForeColor.B)), item.Rectangle, _curLoadAngleStart + i, 5)
+                        Using pieBrush As New SolidBrush(Color.FromArgb(curAlpha, item.ForeColor.R, item.ForeColor.G, item.ForeColor.B))
+                            g.FillPie(pieBrush, item.Rectangle, _curLoadAngleStart + i, 5)
+                        End Using
                         curAlpha += 2
                     Next
                     ' Only an enabled WaitCircle keeps the animation alive. A paint that draws
@@ -406,6 +423,7 @@ Public Class Multilabel
 
         If _useSelfDoubleBuffer Then
             e.Graphics.DrawImageUnscaled(doubleBuffer, 0, 0)
+            g.Dispose()
         End If
     End Sub
 
@@ -424,7 +442,7 @@ Public Class Multilabel
         Else
             mes = g.MeasureString(s, f, textSize).Width
         End If
-        If mes < w Then Return s
+        If mes < w OrElse String.IsNullOrEmpty(s) Then Return s
 
         'Grr... Now see how many lines we need
         Dim curStart As Integer = 0
@@ -439,9 +457,9 @@ Public Class Multilabel
                 ' append after the loop adds nothing.
                 If i >= s.Length - 1 Then
                     If isFirstLine Then
-                        curWord = s.Substring(0, curStart).Trim & vbCrLf & s.Substring(curStart).Trim
+                        curWord = If(curStart > 0, s.Substring(0, curStart).Trim & vbCrLf & s.Substring(curStart).Trim, s.Trim)
                     Else
-                        curWord &= vbCrLf & s.Trim
+                        curWord &= vbCrLf & If(curStart > 0, s.Substring(0, curStart).Trim & vbCrLf & s.Substring(curStart).Trim, s.Trim)
                     End If
                     s = ""
 
