@@ -177,8 +177,10 @@ Public Class MultilabelItem
             Return _drawBorder
         End Get
         Set(ByVal value As Boolean)
-            ' Unlike the text, colour and font setters, this raises no Invalidate.
+            ' Like the text, colour and font setters, this raises Invalidate, of the whole control,
+            ' since the border's right and bottom lines fall just outside Rectangle.
             _drawBorder = value
+            RaiseEvent Invalidate(Me, New Invalidate_EventArgs(Rectangle, True))
         End Set
     End Property
 
