@@ -50,8 +50,7 @@ Public Class TextboxAuto
             Dim span As Single = 0
 
             ' Reading Handle creates the window handle if none exists yet.
-            Using g As Graphics = Graphics.FromHwnd(Me.Handle)
-                Dim sf As StringFormat = New StringFormat(StringFormat.GenericTypographic)
+            Using g As Graphics = Graphics.FromHwnd(Me.Handle), sf As StringFormat = New StringFormat(StringFormat.GenericTypographic)
                 Dim rect As Rectangle
 
                 'Get Rectangle of Texbox (for MeasureString)
