@@ -30,18 +30,25 @@ Public Class VerticalLine
         MyBase.OnForeColorChanged(e)
         ' A new brush replaces the old one so painting uses the current colour; the constructor
         ' creates the first pair.
+        If _foreBrush IsNot Nothing Then _foreBrush.Dispose()
         _foreBrush = New SolidBrush(Me.ForeColor)
         Me.Invalidate()
     End Sub
 
     Protected Overrides Sub OnBackColorChanged(e As EventArgs)
         MyBase.OnBackColorChanged(e)
+        If _backBrush IsNot Nothing Then _backBrush.Dispose()
         _backBrush = New SolidBrush(Me.BackColor)
         Me.Invalidate()
     End Sub
 
     Private _backBrush As SolidBrush = Nothing
     Private _foreBrush As SolidBrush = Nothing
+
+    Private Sub VerticalLine_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If _backBrush IsNot Nothing Then _backBrush.Dispose()
+        If _foreBrush IsNot Nothing Then _foreBrush.Dispose()
+    End Sub
 
     Sub New()
 
