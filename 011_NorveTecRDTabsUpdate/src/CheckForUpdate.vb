@@ -52,7 +52,9 @@ Public Class CheckForUpdate
             Dim Client As System.Net.WebClient
             Dim response As String
             Client = New System.Net.WebClient
-            response = Client.DownloadString(New System.Uri(updateURL + "?currentversion=" + majorVersion.ToString + "." + minorVersion.ToString + "." + patchLevel.ToString + "&silent=true&pf=" + platform.ToString))
+            Using Client
+                response = Client.DownloadString(New System.Uri(updateURL + "?currentversion=" + majorVersion.ToString + "." + minorVersion.ToString + "." + patchLevel.ToString + "&silent=true&pf=" + platform.ToString))
+            End Using
             If (response.Length > 0) Then
                 ' Expects "NewVersion 2.1.0", giving "2.1.0". A bare "NewVersion" makes index 1
                 ' throw, which the Catch turns into "".
