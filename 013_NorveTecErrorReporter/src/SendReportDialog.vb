@@ -6,6 +6,7 @@ Public Class SendReportDialog
     Private _appName As String = ""
     Private _appVersion As Version
     Private _thr As System.Threading.Thread = Nothing
+    Private _reportText As String = ""
 
     Private delUpdateLabel As New UpdateStatusLabelDelegate(AddressOf UpdateStatusLabel)
     Private delClose As New CloseWindowDelegate(AddressOf CloseWindow)
@@ -80,6 +81,7 @@ Public Class SendReportDialog
             Me.TopMost = False
             ' Paints the sending panel before the worker thread starts.
             Me.Refresh()
+            _reportText = CStr(IIf(Me.CheckBoxEmail.Checked, "PERMISSION TO EMAIL USER: " & Me.TextBoxEmail.Text & vbCrLf & vbCrLf, "")) & Me.TextBoxException.Text & vbCrLf & vbCrLf & "User Description:" & vbCrLf & Me.TextBoxUserDescription.Text
             _thr = New System.Threading.Thread(AddressOf Me.SendReportThread)
             _thr.Start()
         Catch
@@ -97,7 +99,7 @@ Public Class SendReportDialog
             Dim c As New Net.WebClient
             ' The whole report goes in the query string of a single GET request. The email line is
             ' prefixed only when the checkbox is ticked.
-            Dim res As String = c.DownloadString(_URL & "?a=" & System.Web.HttpUtility.UrlEncode(_appName) & "&v=" & System.Web.HttpUtility.UrlEncode(_appVersion.ToString) & "&e=" & System.Web.HttpUtility.UrlEncode(CStr(IIf(Me.CheckBoxEmail.Checked, "PERMISSION TO EMAIL USER: " & Me.TextBoxEmail.Text & vbCrLf & vbCrLf, "")) & Me.TextBoxException.Text & vbCrLf & vbCrLf & "User Description:" & vbCrLf & Me.TextBoxUserDescription.Text))
+            Dim res As String = c.DownloadString(_URL & "?a=" & System.Web.HttpUtility.UrlEncode(_appName) & "&v=" & System.Web.HttpUtility.UrlEncode(_appVersion.ToString) & "&e=" & System.Web.HttpUtility.UrlEncode(_reportText))
             ' The server answers "STATUS|details", and at least one '|' is required: "FAILURE|Disk
             ' full" shows "Disk full", while a bare "SUCCESS" counts as an invalid response (2).
             ' Status matching ignores case.
@@ -119,9 +121,9 @@ Public Class SendReportDialog
         Catch ex As Exception
             Me.Invoke(delUpdateLabel, "Failed to Send Error Report" & vbCrLf & "Details: Communications Failure (3): " & ex.Message)
         Finally
-            ' Runs after success, failure or abort, so the sending panel always ends in its
-            ' finished state.
-            Me.Invoke(delClose)
+            ' Runs after success or failure, so the sending panel ends in its finished state.
+            ' After an abort the form is closing, so nothing is invoked on it.
+            If (System.Threading.Thread.CurrentThread.ThreadState And System.Threading.ThreadState.AbortRequested) = 0 Then Me.Invoke(delClose)
         End Try
     End Sub
 
