@@ -44,6 +44,7 @@ Public Class Import
 
 		Using parser As New Microsoft.VisualBasic.FileIO.TextFieldParser(filename)
 			parser.SetDelimiters({":"})
+			parser.HasFieldsEnclosedInQuotes = False
 			While Not parser.EndOfData
 				' TextFieldParser splits on every colon, so the fields are joined back with ":"
 				' and the leading colon is dropped. Values that hold colons survive this way:
