@@ -3,10 +3,11 @@ Imports System.Runtime.InteropServices
 Public Class RDPScreenCap
     Public Shared Sub SnapshotToClipboard(p As NorveTec.TabPanel.Page)
         Try
-            Dim bmp As Bitmap = GetSnapshotOfTabPane(p)
-            If bmp IsNot Nothing Then
-                My.Computer.Clipboard.SetImage(bmp)
-            End If
+            Using bmp As Bitmap = GetSnapshotOfTabPane(p)
+                If bmp IsNot Nothing Then
+                    My.Computer.Clipboard.SetImage(bmp)
+                End If
+            End Using
         Catch ex As ExternalException
             System.Windows.Forms.MessageBox.Show("RD Tabs was unable to save a snapshot of the screen onto the clipboard.  The clipboard may be busy copying or pasting in another application at this time.  Please try again in a few moments.", "Cannot perform screen capture", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
@@ -30,26 +31,33 @@ Public Class RDPScreenCap
                 p.BringToFront()
                 ' Repainting after the page is docked makes the copy show its current content.
                 frmHelper.Refresh()
-                bmp = GetImage(p.CreateGraphics(), frmHelper.Width, frmHelper.Height, p.GetStatusBarHeight())
+                Using g As Graphics = p.CreateGraphics()
+                    bmp = GetImage(g, frmHelper.Width, frmHelper.Height, p.GetStatusBarHeight())
+                End Using
                 p.TerminalVisibility = False
                 frmHelper.Controls.Clear()
             Else
                 Dim parent As Control = p.Parent
                 ' Layout stays suspended until the page is back and docked again.
                 parent.SuspendLayout()
-                parent.Controls.Remove(p)
-                frmHelper.Size = CType(p, TabPanel.Page).GetPageGroupSize()
-                frmHelper.Location = New Point(0, 0)
-                frmHelper.Refresh()
-                frmHelper.Controls.Add(p)
-                p.BringToFront()
-                frmHelper.Refresh()
-                bmp = GetImage(p.CreateGraphics(), frmHelper.Width, frmHelper.Height, p.GetStatusBarHeight())
-                frmHelper.Controls.Clear()
-                parent.Controls.Add(p)
-                p.BringToFront()
-                p.Dock = DockStyle.Fill
-                parent.ResumeLayout()
+                Try
+                    parent.Controls.Remove(p)
+                    frmHelper.Size = CType(p, TabPanel.Page).GetPageGroupSize()
+                    frmHelper.Location = New Point(0, 0)
+                    frmHelper.Refresh()
+                    frmHelper.Controls.Add(p)
+                    p.BringToFront()
+                    frmHelper.Refresh()
+                    Using g As Graphics = p.CreateGraphics()
+                        bmp = GetImage(g, frmHelper.Width, frmHelper.Height, p.GetStatusBarHeight())
+                    End Using
+                Finally
+                    frmHelper.Controls.Clear()
+                    parent.Controls.Add(p)
+                    p.BringToFront()
+                    p.Dock = DockStyle.Fill
+                    parent.ResumeLayout()
+                End Try
             End If
         Catch
             Throw
@@ -66,19 +74,20 @@ Public Class RDPScreenCap
         ' The top yOffset rows are cut off: with w=800, h=600, yOffset=22 the bitmap is 800x578,
         ' copied from row 22 down.
         Dim bmp As New Bitmap(w, h - yOffset)
-        Dim mEmg As Graphics = Graphics.FromImage(bmp)
-        Dim formh As IntPtr = formg.GetHdc
-        Dim bmpDC As IntPtr = mEmg.GetHdc
-        Try
-            BitBlt.BitBlt(bmpDC, 0, 0, w, h - yOffset, formh, 0, yOffset, BitBlt.TernaryRasterOperations.SRCCOPY)
-            Return bmp
-        Catch
-            Throw
-        Finally
-            ' Both device contexts are released even if BitBlt fails. Each release is guarded so
-            ' one failure cannot skip the other.
-            Try : formg.ReleaseHdc(formh) : Catch : End Try
-            Try : mEmg.ReleaseHdc(bmpDC) : Catch : End Try
-        End Try
+        Using mEmg As Graphics = Graphics.FromImage(bmp)
+            Dim formh As IntPtr = formg.GetHdc
+            Dim bmpDC As IntPtr = mEmg.GetHdc
+            Try
+                BitBlt.BitBlt(bmpDC, 0, 0, w, h - yOffset, formh, 0, yOffset, BitBlt.TernaryRasterOperations.SRCCOPY)
+                Return bmp
+            Catch
+                Throw
+            Finally
+                ' Both device contexts are released even if BitBlt fails. Each release is guarded so
+                ' one failure cannot skip the other.
+                Try : formg.ReleaseHdc(formh) : Catch : End Try
+                Try : mEmg.ReleaseHdc(bmpDC) : Catch : End Try
+            End Try
+        End Using
     End Function
 End Class
