@@ -124,9 +124,14 @@ Public Class ThumbnailChooser
                 RemoveHandler DirectCast(item, ThumbnailItem).NeedRefocus, AddressOf Thumbnail_NeedRefocus
             End If
         Next
-        ' The keyboard selection field is not reset here, so it may still refer to a removed item.
-        ' The arrow key code copes with that through IndexOf returning -1.
+        ' The keyboard selection field is reset here, so it never refers to a removed item.
+        _keyboardSelectedItem = Nothing
+        Dim removed(Me.FlowLayoutPanelMain.Controls.Count - 1) As Control
+        Me.FlowLayoutPanelMain.Controls.CopyTo(removed, 0)
         Me.FlowLayoutPanelMain.Controls.Clear()
+        For Each c As Control In removed
+            If TypeOf c Is ThumbnailItem Then c.Dispose()
+        Next
     End Sub
 
     Private Sub Thumbnail_Clicked(ByVal sender As Object, ByVal e As EventArgs)
