@@ -160,7 +160,11 @@ Partial Public Class ConnectionPropertiesControl
         CheckBoxSerialPorts.Checked = prop.ResourceSerialPorts
         CheckBoxSmartCards.Checked = prop.ResourceSmartCards
         _selectedRedirectDrives = prop.ResourceDrivesList
-        _selectedRedirectDevices = prop.ResourceDevicesList
+        ' A copy, so picking devices and then cancelling leaves the entry's own list untouched.
+        _selectedRedirectDevices = New System.Collections.Specialized.StringCollection()
+        For Each device As String In prop.ResourceDevicesList
+            _selectedRedirectDevices.Add(device)
+        Next
         ' Before RDP 6.1 the saved clipboard setting is ignored and the box is always ticked.
         If Me.RDPVersion >= RDPVersionType.AX5 Then
             CheckBoxClipboard.Checked = prop.ResourceClipboard

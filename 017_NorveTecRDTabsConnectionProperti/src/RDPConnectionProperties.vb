@@ -1056,19 +1056,15 @@ Public Class RDPConnectionProperties
     <XmlElement("resourceDevicesList")> _
     Public Property ResourceDevicesList() As System.Collections.Specialized.StringCollection Implements IRDPConnectionProperties.ResourceDevicesList
         Get
-            ' Returns a fresh copy, so adding to the returned collection leaves the entry
-            ' unchanged; assign the property to change the list.
-            Return CopyResourceDevicesList(_resourceDevicesList)
+            ' Returns the entry's own collection, so items added to it, for example by the
+            ' XML serializer on load, stay with the entry.
+            Return _resourceDevicesList
         End Get
         Set(ByVal value As System.Collections.Specialized.StringCollection)
             ' Items are copied into the entry's own collection, so later changes to value
             ' don't reach it. Nothing sets the field to Nothing.
             If value IsNot Nothing Then
-                If _resourceDevicesList Is Nothing Then _resourceDevicesList = New System.Collections.Specialized.StringCollection()
-                _resourceDevicesList.Clear()
-                For Each p As String In value
-                    _resourceDevicesList.Add(p)
-                Next
+                _resourceDevicesList = CopyResourceDevicesList(value)
             Else
                 _resourceDevicesList = Nothing
             End If
