@@ -152,6 +152,7 @@ Public Class SelectRedirectDrives
             Thread.Sleep(5)
         End While
         pleaseWaitDlg.Hide()
+        pleaseWaitDlg.Dispose()
     End Sub
 #End Region
 
