@@ -253,6 +253,9 @@ Public Class Page
             End If
             ' New brushes are built and RedrawTabPanel is raised on every set, even when the hue
             ' is unchanged.
+            If _tabBrushNormal IsNot Brushes.Black Then _tabBrushNormal.Dispose()
+            If _tabBrushActive IsNot Brushes.Black Then _tabBrushActive.Dispose()
+            If _tabBrushHover IsNot Brushes.Black Then _tabBrushHover.Dispose()
             _tabBrushNormal = New SolidBrush(_tabColorNormal)
             _tabBrushActive = New SolidBrush(_tabColorActive)
             _tabBrushHover = New SolidBrush(_tabColorHover)
