@@ -445,6 +445,7 @@ Public Class PageGroupSplitter
                         newPageGroup.AddPage(te.ThisPage, True)
                     Else
                         Console.Error.WriteLine("Unable to create new tab in new pane.")
+                        Me.SetPanel1(currentPageGroup)
                         Exit Sub
                     End If
                 Else
