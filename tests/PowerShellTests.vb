@@ -85,8 +85,9 @@ Public Class PowerShellTests
             Assert.True(et.IsFinished)
             Assert.False(tm.ListViewRunning.Items.Contains(row))
             Assert.Contains(tm.ListViewStopped.Items.Cast(Of ScriptTaskManager.ListViewItemEngineThread), Function(i) i.Thread Is et)
-            ' The worker thread reports its own end too; wait for it before the UI form goes.
-            WaitFor(Function() finishedCount >= 2, 3000)
+            ' The stopped worker thread reports no second end; give it the time to try.
+            WaitFor(Function() finishedCount >= 2, 1000)
+            Assert.Equal(1, finishedCount)
         End Using
     End Sub
 

@@ -155,8 +155,8 @@ Public Class Engine
             If _code.Length > 0 Then
                 _thread = New Thread(New ThreadStart(AddressOf DoWork))
                 _startTime = Date.Now
-                _thread.Start()
                 AddToRunningThreadCollection(Me)
+                _thread.Start()
             Else
                 _startTime = Date.Now
                 _endTime = _startTime
@@ -191,9 +191,12 @@ Public Class Engine
                 _powerShell.Invoke(_input, _output)
                 ThreadCompleted()
             Catch ex As Exception
+                ' A pipeline stopped by Cancel has already been cleaned up there.
+                If _isCancelled AndAlso TypeOf ex Is PipelineStoppedException Then Return
                 ' When creating or running the pipeline throws, the result is just the exception
                 ' message. The error and warning streams are not read on this path.
                 _result = vbCrLf & ex.Message & vbCrLf
+                _hadErrors = True
                 ThreadCleanup()
             End Try
         End Sub
