@@ -44,13 +44,9 @@ Public Class GlobalVariables
     ''' <param name="key">String Key.</param>
     ''' <param name="value">Object value.</param>
     Public Sub AddOrUpdate(ByVal key As String, ByVal value As Object)
-        ' The key check and the write are separate steps. A key removed or added by another thread
-        ' in between makes Update or Add throw.
-        If _gv.ContainsKey(key) Then
-            Update(key, value)
-        Else
-            Add(key, value)
-        End If
+        ' The key check and the write happen in one step, so other threads adding or removing
+        ' the key cannot make this throw.
+        _gv.AddOrUpdate(key, value, Function(k As String, oldValue As Object) value)
     End Sub
 
     ''' <summary>
