@@ -69,7 +69,7 @@ Public Class RDTabsPSShim
     Public ReadOnly Property Version() As Version
         Get
             Dim v As Version = My.Application.Info.Version
-            Return New Version(v.Major, v.Minor, v.Revision, v.Build)
+            Return New Version(v.Major, v.Minor, v.Build, v.Revision)
         End Get
     End Property
 #End Region
