@@ -125,6 +125,7 @@ Public Class ScriptTaskManager
             sov.TextBoxOutput.SelectionStart = 0
             sov.TextBoxOutput.SelectionLength = 0
             sov.ShowDialog()
+            sov.Dispose()
             Exit For
         Next
     End Sub
