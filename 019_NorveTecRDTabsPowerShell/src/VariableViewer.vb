@@ -19,8 +19,8 @@ Public Class VariableViewer
             Dim item As Object = Enumerator.Current
 
             ' Key and Value are resolved late-bound from the boxed DictionaryEntry; a Nothing
-            ' value throws here.
-            Me.ListView1.Items.Add(New ListViewItemVariable(item.Key, item.Value.ToString))
+            ' value is shown as an empty string.
+            Me.ListView1.Items.Add(New ListViewItemVariable(item.Key, If(item.Value Is Nothing, String.Empty, item.Value.ToString)))
 
         Loop
 
