@@ -55,8 +55,12 @@ Public Class Automation : Inherits NorveTec.RDTabs.PowerShell.AutomationBase
 					tempPG = _manager.FindFirstPageGroup()
 				Case TabPaneAbsoluteLocation.ActiveTabPane
 					' The active page's group is used, so the new tab follows whichever pane has
-					' focus.
-					tempPG = _manager.ActivePage.MyParentPageGroup
+					' focus. With no tab open, the first pane is used, as for the menu's new tab.
+					If _manager.ActivePage IsNot Nothing Then
+						tempPG = _manager.ActivePage.MyParentPageGroup
+					Else
+						tempPG = _manager.FindFirstPageGroup()
+					End If
 				Case Else
 					Throw New PowerShellAutomationRuntimeException("Invalid value for TabPaneAbsoluteLocation.")
 			End Select
