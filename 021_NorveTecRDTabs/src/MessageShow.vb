@@ -130,6 +130,8 @@ Public Class MessageShow
                         'no break point, just insert our own
                         result = result + vbCrLf + text.Substring(0, 79).Trim
                         text = text.Substring(79).Trim
+                        breakat = 0
+                        NeedFirstCrLf = False
                     End If
                 End If
                 LastBreak = breakat
