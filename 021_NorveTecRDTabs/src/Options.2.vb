@@ -275,8 +275,8 @@ Partial Public Class Options
         CheckBoxShowNotificationSysKey.Checked = AppSettings.Settings.Properties.SysKey_ShowNotification
         ' The combo items hold the strings produced by KeyToString. When KeyToString returns
         ' Nothing, the raw Keys name is looked up instead. IIf evaluates all of its arguments, so
-        ' KeyToString runs twice here. IndexOf returns -1 when nothing matches, which leaves no
-        ' item selected.
+        ' KeyToString runs twice here. IndexOf returns -1 when nothing matches, and the first item
+        ' in the list is then selected.
         Try
             ComboBoxSysKeyFirstKeyStroke.SelectedIndex =
                 ComboBoxSysKeyFirstKeyStroke.Items.IndexOf(
@@ -284,6 +284,9 @@ Partial Public Class Options
                         KeyToString(AppSettings.Settings.Properties.SysKey_FirstKey.ToString) IsNot Nothing,
                         KeyToString(AppSettings.Settings.Properties.SysKey_FirstKey.ToString),
                         AppSettings.Settings.Properties.SysKey_FirstKey.ToString))
+            If ComboBoxSysKeyFirstKeyStroke.SelectedIndex < 0 Then
+                ComboBoxSysKeyFirstKeyStroke.SelectedIndex = 0
+            End If
         Catch ex As Exception
             ' Any exception while mapping the stored key falls back to the first item in the list.
             ComboBoxSysKeyFirstKeyStroke.SelectedIndex = 0
