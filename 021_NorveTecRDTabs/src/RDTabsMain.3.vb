@@ -96,12 +96,12 @@ Partial Public Class RDTabsMain
     End Sub
 
     ''' <summary>
-    ''' Bounds are compared strictly, so a point lying exactly on a screen edge, such as 0,0 on a
-    ''' screen whose top-left is 0,0, returns False.
+    ''' The left and top edges are inclusive, so a point such as 0,0 on a screen whose top-left
+    ''' is 0,0 returns True.
     ''' </summary>
     Public Function IsPointOnScreen(x As Integer, y As Integer) As Boolean
         For Each s As Screen In Screen.AllScreens
-            If x < s.Bounds.Right AndAlso x > s.Bounds.Left AndAlso y > s.Bounds.Top AndAlso y < s.Bounds.Bottom Then Return True
+            If x < s.Bounds.Right AndAlso x >= s.Bounds.Left AndAlso y >= s.Bounds.Top AndAlso y < s.Bounds.Bottom Then Return True
         Next
         Return False
     End Function
