@@ -76,11 +76,8 @@ Partial Public Class RDTabsMain
                 separatorPresent = True
             Next
         Catch ex As Exception
-            ' The error box appears only once a separator exists, i.e. when folders exist or a
-            ' favorite was already placed. An error before that point is silently dropped.
-            If separatorPresent Then
-                MessageBox.Show("An error occurred while loading your favorites.  The RDTabs configuration may be corrupt!  Details: " & ex.Message, "Error loading favorites", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            End If
+            ' The error box appears whenever loading favorites fails.
+            MessageBox.Show("An error occurred while loading your favorites.  The RDTabs configuration may be corrupt!  Details: " & ex.Message, "Error loading favorites", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' Runs on success and failure alike, so LastFavoritesRebuild moves forward even when
             ' loading threw.
@@ -387,16 +384,22 @@ Partial Public Class RDTabsMain
 
         Try
             searcher = New ManagementObjectSearcher("SELECT Name,PercentProcessorTime FROM Win32_PerfFormattedData_PerfOS_Processor")
-            ' isFirst turns True after the first processor, so ", " goes only between entries.
-            Dim isFirst As Boolean = False
-            For Each obj As ManagementObject In searcher.Get
-                If isFirst Then
-                    cpuSplitOutput.Append(", ")
-                Else
-                    isFirst = True
-                End If
-                cpuSplitOutput.Append(obj("Name").ToString & ":" & obj("PercentProcessorTime").ToString)
-            Next
+            Using searcher
+                ' isFirst turns True after the first processor, so ", " goes only between entries.
+                Dim isFirst As Boolean = False
+                Using results As ManagementObjectCollection = searcher.Get
+                    For Each obj As ManagementObject In results
+                        Using obj
+                            If isFirst Then
+                                cpuSplitOutput.Append(", ")
+                            Else
+                                isFirst = True
+                            End If
+                            cpuSplitOutput.Append(obj("Name").ToString & ":" & obj("PercentProcessorTime").ToString)
+                        End Using
+                    Next
+                End Using
+            End Using
         Catch
             cpuSplitOutput.Clear()
             cpuSplitOutput.Append("ERROR")
