@@ -505,7 +505,15 @@ Partial Public Class RDTabsMain
                 RemoveHandler DirectCast(item, ToolStripMenuItemWithPageRef).Click, AddressOf MenuItemIn_TabsToolStripMenuItem_Click
             End If
         Next
+        Dim cOldItems(Me.TabsToolStripMenuItem.DropDownItems.Count - 1) As System.Windows.Forms.ToolStripItem
+        Me.TabsToolStripMenuItem.DropDownItems.CopyTo(cOldItems, 0)
         Me.TabsToolStripMenuItem.DropDownItems.Clear()
+        For Each oldItem As System.Windows.Forms.ToolStripItem In cOldItems
+            If oldItem.GetType Is GetType(ToolStripMenuItemWithPageRef) Then
+                If oldItem.Image IsNot Nothing Then oldItem.Image.Dispose()
+                oldItem.Dispose()
+            End If
+        Next
 
         For Each cPage As Page In Me.TabManagerMain.SortedOpenPagesArray
             Dim cMenuItem As New ToolStripMenuItemWithPageRef()
@@ -517,11 +525,17 @@ Partial Public Class RDTabsMain
             If cPage.RDPRef IsNot Nothing Then
                 Select Case cPage.RDPRef.CurrentConnectionState
                     Case RDPConnectionState.Connecting
-                        cMenuItem.Image = New Drawing.Icon(cPage.RDPRef.StaticConnectingIcon, Me._iconSize).ToBitmap
+                        Using cSource As Drawing.Icon = cPage.RDPRef.StaticConnectingIcon, cIcon As New Drawing.Icon(cSource, Me._iconSize)
+                            cMenuItem.Image = cIcon.ToBitmap
+                        End Using
                     Case RDPConnectionState.Connected
-                        cMenuItem.Image = New Drawing.Icon(cPage.RDPRef.ConnectedIcon, Me._iconSize).ToBitmap
+                        Using cSource As Drawing.Icon = cPage.RDPRef.ConnectedIcon, cIcon As New Drawing.Icon(cSource, Me._iconSize)
+                            cMenuItem.Image = cIcon.ToBitmap
+                        End Using
                     Case Else
-                        cMenuItem.Image = New Drawing.Icon(cPage.RDPRef.DisconnectedIcon, Me._iconSize).ToBitmap
+                        Using cSource As Drawing.Icon = cPage.RDPRef.DisconnectedIcon, cIcon As New Drawing.Icon(cSource, Me._iconSize)
+                            cMenuItem.Image = cIcon.ToBitmap
+                        End Using
                 End Select
             End If
             If Me.TabManagerMain.IsThisPageActive(cPage) Then
@@ -531,7 +545,7 @@ Partial Public Class RDTabsMain
                     cMenuItem.Font = New System.Drawing.Font(cMenuItem.Font, Drawing.FontStyle.Bold)
                 Catch exc As ArgumentException
                     Try
-                        cMenuItem.Font = New System.Drawing.Font(System.Drawing.FontFamily.GenericSansSerif, 1.0F)
+                        cMenuItem.Font = New System.Drawing.Font(System.Drawing.FontFamily.GenericSansSerif, cMenuItem.Font.SizeInPoints)
                     Catch exc2 As ArgumentException
                         cMenuItem.Font = New System.Drawing.Font(System.Drawing.FontFamily.GenericMonospace, cMenuItem.Font.SizeInPoints)
                     End Try
