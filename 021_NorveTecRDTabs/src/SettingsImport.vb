@@ -44,7 +44,7 @@ Public Class SettingsImport
     Public Shared Sub ImportFromFile(ByVal filepath As String, ByVal mb As MessageShow, Optional ByVal overrideVersionMismatch As Boolean = Nothing)
         AppSettings.Settings.Save() ' Backup current settings before attempting import (in case a corrupted or zero-length file is imported which would mess everything up)
         Try
-            Dim fr As New System.IO.FileStream(filepath, IO.FileMode.Open)
+            Dim fr As New System.IO.FileStream(filepath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
             Dim xmlr As New System.Xml.XmlTextReader(fr)
             xmlr.XmlResolver = Nothing
             Try
@@ -96,8 +96,11 @@ Public Class SettingsImport
 
                 ' A declined confirmation or version warning leaves proceed False, so no property
                 ' is read or applied.
-                Do Until Not (proceed AndAlso xmlr.Read)
+                Dim readNext As Boolean = True
+                Do Until Not (proceed AndAlso (Not readNext OrElse xmlr.Read))
                     If xmlr.NodeType = XmlNodeType.Element Then
+                        Dim elemLine As Integer = xmlr.LineNumber
+                        Dim elemPos As Integer = xmlr.LinePosition
                         Try
                             Dim propName As String = xmlr.Name
                             ' Type.GetType returns Nothing when the name cannot be resolved. Types
@@ -127,7 +130,8 @@ Public Class SettingsImport
                                 Try
                                     AppSettings.Favorites.DefaultConnection = CType(ser.Deserialize(rsml), ConnectionProperties.RDPConnectionProperties)
                                 Catch ex As Exception
-                                    MsgBox(ex)
+                                    mb.Display("Deserialization failed on property ""DefaultConnection.""  Property value will not be imported. Details: " & ex.Message & vbNewLine & vbNewLine & "Attempting to continue...", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning, True)
+                                    finished_with_warnings = False
                                 End Try
                             ElseIf Not AppSettings.Settings.PropertyExists(propName) Then
                                 ' This throw is caught per property, so one unknown name yields a
@@ -220,6 +224,7 @@ Public Class SettingsImport
                             mb.Display("Unable to import property. Property will be ignored. Details: " & ex.Message & vbNewLine & vbNewLine & "Attempting to continue...", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning, True)
                             finished_with_warnings = False
                         End Try
+                        readNext = Not (xmlr.NodeType = XmlNodeType.Element AndAlso (xmlr.LineNumber <> elemLine OrElse xmlr.LinePosition <> elemPos))
                     End If
                 Loop
 
