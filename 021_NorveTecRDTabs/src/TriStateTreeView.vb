@@ -142,7 +142,7 @@ Public Class TriStateTreeView
     End Function
 
     Public Overloads Sub SetTristate(ByVal n As TreeNode, ByVal s As TriState)
-        If Not InternalSetChecked(n, s) Then
+        If InternalSetChecked(n, s) Then
             CheckNode(n, s)
             ChangeParent(n.Parent)
         End If
@@ -167,7 +167,7 @@ Public Class TriStateTreeView
         TVHT_TOLEFT = &H800
     End Enum
 
-    <StructLayout(LayoutKind.Sequential, Pack:=1)> _
+    <StructLayout(LayoutKind.Sequential)> _
     Public Structure TV_HITTESTINFO
         Public pt As Point
         Public flags As TVHT_Flags
