@@ -185,7 +185,7 @@ Imports FavoritesFolder = NorveTec.RDTabs.Favorites.FavoritesFolder
 		' The legacy key must be ready before the password decryption below.
 		ProtectedPasswordKey.InitializeLegacyKey()
 
-		Using fs As New FileStream(file, FileMode.Open)
+		Using fs As New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
 			Using reader As New XmlTextReader(fs)
 				' With no resolver, the reader fetches no external DTDs or entities named in
 				' the file.

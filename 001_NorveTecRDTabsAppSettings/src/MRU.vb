@@ -120,7 +120,7 @@ Public Class MRU
         Dim errorBuilder As StringBuilder = New StringBuilder()
 
         ' <setting name="MRUServers" serializeAs="Xml">
-        Using stream As FileStream = New FileStream(file, FileMode.Open)
+        Using stream As FileStream = New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
             Using settingsFile As XmlTextReader = New XmlTextReader(stream)
                 ' External DTDs and entities are not resolved.
                 settingsFile.XmlResolver = Nothing
