@@ -598,6 +598,7 @@ Public Class RemoteComputerInfoControl
                     tryAgain = True
                 End If
             End If
+            myNewComputerInput.Dispose()
         Loop While tryAgain
 
     End Sub
@@ -835,6 +836,7 @@ Public Class RemoteComputerInfoControl
             'Catches ERROR_CANCELLED, if the user decides *not* to elevate, or a failed start
             elevate = False
         End Try
+        myProcess.Dispose()
 
         ' Close is raised so the host can drop this non-elevated view after the elevated process
         ' starts.
