@@ -605,7 +605,9 @@ Public Class PageGroup
         LayoutTabs()
         Dim g As Graphics = e.Graphics
         Dim h As Integer = StripHeight
-        g.FillRectangle(New SolidBrush(Themes.Control), 0, 0, Me.Width, h)
+        Using stripBrush As New SolidBrush(Themes.Control)
+            g.FillRectangle(stripBrush, 0, 0, Me.Width, h)
+        End Using
         g.DrawLine(SystemPens.ControlDark, 0, h - 1, Me.Width, h - 1)
 
         Dim activeInApp As Boolean = False
@@ -641,7 +643,9 @@ Public Class PageGroup
             If TD_CloseIcon IsNot Nothing AndAlso Not closeRect.Contains(_hoverPoint) Then
                 g.DrawIcon(TD_CloseIcon, closeRect)
             Else
-                g.DrawImage(My.Resources.Crossout, closeRect)
+                Using crossout As Bitmap = My.Resources.Crossout
+                    g.DrawImage(crossout, closeRect)
+                End Using
             End If
         Next
 
