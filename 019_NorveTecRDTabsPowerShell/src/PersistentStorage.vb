@@ -46,13 +46,9 @@ Public Class PersistentStorage
     ''' <param name="key">String Key.</param>
     ''' <param name="value">String value.</param>
     Public Sub AddOrUpdate(ByVal key As String, ByVal value As String)
-        ' The check and the write are separate steps, so a concurrent add or remove of the same
-        ' key makes this throw.
-        If _ps.ContainsKey(key) Then
-            Update(key, value)
-        Else
-            Add(key, value)
-        End If
+        ' The key check and the write happen in one step, so other threads adding or removing
+        ' the key cannot make this throw.
+        _ps.AddOrUpdate(key, value, Function(k As String, oldValue As String) value)
     End Sub
 
     ''' <summary>
