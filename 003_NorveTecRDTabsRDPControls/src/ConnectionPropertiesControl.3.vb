@@ -514,6 +514,7 @@ Partial Public Class ConnectionPropertiesControl
                 Me.CheckBoxDiskDrives.Checked = False
             End If
         End If
+        srd.Dispose()
     End Sub
 
     Private Sub CheckBoxScaleToFit_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxScaleToFit.CheckedChanged, CheckBoxMaintainAspectRatio.CheckedChanged
