@@ -114,7 +114,7 @@ Public Class ImportFavorites
             ' Extensions are compared case-insensitively. Strings.Right returns the whole name
             ' when it is shorter than the count.
             If Strings.Right(OpenFileDialogImport.FileName, 6).ToUpper = ".RDTSF" Then
-                Dim oFileStream As FileStream = New FileStream(OpenFileDialogImport.FileName, FileMode.Open)
+                Dim oFileStream As FileStream = New FileStream(OpenFileDialogImport.FileName, FileMode.Open, FileAccess.Read)
                 Dim oBinaryReader As BinaryReader = New BinaryReader(oFileStream)
                 Try
                     ' Reads exactly as many bytes as the ASCII tag is long (ten) to identify the
