@@ -189,6 +189,18 @@ Public Class MainToolsTests
     End Sub
 
     <Fact>
+    Public Sub ScriptCreatesATabInTheActivePaneWithNoTabOpen()
+        Using f As RDTabsMain = StartMain()
+            f.CloseAllTabsAndTabPanesToolStripMenuItem.PerformClick()
+            WaitFor(Function() f.TabManagerMain.NumberOfOpenTabs = 0)
+            Dim run As Engine.EngineThread = Engine.ExecuteScriptCode("NewTabNoActive", "$RDTabs.Automation.CreateRDPTab([NorveTec.RDTabs.PowerShell.Enumerations.TabPaneAbsoluteLocation]::ActiveTabPane, [NorveTec.RDTabs.PowerShell.Enumerations.TabPaneRelativeLocation]::InCurrentTabPane)")
+            WaitFor(Function() run.IsFinished)
+            Assert.False(run.HadErrors, run.Result)
+            Assert.Equal(1, f.TabManagerMain.NumberOfOpenTabs)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ConnectionScriptRunsAfterConnect()
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
         listener.Start()
