@@ -81,4 +81,22 @@ Public Class QuickViewTests
 
         Assert.Same(b, DirectCast(clicked, ThumbnailItem).GetPage())
     End Sub
+
+    <Fact>
+    Public Sub EnterAfterAReloadWithNoActiveItemRaisesNoStaleThumbnail()
+        Dim pages As New List(Of ThumbnailChooser.QuickViewPage) From {
+            New ThumbnailChooser.QuickViewPage(New Page("a"), False), New ThumbnailChooser.QuickViewPage(New Page("b"), False)}
+        Dim chooser As New ThumbnailChooser(120, 90)
+        chooser.AddThumbnails(pages)
+        chooser.SetKeyboardSelectedItemToZerothItem()
+        chooser.Clear()
+        chooser.AddThumbnails(pages)
+        chooser.SetKeyboardSelectedItemToActiveItem()
+        Dim clicked As Object = Nothing
+        AddHandler chooser.ThumbnailClicked, Sub(sender, e) clicked = sender
+
+        chooser.PreProcessMessage(Message.Create(chooser.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero))
+
+        Assert.Null(clicked)
+    End Sub
 End Class
