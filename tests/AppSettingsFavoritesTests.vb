@@ -108,6 +108,7 @@ Public Class AppSettingsFavoritesTests
         DeleteConfigFiles("Favorites")
         Favorites.Collection.Clear()
         Favorites.Collection.Add(Favorite("Web", "web01", "", "s3cret"))
+        Favorites.Collection.Item(0).ResourceDevicesList = New System.Collections.Specialized.StringCollection From {"USB\Cam"}
         ' Earlier tests may have left folders behind.
         Favorites.Folders = New NorveTec.RDTabs.Favorites.FavoritesFolder(RDPConnectionProperties.GetDefaultRootPath()(0))
         Favorites.Folders.AddChild("Work")
@@ -120,6 +121,7 @@ Public Class AppSettingsFavoritesTests
         Assert.False(Favorites.InitialErrorLoading)
         Assert.Equal("web01", Favorites.Collection.Item(0).ServerName)
         Assert.Equal("s3cret", Favorites.Collection.Item(0).GetDecryptedPassword())
+        Assert.Equal({"USB\Cam"}, Favorites.Collection.Item(0).ResourceDevicesList.Cast(Of String)().ToArray())
         Assert.Equal("Work", Favorites.Folders.Child(0).FolderName)
     End Sub
 
