@@ -149,6 +149,19 @@ Public Class RDPPropertiesEditorTests
         End Using
         Assert.Equal("bob", original.UserName)
     End Sub
+
+    <Fact>
+    Public Sub CancelLeavesTheOriginalDeviceListAlone()
+        Dim original As New RDPConnectionProperties()
+        original.ResourceDevicesList = New Specialized.StringCollection From {"dev1"}
+        Using editor As New RDPPropertiesEditor(original, True, False, False)
+            editor.Show()
+            editor.EditorControl.PropertiesControl.SelectedRedirectDevices.Add("dev2")
+            editor.EditorControl.ButtonCancel.PerformClick()
+            Assert.Equal(DialogResult.Cancel, editor.DialogResult)
+        End Using
+        Assert.Equal({"dev1"}, original.ResourceDevicesList.Cast(Of String)().ToArray())
+    End Sub
 End Class
 
 Public Class CommandLineTests
