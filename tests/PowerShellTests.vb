@@ -117,15 +117,18 @@ Public Class PowerShellTests
     <Fact>
     Public Sub VariableViewerListsGlobalVariablesAndRemovesThem()
         RDTabsPSVariables.GlobalVariables.AddOrUpdate("viewerKey", 42)
+        RDTabsPSVariables.GlobalVariables.AddOrUpdate("nullKey", Nothing)
         Using v As New VariableViewer(RDTabsPSVariables.GlobalVariables.Dictionary, "Global Variables")
             Dim row As ListViewItem = v.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "viewerKey")
             Assert.Equal("42", row.SubItems(1).Text)
+            Assert.Equal("", v.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "nullKey").SubItems(1).Text)
             v.Show()
             row.Selected = True
             ModalAnswer.NextMessageBox(DialogResult.Yes)
             v.ButtonRemove.PerformClick()
             Assert.False(RDTabsPSVariables.GlobalVariables.Dictionary.ContainsKey("viewerKey"))
         End Using
+        RDTabsPSVariables.GlobalVariables.Remove("nullKey")
     End Sub
 
     <Fact>
