@@ -248,6 +248,23 @@ Public Class OptionsTests
         Assert.Equal(10, AppSettings.MRU.Servers.MRUList.Count)
         Assert.Equal("srv13", AppSettings.MRU.Servers.MRUList(0))
     End Sub
+
+    <Fact>
+    Public Sub OkWithAStoredFirstSysKeyNotInTheListTakesTheFirstListedKey()
+        ResetFavorites()
+        Dim before As Keys = AppSettings.Settings.Properties.SysKey_FirstKey
+        AppSettings.Settings.Properties.SysKey_FirstKey = Keys.F12
+        Try
+            Using frm As New Options()
+                frm.Show()
+                frm.ButtonOK.PerformClick()
+            End Using
+            Assert.Equal(Keys.RMenu, AppSettings.Settings.Properties.SysKey_FirstKey)
+        Finally
+            AppSettings.Settings.Properties.SysKey_FirstKey = before
+            AppSettings.Settings.Save()
+        End Try
+    End Sub
 End Class
 
 Public Class ConsoleAndAboutTests
