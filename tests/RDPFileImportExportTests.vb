@@ -60,6 +60,13 @@ Public Class RDPFileImportTests
     End Sub
 
     <Fact>
+    Public Sub QuotedProgramPathWithArgumentsIsKeptWhole()
+        Dim c = Import(New RDPConnectionProperties(), "alternate shell:s:""C:\Program Files\App\app.exe"" -x")
+        Assert.True(c.StartProgramAfterLogon)
+        Assert.Equal("""c:\program files\app\app.exe"" -x", c.StartProgramPath)
+    End Sub
+
+    <Fact>
     Public Sub MissingFileIsAnError()
         Using r As New Import(New RDPConnectionProperties())
             Assert.Throws(Of FileNotFoundException)(Sub() r.ImportSettings(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".rdp")))
