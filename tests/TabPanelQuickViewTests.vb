@@ -34,6 +34,19 @@ Public Class TabPanelTests
     End Sub
 
     <Fact>
+    Public Sub SplitWithNoNewTabKeepsTheGroup()
+        Dim s As PageGroupSplitter = PaneWith("a", "b")
+        Dim pg As PageGroup = CType(s.GetPanel1(), PageGroup)
+        Dim a As Page = pg.Pages(0), b As Page = pg.Pages(1)
+
+        pg.NewTabAndPaneToTheRight(Nothing)
+
+        Assert.False(s.IsSplit)
+        Assert.Same(pg, s.GetPanel1())
+        Assert.Equal(New Page() {a, b}, s.PagesInThisPageGroupSplitter.ToArray())
+    End Sub
+
+    <Fact>
     Public Sub ClosingEnqueuesTheTabButDetachingDoesNot()
         Dim s As PageGroupSplitter = PaneWith("a", "b")
         Dim pg As PageGroup = CType(s.GetPanel1(), PageGroup)
