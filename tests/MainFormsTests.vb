@@ -203,6 +203,20 @@ Public Class CommandLineTests
         Assert.Equal(17, AppSettings.Settings.Properties.MRULength)
         Assert.Equal(Keys.Scroll, AppSettings.Settings.Properties.SysKey_FirstKey)
     End Sub
+
+    <Fact>
+    Public Sub ImportReadsPropertiesWrittenWithoutWhitespace()
+        ResetFavorites()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "settings-compact.rdtas")
+        IO.File.WriteAllText(file, "<RDT_Settings Version=""1.0.0.0"" Timestamp=""0"" Computer=""c"" User=""u"">" &
+            "<MRULength Type=""System.Int32"" CDATA=""False"">17</MRULength>" &
+            "<TabTitleLength Type=""System.Int32"" CDATA=""False"">21</TabTitleLength></RDT_Settings>")
+        AppSettings.Settings.Properties.MRULength = 3
+        AppSettings.Settings.Properties.TabTitleLength = 5
+        Assert.True(New CommandLine(New ReadOnlyCollection(Of String)({"/import:" & file, "/V"})).ProcessCommandLine())
+        Assert.Equal(17, AppSettings.Settings.Properties.MRULength)
+        Assert.Equal(21, AppSettings.Settings.Properties.TabTitleLength)
+    End Sub
 End Class
 
 Public Class OptionsTests
