@@ -141,15 +141,15 @@ Partial Public Class ConnectionPropertiesControl
         ' The hue is not read from a control. _baseHue is saved as it stands.
         prop.TabColorHue = _baseHue
         'Desktop Size
-        If Decimal.ToInt32(NumericUpDownWidth.Value) >= 200 Then
+        If Decimal.ToInt32(NumericUpDownWidth.Value) >= RDPControl.MinScreenX Then
             prop.DesktopWidth = Decimal.ToInt32(NumericUpDownWidth.Value)
         Else
-            prop.DesktopWidth = 200
+            prop.DesktopWidth = RDPControl.MinScreenX
         End If
-        If Decimal.ToInt32(NumericUpDownHeight.Value) >= 200 Then
+        If Decimal.ToInt32(NumericUpDownHeight.Value) >= RDPControl.MinScreenY Then
             prop.DesktopHeight = Decimal.ToInt32(NumericUpDownHeight.Value)
         Else
-            prop.DesktopHeight = 200
+            prop.DesktopHeight = RDPControl.MinScreenY
         End If
         ' If neither radio button is checked, the mode falls back to RDPAutomatic.
         If RadioButtonCustomSize.Checked = True Then

@@ -54,18 +54,18 @@ Partial Public Class ConnectionPropertiesControl
         ' The size is clamped to 200 at the low end and to a version-dependent maximum at the high
         ' end. The prop object passed in is changed too. For example, 10000x5000 under RDP 6.1
         ' becomes 4096x2048.
-        If prop.DesktopWidth < 200 Then prop.DesktopWidth = 200
-        If prop.DesktopHeight < 200 Then prop.DesktopHeight = 200
+        If prop.DesktopWidth < RDPControl.MinScreenX Then prop.DesktopWidth = RDPControl.MinScreenX
+        If prop.DesktopHeight < RDPControl.MinScreenY Then prop.DesktopHeight = RDPControl.MinScreenY
         If Me.RDPVersion >= RDPVersionType.AX8 Then
-            If prop.DesktopWidth > 8192 Then prop.DesktopWidth = 8192
-            If prop.DesktopHeight > 8192 Then prop.DesktopHeight = 8192
+            If prop.DesktopWidth > RDPControl.MaxScreenX8 Then prop.DesktopWidth = RDPControl.MaxScreenX8
+            If prop.DesktopHeight > RDPControl.MaxScreenY8 Then prop.DesktopHeight = RDPControl.MaxScreenY8
         Else
             If Me.RDPVersion >= RDPVersionType.AX5 Then
-                If prop.DesktopWidth > 4096 Then prop.DesktopWidth = 4096
-                If prop.DesktopHeight > 2048 Then prop.DesktopHeight = 2048
+                If prop.DesktopWidth > RDPControl.MaxScreenX5 Then prop.DesktopWidth = RDPControl.MaxScreenX5
+                If prop.DesktopHeight > RDPControl.MaxScreenY5 Then prop.DesktopHeight = RDPControl.MaxScreenY5
             Else
-                If prop.DesktopWidth > 1600 Then prop.DesktopWidth = 1600
-                If prop.DesktopHeight > 1200 Then prop.DesktopHeight = 1200
+                If prop.DesktopWidth > RDPControl.MaxScreenX4 Then prop.DesktopWidth = RDPControl.MaxScreenX4
+                If prop.DesktopHeight > RDPControl.MaxScreenY4 Then prop.DesktopHeight = RDPControl.MaxScreenY4
             End If
         End If
         ' If the value is still outside the NumericUpDown range, the control's Maximum is used

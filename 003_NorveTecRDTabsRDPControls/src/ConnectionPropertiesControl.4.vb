@@ -169,8 +169,8 @@ Partial Public Class ConnectionPropertiesControl
             _rdpVersion = value
 
             ' The minimum is 200 for every version; only the maximum changes below.
-            NumericUpDownWidth.Minimum = 200
-            NumericUpDownHeight.Minimum = 200
+            NumericUpDownWidth.Minimum = RDPControl.MinScreenX
+            NumericUpDownHeight.Minimum = RDPControl.MinScreenY
 
             ' Every assignment of the version puts the gateway logon method back to the first
             ' entry.
@@ -200,14 +200,14 @@ Partial Public Class ConnectionPropertiesControl
             ' and below 5 allows 1600 x 1200. NumericUpDown pulls a current Value above a new
             ' Maximum down to it.
             If _rdpVersion >= Enums.RDPVersionType.AX8 Then
-                NumericUpDownWidth.Maximum = 8192
-                NumericUpDownHeight.Maximum = 8192
+                NumericUpDownWidth.Maximum = RDPControl.MaxScreenX8
+                NumericUpDownHeight.Maximum = RDPControl.MaxScreenY8
             ElseIf _rdpVersion >= Enums.RDPVersionType.AX5 Then
-                NumericUpDownWidth.Maximum = 4096
-                NumericUpDownHeight.Maximum = 2048
+                NumericUpDownWidth.Maximum = RDPControl.MaxScreenX5
+                NumericUpDownHeight.Maximum = RDPControl.MaxScreenY5
             Else
-                NumericUpDownWidth.Maximum = 1600
-                NumericUpDownHeight.Maximum = 1200
+                NumericUpDownWidth.Maximum = RDPControl.MaxScreenX4
+                NumericUpDownHeight.Maximum = RDPControl.MaxScreenY4
             End If
 
             'enable options for the supported versions

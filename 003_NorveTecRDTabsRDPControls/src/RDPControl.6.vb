@@ -193,14 +193,14 @@ Partial Public Class RDPControl
 
         ' An omitted width or height arrives as 0 and is raised to 200, as is any too-small window
         ' or tab; e.g. Custom with no size gives 200x200.
-        If width < 200 Then width = 200
-        If height < 200 Then height = 200
+        If width < MinScreenX Then width = MinScreenX
+        If height < MinScreenY Then height = MinScreenY
 
         ' Caps are 8192x8192 for RDP 8 and later, 4096x2048 for RDP 5 and later, and 1600x1200
         ' below that; e.g. a 5000x3000 tab under RDP 5 becomes 4096x2048.
         If RDPVersion >= Enums.RDPVersionType.AX8 Then
-            If width > 8192 Then width = 8192
-            If height > 8192 Then height = 8192
+            If width > MaxScreenX8 Then width = MaxScreenX8
+            If height > MaxScreenY8 Then height = MaxScreenY8
         ElseIf RDPVersion >= Enums.RDPVersionType.AX5 Then
             If width > MaxScreenX5 Then width = MaxScreenX5
             If height > MaxScreenY5 Then height = MaxScreenY5
