@@ -120,7 +120,7 @@ Partial Public Class RDPControl
 
         If AxMsRdpClientTerminal.Connected <= 0 Then
             TimerDisconnect.Stop()
-        ElseIf DateTime.Now > _startDisconnectTime.AddSeconds(120) Then
+        ElseIf DateTime.Now > _startDisconnectTime.AddSeconds(Enums.DISCONNECT_TIMEOUT) Then
             _unableToDisconnectException = True
 
             Throw New RDPRecoverableErrorException(
