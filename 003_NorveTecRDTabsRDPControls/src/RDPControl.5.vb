@@ -169,7 +169,7 @@ Partial Public Class RDPControl
 
 
             'Security Options Status Bar
-            If _RDPVersion >= 4 Then
+            If _RDPVersion >= Enums.RDPVersionType.AX4 Then
                 ' AdvancedSettings4 is only read at version 4 or higher. Anything older, or any
                 ' other auth level, is reported as legacy security.
                 If AxMsRdpClientTerminal.AdvancedSettings4.AuthenticationLevel = Enums.RDPAuthLevel.Require Then
@@ -197,12 +197,12 @@ Partial Public Class RDPControl
             End If
 
             ' Devices and clipboard are only reported at version 5 or higher.
-            If RDPVersion >= 5 AndAlso _areDevicesRedirected Then
+            If RDPVersion >= Enums.RDPVersionType.AX5 AndAlso _areDevicesRedirected Then
                 If anythingBefore Then ConnectionStatusBarRDP.ConnectionSharedResourcesText &= ", "
                 ConnectionStatusBarRDP.ConnectionSharedResourcesText &= "Devices"
                 anythingBefore = True
             End If
-            If RDPVersion >= 5 AndAlso AxMsRdpClientTerminal.AdvancedSettings6.RedirectClipboard Then
+            If RDPVersion >= Enums.RDPVersionType.AX5 AndAlso AxMsRdpClientTerminal.AdvancedSettings6.RedirectClipboard Then
                 If anythingBefore Then ConnectionStatusBarRDP.ConnectionSharedResourcesText &= ", "
                 ConnectionStatusBarRDP.ConnectionSharedResourcesText &= "Clipboard"
                 anythingBefore = True
@@ -324,7 +324,7 @@ Partial Public Class RDPControl
             Else
 
 
-                If RDPVersion >= 5 Then
+                If RDPVersion >= Enums.RDPVersionType.AX5 Then
 
                     stp.AppendLine("RDPControl.DoConnect: AX5 or greater.")
 
@@ -333,7 +333,7 @@ Partial Public Class RDPControl
                     stp.AppendLine("RDPControl.DoConnect: Raise RequestMiscApplicationSettings.")
                     RaiseEvent RequestMiscApplicationSettings(Me, appSettings)
 
-                    If _RDPVersion >= 6 Then
+                    If _RDPVersion >= Enums.RDPVersionType.AX6 Then
                         stp.AppendLine("RDPControl.DoConnect: Set AdvancedSettings6.PublicMode = Not appSettings.PublicModeDisabled.")
                         AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = Not appSettings.PublicModeDisabled
 

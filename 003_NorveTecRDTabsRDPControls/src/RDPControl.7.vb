@@ -33,7 +33,7 @@ Partial Public Class RDPControl
 
             ' RDP 6 and later use ConnectToAdministerServer. Older versions use
             ' ConnectToServerConsole from the same saved flag.
-            If RDPVersion >= 6 Then
+            If RDPVersion >= Enums.RDPVersionType.AX6 Then
                 AxMsRdpClientTerminal.AdvancedSettings7.ConnectToAdministerServer = _lastAXConnectionProperties.ConnectToConsole
             Else
                 AxMsRdpClientTerminal.AdvancedSettings2.ConnectToServerConsole = _lastAXConnectionProperties.ConnectToConsole
@@ -68,12 +68,12 @@ Partial Public Class RDPControl
             ElseIf _lastAXConnectionProperties.BitDepth = 15 Then
                 'Set color bit depth
                 AxMsRdpClientTerminal.ColorDepth = 15
-            ElseIf _lastAXConnectionProperties.BitDepth = 24 AndAlso _RDPVersion >= 2 Then
+            ElseIf _lastAXConnectionProperties.BitDepth = 24 AndAlso _RDPVersion >= Enums.RDPVersionType.AX2 Then
                 ' 24-bit needs RDP 2 or later and 32-bit needs RDP 5 or later. Any other value, or
                 ' a depth too high for the version, falls back to 16. For example, 32 at version 4
                 ' gives 16.
                 AxMsRdpClientTerminal.ColorDepth = 24
-            ElseIf _lastAXConnectionProperties.BitDepth = 32 AndAlso _RDPVersion >= 5 Then
+            ElseIf _lastAXConnectionProperties.BitDepth = 32 AndAlso _RDPVersion >= Enums.RDPVersionType.AX5 Then
                 AxMsRdpClientTerminal.ColorDepth = 32
             Else 'Default to 16 bit
                 AxMsRdpClientTerminal.ColorDepth = 16
@@ -107,7 +107,7 @@ Partial Public Class RDPControl
             _areDevicesRedirected = False
 
             'Devices and resources handled in Windows XP or later only
-            If RDPVersion >= 5 Then
+            If RDPVersion >= Enums.RDPVersionType.AX5 Then
                 ' PublicMode is always True here and is not taken from the saved settings.
                 AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = True
 
@@ -327,7 +327,7 @@ Partial Public Class RDPControl
             End If
 
             'GATEWAY settings
-            If RDPVersion >= 6 Then
+            If RDPVersion >= Enums.RDPVersionType.AX6 Then
                 ' If the control reports no gateway support, none of the gateway settings below
                 ' are written.
                 If AxMsRdpClientTerminal.TransportSettings2.GatewayIsSupported > 0 Then
@@ -434,7 +434,7 @@ Partial Public Class RDPControl
             AxMsRdpClientTerminal.AdvancedSettings2.Compress = Not _lastAXConnectionProperties.DisableCompression
 
             'Authentication
-            If _RDPVersion >= 4 Then
+            If _RDPVersion >= Enums.RDPVersionType.AX4 Then
                 'http://msdn.microsoft.com/en-us/library/aa382212.aspx
                 AxMsRdpClientTerminal.AdvancedSettings4.AuthenticationLevel = _lastAXConnectionProperties.AuthenticationLevel
             End If
@@ -461,7 +461,7 @@ Partial Public Class RDPControl
                 'For RDP 6+ and if TS Gateway is enabled set RDP gateway settings
                 'check if server name is blank
                 'validate gateway server name as well
-                If RDPVersion >= 6 AndAlso _lastAXConnectionProperties.TSGatewayEnabled Then
+                If RDPVersion >= Enums.RDPVersionType.AX6 AndAlso _lastAXConnectionProperties.TSGatewayEnabled Then
                     Try
                         ' A gateway server name is only required when auto-detect is off. A
                         ' failure here clears the remote server name that was just set, not the

@@ -636,7 +636,7 @@ Partial Public Class RDTabsMain
         If My.Application.RDPVersion <> RDPVersionType.NotAvailable Then
             TimerDetectLatestRDP.Stop()
 
-            If CInt(My.Application.RDPVersion) < 5 Then
+            If My.Application.RDPVersion < RDPVersionType.AX5 Then
                 MessageBox.Show("RD Tabs detected that the latest version of Microsoft's Remote Desktop Client is either not installed or may not be registered correctly on your computer.  Some RD Tabs features may not be available or may not work correctly as a result!  To fix this, simply ""repair"" the RD Tabs installation in Add/Remove Programs (Windows XP) or Programs and Features (Windows Vista).", "Older version of RDP detected", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 
