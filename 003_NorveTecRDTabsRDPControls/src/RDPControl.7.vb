@@ -62,18 +62,18 @@ Partial Public Class RDPControl
             DoAspectRatioWork()
 
             'Color Bit Depth
-            If _lastAXConnectionProperties.BitDepth = 8 Then
+            If _lastAXConnectionProperties.BitDepth = Enums.RDPColorDepth.EightBit Then
                 'Set color bit depth
                 AxMsRdpClientTerminal.ColorDepth = 8
-            ElseIf _lastAXConnectionProperties.BitDepth = 15 Then
+            ElseIf _lastAXConnectionProperties.BitDepth = Enums.RDPColorDepth.FifteenBit Then
                 'Set color bit depth
                 AxMsRdpClientTerminal.ColorDepth = 15
-            ElseIf _lastAXConnectionProperties.BitDepth = 24 AndAlso _RDPVersion >= Enums.RDPVersionType.AX2 Then
+            ElseIf _lastAXConnectionProperties.BitDepth = Enums.RDPColorDepth.TwentyFourBit AndAlso _RDPVersion >= Enums.RDPVersionType.AX2 Then
                 ' 24-bit needs RDP 2 or later and 32-bit needs RDP 5 or later. Any other value, or
                 ' a depth too high for the version, falls back to 16. For example, 32 at version 4
                 ' gives 16.
                 AxMsRdpClientTerminal.ColorDepth = 24
-            ElseIf _lastAXConnectionProperties.BitDepth = 32 AndAlso _RDPVersion >= Enums.RDPVersionType.AX5 Then
+            ElseIf _lastAXConnectionProperties.BitDepth = Enums.RDPColorDepth.ThirtyTwoBit AndAlso _RDPVersion >= Enums.RDPVersionType.AX5 Then
                 AxMsRdpClientTerminal.ColorDepth = 32
             Else 'Default to 16 bit
                 AxMsRdpClientTerminal.ColorDepth = 16
