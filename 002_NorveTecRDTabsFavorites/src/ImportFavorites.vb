@@ -293,11 +293,11 @@ Public Class ImportFavorites
                         ' becomes level 2.
                         Select Case item.SubItems(7).Text
                             Case "Legacy RDP"
-                                newFavorite.AuthenticationLevel = 0
+                                newFavorite.AuthenticationLevel = RDPAuthLevel.None
                             Case "Require TLS"
-                                newFavorite.AuthenticationLevel = 1
+                                newFavorite.AuthenticationLevel = RDPAuthLevel.Require
                             Case Else
-                                newFavorite.AuthenticationLevel = 2
+                                newFavorite.AuthenticationLevel = RDPAuthLevel.Attempt
                         End Select
 
                         _favoritesList.Add(newFavorite)
