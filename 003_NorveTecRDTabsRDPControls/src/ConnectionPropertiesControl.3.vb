@@ -42,7 +42,7 @@ Partial Public Class ConnectionPropertiesControl
         If _baseHue > -1 Then
             ' A hue of -1 or lower means no tab colour. Otherwise saturation 98 and lightness 76
             ' give the pastel tab shade.
-            AvianButtonTabColor.BackColor = Themes.HSLToColor(_baseHue, 98, 76)
+            AvianButtonTabColor.BackColor = Themes.HSLToColor(_baseHue, Themes.HSL_TAB_SATURATION, Themes.HSL_TAB_LIGHTNESS_NORMAL)
             AvianButtonTabColor.BackColorGray = Themes.Control
         Else
             AvianButtonTabColor.BackColor = Themes.ControlDark3

@@ -24,7 +24,7 @@ Public Class TabColorHueSelector
             ' Maps each pixel column to a hue from 0 to 360; at the designed width of 360, column
             ' 180 gets hue 180.
             Dim Hue As Integer = CInt(Math.Round(360 / LastSize.Width * ix, MidpointRounding.AwayFromZero))
-            Using bruh As New SolidBrush(Themes.HSLToColor(Hue, 98, 76))
+            Using bruh As New SolidBrush(Themes.HSLToColor(Hue, Themes.HSL_TAB_SATURATION, Themes.HSL_TAB_LIGHTNESS_NORMAL))
             ' Each stripe is CInt(width / 360) + 1 wide (2 px at width 360), overlapping the next
             ' so no gaps show.
             g.FillRectangle(bruh, ix, 0, CInt(LastSize.Width / 360) + 1, LastSize.Height)
@@ -34,8 +34,8 @@ Public Class TabColorHueSelector
     End Sub
 
     Private Sub TrackBarHue_ValueChanged(sender As Object, e As EventArgs) Handles TrackBarHue.ValueChanged
-        LabelHueNormal.BackColor = Themes.HSLToColor(TrackBarHue.Value, 98, 76)
-        LabelHueLight.BackColor = Themes.HSLToColor(TrackBarHue.Value, 98, 94)
+        LabelHueNormal.BackColor = Themes.HSLToColor(TrackBarHue.Value, Themes.HSL_TAB_SATURATION, Themes.HSL_TAB_LIGHTNESS_NORMAL)
+        LabelHueLight.BackColor = Themes.HSLToColor(TrackBarHue.Value, Themes.HSL_TAB_SATURATION, Themes.HSL_TAB_LIGHTNESS_ACTIVE)
         ' Each handler sets the other only when they differ, which ends the slider/number-box
         ' round trip after one step.
         If NumericUpDownHue.Value <> TrackBarHue.Value Then NumericUpDownHue.Value = TrackBarHue.Value

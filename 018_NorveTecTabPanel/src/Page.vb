@@ -247,9 +247,9 @@ Public Class Page
             Else
                 ' All three colours share the hue and saturation and differ only in lightness:
                 ' active is lightest, hover is in between, and normal is darkest.
-                _tabColorNormal = Themes.HSLToColor(_tabColorHue, 98, 76)
-                _tabColorActive = Themes.HSLToColor(_tabColorHue, 98, 94)
-                _tabColorHover = Themes.HSLToColor(_tabColorHue, 98, 90)
+                _tabColorNormal = Themes.HSLToColor(_tabColorHue, Themes.HSL_TAB_SATURATION, Themes.HSL_TAB_LIGHTNESS_NORMAL)
+                _tabColorActive = Themes.HSLToColor(_tabColorHue, Themes.HSL_TAB_SATURATION, Themes.HSL_TAB_LIGHTNESS_ACTIVE)
+                _tabColorHover = Themes.HSLToColor(_tabColorHue, Themes.HSL_TAB_SATURATION, Themes.HSL_TAB_LIGHTNESS_HOVER)
             End If
             ' New brushes are built and RedrawTabPanel is raised on every set, even when the hue
             ' is unchanged.
