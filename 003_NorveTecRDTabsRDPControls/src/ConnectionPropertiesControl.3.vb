@@ -531,7 +531,7 @@ Partial Public Class ConnectionPropertiesControl
         End If
     End Sub
 
-    Private Sub LabelPW_Click(sender As Object, e As EventArgs) Handles LabelPW.DoubleClick
+    Private Sub LabelPW_DoubleClick(sender As Object, e As EventArgs) Handles LabelPW.DoubleClick
         ' The password is only revealed on a double-click while Ctrl and Shift are both held.
         If My.Computer.Keyboard.CtrlKeyDown AndAlso My.Computer.Keyboard.ShiftKeyDown Then
             Dim rp As New RevealPassword With {.Password = TextBoxPassword.Text}

@@ -1047,9 +1047,4 @@ Partial Public Class ConnectionPropertiesControl
         TimerDoConnect.Stop()
         RaiseDoConnect(Me, EventArgs.Empty)
     End Sub
-
-    Private Sub LabelPW_Click_1(sender As Object, e As EventArgs) _
-        Handles LabelPW.Click
-
-    End Sub
 End Class

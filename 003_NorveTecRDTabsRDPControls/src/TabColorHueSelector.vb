@@ -3,7 +3,7 @@ Imports NorveTec.RDTabs.Display
 Public Class TabColorHueSelector
 
 
-    Private Sub PanelGradientPaint(sendar As Object, e As System.Windows.Forms.PaintEventArgs) Handles PanelGradient.Paint
+    Private Sub PanelGradient_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles PanelGradient.Paint
         ' Static locals keep the buffer between paints, so it is reallocated only when the panel's
         ' size changes.
         Static Buffer As BufferedGraphicsContext = BufferedGraphicsManager.Current

@@ -16,7 +16,7 @@ Public Class ProfileCleaner
 
 #End Region
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ProfileCleaner_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' If this form is wider than the current working area, set its width to the working area width minus a 25-pixel margin
         If My.Computer.Screen.WorkingArea.Width < Me.Width Then
             ' For example, a working area 800 pixels wide gives a form width of 775.

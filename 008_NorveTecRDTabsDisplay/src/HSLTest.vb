@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 
 Public Class HSLTest
 
-    Private Sub TrackBarHue_Scroll(sender As Object, e As EventArgs) Handles _
+    Private Sub TrackBars_Scroll(sender As Object, e As EventArgs) Handles _
             TrackBarHue.Scroll, TrackBarSaturation.Scroll, TrackBarLightness.Scroll
         ' One handler serves all three sliders. The label shows the colour read back as HSL, for
         ' comparison with the slider values.

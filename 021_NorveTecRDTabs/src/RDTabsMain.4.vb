@@ -497,10 +497,9 @@ Partial Public Class RDTabsMain
 #End Region
 
     ''' <summary>
-    ''' Although named Paint, this handles SizeChanged and keeps every toolbar control at the top
-    ''' and full toolbar height.
+    ''' Keeps every toolbar control at the top and full toolbar height.
     ''' </summary>
-    Private Sub FlowLayoutPanelToolbar_Paint(ByVal sender As Object, ByVal e As System.EventArgs) Handles FlowLayoutPanelToolbar.SizeChanged
+    Private Sub FlowLayoutPanelToolbar_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FlowLayoutPanelToolbar.SizeChanged
         Dim fieldControl As Control
         For Each fieldControl In Me.FlowLayoutPanelToolbar.Controls
             fieldControl.Top = 0
