@@ -265,7 +265,7 @@ Public Class MainProgramTests
                 MainToolsTests.WaitFor(Function() f.TabManagerMain.NumberOfOpenTabs = 2)
                 Assert.Equal("127.0.0.1", f.TabManagerMain.ActivePage.Name)
             Finally
-                app.EXIT_RD_TABS(False)
+                app.ExitRDTabs(False)
             End Try
         End Using
     End Sub

@@ -214,12 +214,12 @@ Public Class ImportFavorites
                     End Try
                 End Try
             ElseIf Strings.Right(OpenFileDialogImport.FileName, 4).ToUpper = ".XML" Then
-                Dim xmlReader As StreamReader = New StreamReader(OpenFileDialogImport.FileName)
+                Dim fileReader As StreamReader = New StreamReader(OpenFileDialogImport.FileName)
                 Try
                     Dim oXmlSerializer As New XmlSerializer(GetType(FavoritesExportable))
                     Dim oFavoritesExportable As New FavoritesExportable()
 
-                    oFavoritesExportable = DirectCast(oXmlSerializer.Deserialize(xmlReader), FavoritesExportable)
+                    oFavoritesExportable = DirectCast(oXmlSerializer.Deserialize(fileReader), FavoritesExportable)
                     If oFavoritesExportable.DeserializedExportVersion <> "XML00002" Then
                         Throw New ExportVersionMismatchException(oFavoritesExportable.DeserializedExportVersion)
                     Else
@@ -240,7 +240,7 @@ Public Class ImportFavorites
                     Throw
                 Finally
                     Try
-                        xmlReader.Close()
+                        fileReader.Close()
                     Catch
 
                     End Try
@@ -248,10 +248,10 @@ Public Class ImportFavorites
             ElseIf Strings.Right(OpenFileDialogImport.FileName, 7).ToUpper = ".RTFAVS" Then
                 ' This format replaces _favoritesList with the deserialized object rather than
                 ' filling the existing one.
-                Dim reader As XmlSerializer = New XmlSerializer(GetType(Favorites))
+                Dim serializer As XmlSerializer = New XmlSerializer(GetType(Favorites))
                 Dim file As StreamReader = New StreamReader(OpenFileDialogImport.FileName)
                 Try
-                    _favoritesList = reader.Deserialize(file)
+                    _favoritesList = serializer.Deserialize(file)
                 Finally
                     file.Close()
                 End Try

@@ -11,20 +11,20 @@ Module Utility
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function StrToKey(str As String, size As Integer) As Byte()
-        Dim [sByte](size - 1) As Byte
+        Dim bytes(size - 1) As Byte
         ''' Fill the array from the string
-        For i As Integer = 0 To [sByte].Length - 1
+        For i As Integer = 0 To bytes.Length - 1
             ' Characters past size are dropped, so "abcdef" with size 4 keeps "abcd".
             If i < str.Length Then
                 ' CByte throws an OverflowException for any character code above 255.
-                [sByte](i) = CByte(Asc(str(i)))
+                bytes(i) = CByte(Asc(str(i)))
             Else
                 ' Short strings are padded, so "ab" with size 4 gives 97, 98, 69, 69.
-                [sByte](i) = CByte(Asc("E"))
+                bytes(i) = CByte(Asc("E"))
             End If
         Next
 
         ''' Return the byte array
-        Return [sByte]
+        Return bytes
     End Function
 End Module

@@ -88,12 +88,12 @@ Partial Public Class RDPControl : Inherits System.Windows.Forms.UserControl : Im
                     debugLog.AppendLine("RDPControl.Reset: RDP control is connected.  Attempting disconnect.")
                     DoDisconnect()
                     ' This loop has no timeout of its own. It ends only when Connected drops to
-                    ' zero or when _unableToDisconnectException becomes True. DoEvents must stay
+                    ' zero or when _disconnectTimedOut becomes True. DoEvents must stay
                     ' in the loop, because disconnect events are handled only while messages are
                     ' pumped.
                     While AxMsRdpClientTerminal.Connected > 0
                         System.Windows.Forms.Application.DoEvents()
-                        If _unableToDisconnectException Then
+                        If _disconnectTimedOut Then
                             ' This is caught below and wrapped again with the breadcrumb log, so
                             ' callers see it as the inner exception.
                             Throw New RDPRecoverableErrorException(New RDPDisconnectionTimeoutException("The system timed out while waiting for the RDP ActiveX control to properly disconnect and clean up resources."), Me)
@@ -248,10 +248,10 @@ Partial Public Class RDPControl : Inherits System.Windows.Forms.UserControl : Im
         If IsConnected Then
             DoDisconnect()
             ' As in Reset, the loop exits when IsConnected turns False while DoEvents pumps
-            ' messages, or when _unableToDisconnectException becomes True.
+            ' messages, or when _disconnectTimedOut becomes True.
             While IsConnected
                 System.Windows.Forms.Application.DoEvents()
-                If _unableToDisconnectException Then Exit While
+                If _disconnectTimedOut Then Exit While
                 Threading.Thread.Sleep(10)
             End While
         End If

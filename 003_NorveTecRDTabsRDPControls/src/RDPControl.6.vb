@@ -121,7 +121,7 @@ Partial Public Class RDPControl
         If AxMsRdpClientTerminal.Connected <= 0 Then
             TimerDisconnect.Stop()
         ElseIf DateTime.Now > _startDisconnectTime.AddSeconds(Enums.DISCONNECT_TIMEOUT) Then
-            _unableToDisconnectException = True
+            _disconnectTimedOut = True
 
             Throw New RDPRecoverableErrorException(
                 New RDPDisconnectionTimeoutException("The system timed out while waiting for the RDP ActiveX control to properly disconnect and clean up resources."),

@@ -426,9 +426,9 @@ Partial Public Class RDPControl
     Private Sub ButtonImport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonImport.Click
         ' The import dialog starts from the current settings and applies its result only on
         ' OK; cancelling leaves the dialog and the stored properties unchanged.
-        Dim ip As New RDPFile.Import(GetPropertiesFromConnectToDialog())
-        If ip.ShowDialog = DialogResult.OK Then
-            SetConnectToDialogFromProperties(ip.ConnectionProperties)
+        Dim rdpImport As New RDPFile.Import(GetPropertiesFromConnectToDialog())
+        If rdpImport.ShowDialog = DialogResult.OK Then
+            SetConnectToDialogFromProperties(rdpImport.ConnectionProperties)
         End If
     End Sub
 

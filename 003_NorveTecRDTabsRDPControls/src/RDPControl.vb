@@ -62,7 +62,7 @@ Partial Class RDPControl
 	Private _threadLaunchRemoteComputerInfoServer As String
 	Private _threadLaunchRemoteComputerInfoPort As Integer
 	Private _startDisconnectTime As DateTime
-	Private _unableToDisconnectException As Boolean
+	Private _disconnectTimedOut As Boolean
 	Private _disableMRUUpdating As Boolean
 	Private _changeDisplayNameControl As ChangeDisplayName
 	Private _terminalVisibility As Boolean

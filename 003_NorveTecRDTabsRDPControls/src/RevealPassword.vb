@@ -2,7 +2,7 @@ Imports Microsoft.Win32
 
 Public Class RevealPassword
     'Get the System Service event so we can trap the password form becoming active
-    Private _sseh As SessionSwitchEventHandler = Nothing
+    Private _sessionSwitchHandler As SessionSwitchEventHandler = Nothing
 
     Private Sub SysEventCheck(ByVal sender As Object, ByVal e As SessionSwitchEventArgs)
         Select Case e.Reason
@@ -31,16 +31,16 @@ Public Class RevealPassword
         ' handler that would otherwise keep the form alive.
         components.Add(New Disposer(AddressOf OnDispose))
 
-        _sseh = New SessionSwitchEventHandler(AddressOf SysEventCheck)
+        _sessionSwitchHandler = New SessionSwitchEventHandler(AddressOf SysEventCheck)
         AddHandler SystemEvents.SessionSwitch, AddressOf SysEventCheck
     End Sub
 
     Private Sub OnDispose(disposing As Boolean)
-        If _sseh IsNot Nothing Then
+        If _sessionSwitchHandler IsNot Nothing Then
             ' A new delegate to the same method compares equal, so this removes the handler added
-            ' in New; _sseh only marks it attached.
+            ' in New; _sessionSwitchHandler only marks it attached.
             RemoveHandler SystemEvents.SessionSwitch, AddressOf SysEventCheck
-            _sseh = Nothing
+            _sessionSwitchHandler = Nothing
         End If
     End Sub
 

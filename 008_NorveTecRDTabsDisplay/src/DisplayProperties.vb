@@ -10,15 +10,15 @@ Public Class DisplayProperties
     Private Shared Sub CalculateDPI()
         ' A small form placed off screen is shown only to read the DPI of its Graphics. The
         ' Finally block closes it even if reading fails.
-        Dim hdcForm As New GraphicsProxy()
+        Dim dpiProbeForm As New GraphicsProxy()
         Dim gForm As Graphics = Nothing
         Try
 
-            hdcForm.Location = New Point(-1000, -1000)
-            hdcForm.Width = 10
-            hdcForm.Height = 10
-            hdcForm.Show()
-            gForm = hdcForm.GetGraphics()
+            dpiProbeForm.Location = New Point(-1000, -1000)
+            dpiProbeForm.Width = 10
+            dpiProbeForm.Height = 10
+            dpiProbeForm.Show()
+            gForm = dpiProbeForm.GetGraphics()
             ' 96 DPI is the 100% baseline, so 144 DPI gives 1.5 and 120 DPI gives 1.25.
             scaleFactorX = (gForm.DpiX / 96)
             scaleFactorY = (gForm.DpiY / 96)
@@ -27,8 +27,8 @@ Public Class DisplayProperties
             If gForm IsNot Nothing Then
                 gForm.Dispose()
             End If
-            hdcForm.Close()
-            hdcForm.Dispose()
+            dpiProbeForm.Close()
+            dpiProbeForm.Dispose()
 
         End Try
 

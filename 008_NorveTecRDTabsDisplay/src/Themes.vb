@@ -28,7 +28,7 @@ Public Class Themes
   ''' <summary>
   ''' Built once and shared, so every caller gets the same Icon instance.
   ''' </summary>
-  Private Shared _blackIcon As Object = GenerateBlankIcon()
+  Private Shared _blankIcon As Object = GenerateBlankIcon()
 
   Private Shared Function GenerateBlankIcon() As Icon
     Dim bmp As New Bitmap(16, 16)
@@ -274,7 +274,7 @@ Public Class Themes
 
   Public Shared ReadOnly Property BlankIcon As Icon
     Get
-      Return CType(_blackIcon, Icon)
+      Return CType(_blankIcon, Icon)
     End Get
   End Property
 #End Region

@@ -435,31 +435,31 @@ Public Class Multilabel
         ' A very large proposed size keeps the measuring call from wrapping on its own, so it
         ' reports single-line width.
         Static textSize As Size = New Size(20000, 10000)
-        Dim mes As Integer = 0
+        Dim textWidth As Integer = 0
 
         If trm = TextRenderingMode.Forms Then
-            mes = TextRenderer.MeasureText(s, f, textSize, flags).Width
+            textWidth = TextRenderer.MeasureText(s, f, textSize, flags).Width
         Else
-            mes = g.MeasureString(s, f, textSize).Width
+            textWidth = g.MeasureString(s, f, textSize).Width
         End If
-        If mes < w OrElse String.IsNullOrEmpty(s) Then Return s
+        If textWidth < w OrElse String.IsNullOrEmpty(s) Then Return s
 
         'Grr... Now see how many lines we need
-        Dim curStart As Integer = 0
-        Dim curWord As String = ""
+        Dim lastFittingBreak As Integer = 0
+        Dim wrappedText As String = ""
         Dim isFirstLine As Boolean = True
 
         ' Each pass cuts one line off the front of s and measures the rest. Example: w=100, "aaa
         ' bbb ccc" with "aaa bbb" at 90 and the whole at 130 gives "aaa bbb" CRLF "ccc".
-        Do While mes >= w
+        Do While textWidth >= w
             For i As Integer = 1 To s.Length
                 ' Near the end of the remainder, what is left is appended and s is cleared, so the
                 ' append after the loop adds nothing.
                 If i >= s.Length - 1 Then
                     If isFirstLine Then
-                        curWord = If(curStart > 0, s.Substring(0, curStart).Trim & vbCrLf & s.Substring(curStart).Trim, s.Trim)
+                        wrappedText = If(lastFittingBreak > 0, s.Substring(0, lastFittingBreak).Trim & vbCrLf & s.Substring(lastFittingBreak).Trim, s.Trim)
                     Else
-                        curWord &= vbCrLf & If(curStart > 0, s.Substring(0, curStart).Trim & vbCrLf & s.Substring(curStart).Trim, s.Trim)
+                        wrappedText &= vbCrLf & If(lastFittingBreak > 0, s.Substring(0, lastFittingBreak).Trim & vbCrLf & s.Substring(lastFittingBreak).Trim, s.Trim)
                     End If
                     s = ""
 
@@ -469,37 +469,37 @@ Public Class Multilabel
                 ' Cuts keep the space at the start of the new remainder. The scan starts at index
                 ' 1 so that space is not taken as a break, and Trim drops it from the output line.
                 If s.Chars(i) = " " Then
-                    Dim messhort As Integer = 0
+                    Dim prefixWidth As Integer = 0
 
                     If trm = TextRenderingMode.Forms Then
-                        messhort = TextRenderer.MeasureText(s.Substring(0, i), f, textSize, flags).Width
+                        prefixWidth = TextRenderer.MeasureText(s.Substring(0, i), f, textSize, flags).Width
                     Else
-                        messhort = g.MeasureString(s.Substring(0, i), f, textSize).Width
+                        prefixWidth = g.MeasureString(s.Substring(0, i), f, textSize).Width
                     End If
 
-                    If messhort < w Then
-                        curStart = i
+                    If prefixWidth < w Then
+                        lastFittingBreak = i
                     Else
                         ' If no earlier space fit, the break falls at this space anyway, so a
                         ' single long word yields a line wider than w.
-                        If curStart > 0 Then
+                        If lastFittingBreak > 0 Then
                             If isFirstLine Then
-                                curWord = s.Substring(0, curStart).Trim
+                                wrappedText = s.Substring(0, lastFittingBreak).Trim
                                 isFirstLine = False
                             Else
-                                curWord &= vbCrLf & s.Substring(0, curStart).Trim
+                                wrappedText &= vbCrLf & s.Substring(0, lastFittingBreak).Trim
                             End If
-                            s = s.Substring(curStart)
-                            curStart = 0
+                            s = s.Substring(lastFittingBreak)
+                            lastFittingBreak = 0
                         Else
                             If isFirstLine Then
-                                curWord = s.Substring(0, i).Trim
+                                wrappedText = s.Substring(0, i).Trim
                                 isFirstLine = False
                             Else
-                                curWord &= vbCrLf & s.Substring(0, i).Trim
+                                wrappedText &= vbCrLf & s.Substring(0, i).Trim
                             End If
                             s = s.Substring(i)
-                            curStart = 0
+                            lastFittingBreak = 0
                         End If
 
                         Exit For
@@ -508,16 +508,16 @@ Public Class Multilabel
             Next
 
             If trm = TextRenderingMode.Forms Then
-                mes = TextRenderer.MeasureText(s, f, textSize, flags).Width
+                textWidth = TextRenderer.MeasureText(s, f, textSize, flags).Width
             Else
-                mes = g.MeasureString(s, f, textSize).Width
+                textWidth = g.MeasureString(s, f, textSize).Width
             End If
         Loop
 
         ' The remainder that finally fits becomes the last line.
-        If Not s = "" Then curWord &= vbCrLf & s
+        If Not s = "" Then wrappedText &= vbCrLf & s
 
-        Return curWord
+        Return wrappedText
     End Function
 
     ''' <summary>

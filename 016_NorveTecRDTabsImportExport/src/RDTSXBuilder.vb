@@ -92,9 +92,9 @@ Public Class RDTSXBuilder
     Private Sub WriteStringToEncryptedEntry(ByVal str As String, ByVal entry As ZipArchiveEntry, key As Byte(), iv As Byte())
         Using aes As Security.Cryptography.Aes = Security.Cryptography.Aes.Create
             RDTSXKeys.SetAESKey(aes, key, iv)
-            Dim e As Security.Cryptography.ICryptoTransform = aes.CreateEncryptor
+            Dim encryptor As Security.Cryptography.ICryptoTransform = aes.CreateEncryptor
             Using s As IO.Stream = entry.Open
-                Using cs As New Security.Cryptography.CryptoStream(s, e, Security.Cryptography.CryptoStreamMode.Write)
+                Using cs As New Security.Cryptography.CryptoStream(s, encryptor, Security.Cryptography.CryptoStreamMode.Write)
                     Dim b() As Byte = str.ToBytes
                     cs.Write(b, 0, b.Length)
                     Return
@@ -106,9 +106,9 @@ Public Class RDTSXBuilder
     Private Sub WriteFileToEncryptedEntry(ByVal fileName As String, ByVal entry As ZipArchiveEntry, key As Byte(), iv As Byte())
         Using aes As Security.Cryptography.Aes = Security.Cryptography.Aes.Create
             RDTSXKeys.SetAESKey(aes, key, iv)
-            Dim e As Security.Cryptography.ICryptoTransform = aes.CreateEncryptor
+            Dim encryptor As Security.Cryptography.ICryptoTransform = aes.CreateEncryptor
             Using s As IO.Stream = entry.Open
-                Using cs As New Security.Cryptography.CryptoStream(s, e, Security.Cryptography.CryptoStreamMode.Write)
+                Using cs As New Security.Cryptography.CryptoStream(s, encryptor, Security.Cryptography.CryptoStreamMode.Write)
                     Using fs As New IO.FileStream(fileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
                         Dim buf(255) As Byte
                         Dim len As Integer = 0

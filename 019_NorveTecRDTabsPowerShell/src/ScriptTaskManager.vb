@@ -52,9 +52,9 @@ Public Class ScriptTaskManager
     ''' rebuilt, so its columns keep the values captured when it was created.
     ''' </summary>
     Private Function UpdateListView(lv As ListView, et As Engine.EngineThread) As ListViewItemEngineThread
-        For Each licheck As ListViewItemEngineThread In lv.Items
-            If licheck.Thread.ID = et.ID Then
-                Return licheck
+        For Each item As ListViewItemEngineThread In lv.Items
+            If item.Thread.ID = et.ID Then
+                Return item
             End If
         Next
 

@@ -112,7 +112,7 @@ Public Class FloatingPanel
 #Region "Quick View"
     Public Sub ToggleQuickView()
         If _quickView.Enabled Then
-            ThumbnailChooseMain_DoClose()
+            CloseThumbnailChooser()
             Return
         End If
         _splitter.Enabled = False
@@ -136,7 +136,7 @@ Public Class FloatingPanel
         _quickView.Focus()
     End Sub
 
-    Public Sub ThumbnailChooseMain_DoClose()
+    Public Sub CloseThumbnailChooser()
         If _quickView.Enabled Then
             _quickView.Clear()
             QuickView_Closing(Me, EventArgs.Empty)
@@ -159,7 +159,7 @@ Public Class FloatingPanel
         Dim item As QuickView.ThumbnailItem = TryCast(sender, QuickView.ThumbnailItem)
         If item Is Nothing OrElse item.GetPage Is Nothing Then Return
         Dim p As Page = item.GetPage
-        ThumbnailChooseMain_DoClose()
+        CloseThumbnailChooser()
         p.Focus()
         p.SetMeAsActivePage()
         p.RaiseSetFocusToMeEvent()

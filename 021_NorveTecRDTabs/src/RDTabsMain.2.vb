@@ -29,7 +29,6 @@ Partial Public Class RDTabsMain
     Friend WithEvents NIToggleFullScreenStripMenuItem As ToolStripMenuItem
     Friend WithEvents TimerShowSysKeyHelp As System.Windows.Forms.Timer
     Private WithEvents _inputHook As Windows.InputHook.UserActivityHook
-    Private _sseh As New Microsoft.Win32.SessionSwitchEventHandler(AddressOf SysEventCheck)
     Private _defaultConnections As New List(Of RDPConnectionProperties)
     ''' <summary>
     ''' Stays True unless the command line or a matched start-up favorite sets it.
@@ -225,7 +224,7 @@ Partial Public Class RDTabsMain
             ' start-up connections are chosen.
             If cmdLine.ProcessCommandLine = True Then
                 log.AppendLine("RDTabsMain.New: Command line argument specifies application termination. Exiting!")
-                My.Application.EXIT_RD_TABS(True)
+                My.Application.ExitRDTabs(True)
             Else
                 ' Connections given on the command line take precedence. Configured start-up
                 ' favorites are consulted only when the command line names none.

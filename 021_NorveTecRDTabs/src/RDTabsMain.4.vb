@@ -205,7 +205,7 @@ Partial Public Class RDTabsMain
             Me.NotifyIconRDTabs.Dispose()
             Me.NotifyIconUpdate.Dispose()
             My.Application.MainFormReference = Nothing
-            My.Application.EXIT_RD_TABS(False)
+            My.Application.ExitRDTabs(False)
         End If
     End Sub
     Private Sub RDTabs_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -372,15 +372,15 @@ Partial Public Class RDTabsMain
         appdomainMemoryAllocatedSinceInMB = CType(AppDomain.CurrentDomain.MonitoringTotalAllocatedMemorySize / 1048576, Long)
         appdomainMemorySurvivedFromLastSuccessfulCollectionInMB = CType(AppDomain.MonitoringSurvivedProcessMemorySize / 1048576, Long)
         gcTotalMemoryInMB = CType(GC.GetTotalMemory(False) / 1048576, Long)
-        Dim windowsWorkingSetMemoryInMB As Long = CType(System.Diagnostics.Process.GetCurrentProcess.WorkingSet64 / 1048576, Long)
-        Dim windowsTotalVirtualMemoryInMB As Long = CType(System.Diagnostics.Process.GetCurrentProcess.VirtualMemorySize64 / 1048576, Long)
-        Dim windowsPrivateMemorySizeInMB As Long = CType(System.Diagnostics.Process.GetCurrentProcess.PrivateMemorySize64 / 1048576, Long)
-        Dim windowsPagedMemorySizeInMB As Long = CType(System.Diagnostics.Process.GetCurrentProcess.PagedMemorySize64 / 1048576, Long)
+        Dim processWorkingSetInMB As Long = CType(System.Diagnostics.Process.GetCurrentProcess.WorkingSet64 / 1048576, Long)
+        Dim processVirtualMemoryInMB As Long = CType(System.Diagnostics.Process.GetCurrentProcess.VirtualMemorySize64 / 1048576, Long)
+        Dim processPrivateMemoryInMB As Long = CType(System.Diagnostics.Process.GetCurrentProcess.PrivateMemorySize64 / 1048576, Long)
+        Dim processPagedMemoryInMB As Long = CType(System.Diagnostics.Process.GetCurrentProcess.PagedMemorySize64 / 1048576, Long)
 
         Dim windowsFreePhysicalMemoryInMB As ULong = CType(My.Computer.Info.AvailablePhysicalMemory / 1048576, ULong)
         Dim windowsTotalPhysicalMemoryInMB As ULong = CType(My.Computer.Info.TotalPhysicalMemory / 1048576, ULong)
         Dim windowsFreeVirtualMemoryInMB As ULong = CType(My.Computer.Info.AvailableVirtualMemory / 1048576, ULong)
-        Dim windowsTotalVirtualMemoryInGB As ULong = CType(My.Computer.Info.TotalVirtualMemory / 1048576, ULong)
+        Dim systemTotalVirtualMemoryInMB As ULong = CType(My.Computer.Info.TotalVirtualMemory / 1048576, ULong)
 
         Try
             searcher = New ManagementObjectSearcher("SELECT Name,PercentProcessorTime FROM Win32_PerfFormattedData_PerfOS_Processor")
@@ -409,8 +409,8 @@ Partial Public Class RDTabsMain
         ' CD is this AppDomain's survived/allocated memory, AD the process-wide survived size, GC
         ' the managed heap, and WS, VM, PM, PA the working set, virtual, private and paged sizes,
         ' all in MB.
-        DebugLog.WriteToLogFile("PROCESS :: Memory [ CD " & appdomainMemorySurvivedFromCollectionInMB & "/" & appdomainMemoryAllocatedSinceInMB & ", AD " & appdomainMemorySurvivedFromLastSuccessfulCollectionInMB & ", GC " & gcTotalMemoryInMB & ", WS " & windowsWorkingSetMemoryInMB & ", VM " & windowsTotalVirtualMemoryInMB & ", PM " & windowsPrivateMemorySizeInMB & ", PA " & windowsPagedMemorySizeInMB & " ], CPU Time [ CD " & AppDomain.CurrentDomain.MonitoringTotalProcessorTime.ToString & ", TP " & Process.GetCurrentProcess.TotalProcessorTime.ToString & " ]")
-        DebugLog.WriteToLogFile("SYSTEM :: Memory [ Phy " & windowsTotalPhysicalMemoryInMB & " (" & windowsFreePhysicalMemoryInMB & "), Vir " & windowsTotalVirtualMemoryInGB & " (" & windowsFreeVirtualMemoryInMB & ") ], CPU [ " & cpuSplitOutput.ToString & " ]")
+        DebugLog.WriteToLogFile("PROCESS :: Memory [ CD " & appdomainMemorySurvivedFromCollectionInMB & "/" & appdomainMemoryAllocatedSinceInMB & ", AD " & appdomainMemorySurvivedFromLastSuccessfulCollectionInMB & ", GC " & gcTotalMemoryInMB & ", WS " & processWorkingSetInMB & ", VM " & processVirtualMemoryInMB & ", PM " & processPrivateMemoryInMB & ", PA " & processPagedMemoryInMB & " ], CPU Time [ CD " & AppDomain.CurrentDomain.MonitoringTotalProcessorTime.ToString & ", TP " & Process.GetCurrentProcess.TotalProcessorTime.ToString & " ]")
+        DebugLog.WriteToLogFile("SYSTEM :: Memory [ Phy " & windowsTotalPhysicalMemoryInMB & " (" & windowsFreePhysicalMemoryInMB & "), Vir " & systemTotalVirtualMemoryInMB & " (" & windowsFreeVirtualMemoryInMB & ") ], CPU [ " & cpuSplitOutput.ToString & " ]")
     End Sub
 
 #Region "Menu management"
@@ -424,7 +424,7 @@ Partial Public Class RDTabsMain
     Private Sub MenuStripTop_MenuActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuStripTop.MenuActivate
         ' The thumbnail chooser closes before any menu opens, and the Tabs menu is refreshed on
         ' every activation.
-        Me.ThumbnailChooseMain_DoClose()
+        Me.CloseThumbnailChooser()
         Me.TabsToolStripMenuItem_DropDownOpening(sender, e)
     End Sub
 #End Region

@@ -30,7 +30,7 @@ Partial Public Class RDTabsMain
     Private Sub ConnectionThumbnailSelectorToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConnectionThumbnailsToolStripMenuItem.Click
         ' When the chooser is open this closes it. Otherwise it toggles it on.
         If Me.ThumbnailChooserMain.Enabled Then
-            Me.ThumbnailChooseMain_DoClose()
+            Me.CloseThumbnailChooser()
         Else
             Me.ToggleThumbnailChooser()
         End If
@@ -203,7 +203,7 @@ Partial Public Class RDTabsMain
 
     Public Sub FolderHandler_Launch(sender As Object, e As Favorites.EventArgsLaunchFolder)
         ' The thumbnail chooser is closed first so new tabs are not opened behind it.
-        Me.ThumbnailChooseMain_DoClose()
+        Me.CloseThumbnailChooser()
 
         Dim cProperties As New List(Of RDPConnectionProperties)
         For Each favorite As RDPConnectionProperties In AppSettings.Favorites.Collection.SortedFavoritesList
@@ -296,7 +296,7 @@ Partial Public Class RDTabsMain
     End Sub
     Public Sub FavoriteHandler_Launch(sender As Object, e As Favorites.EventArgsLaunchFavorite)
         ' Closes the thumbnail chooser before any tab is created or reused.
-        Me.ThumbnailChooseMain_DoClose()
+        Me.CloseThumbnailChooser()
 
         Select Case e.OpenWhere
             Case Favorites.EventArgsLaunchFavorite.RDPOpenWhere.[Default]
@@ -428,7 +428,7 @@ Partial Public Class RDTabsMain
 #End Region
 
     Private Sub NewTabInActivePaneToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InActivePaneToolStripMenuItem.Click
-        Me.ThumbnailChooseMain_DoClose()
+        Me.CloseThumbnailChooser()
         ' Creates a tab with no connection properties and closes the chooser first.
         Me.TabManagerMain.CreateTab(Nothing, False, Nothing, False, False, True)
     End Sub

@@ -29,7 +29,7 @@ Partial Public Class RDTabsMain
         'The following handles the "in tabs" data - Jumps the user to the specified hosted RDP itself.
         If sender.GetType Is GetType(ToolStripMenuItemWithPageRef) Then
             If CType(sender, ToolStripMenuItemWithPageRef).PageRef IsNot Nothing Then
-                ThumbnailChooseMain_DoClose()
+                CloseThumbnailChooser()
                 CType(sender, ToolStripMenuItemWithPageRef).PageRef.Focus()
                 CType(sender, ToolStripMenuItemWithPageRef).PageRef.SetMeAsActivePage()
                 CType(sender, ToolStripMenuItemWithPageRef).PageRef.RaiseSetFocusToMeEvent()
@@ -258,9 +258,9 @@ Partial Public Class RDTabsMain
                             _KEYHOOK_SysKey = False
                             ' The T command closes the main and floating quick views, then
                             ' returns focus to the active page.
-                            ThumbnailChooseMain_DoClose()
+                            CloseThumbnailChooser()
                             For Each Floater As FloatingPanel In TabManagerMain.FloatingPanels
-                                Floater.ThumbnailChooseMain_DoClose()
+                                Floater.CloseThumbnailChooser()
                             Next
                             TabManagerMain.FocusToActivePage()
 
@@ -291,7 +291,7 @@ Partial Public Class RDTabsMain
                             If TabManagerMain.IsPrimaryPanelActivated = True Then
                                 'But we must call the toggle thumnail chooser!
                                 If ThumbnailChooserMain.Enabled = True Then
-                                    ThumbnailChooseMain_DoClose()
+                                    CloseThumbnailChooser()
                                 Else
                                     ToggleThumbnailChooser()
                                 End If
@@ -403,9 +403,9 @@ Partial Public Class RDTabsMain
                         ' here would undo that.
                         If e.KeyData <> Keys.F9 Then
                             For Each Floater As FloatingPanel In TabManagerMain.FloatingPanels
-                                Floater.ThumbnailChooseMain_DoClose()
+                                Floater.CloseThumbnailChooser()
                             Next
-                            ThumbnailChooseMain_DoClose()
+                            CloseThumbnailChooser()
                         End If
                     End If
                 End If
@@ -550,7 +550,7 @@ Partial Public Class RDTabsMain
         Else
             'And re-focus on the active tab!
 
-            ThumbnailChooseMain_DoClose()
+            CloseThumbnailChooser()
 
         End If
 
@@ -592,7 +592,7 @@ Partial Public Class RDTabsMain
 
                 'When we click the tab, we must close the thumbnail chooser and focus, then move to the new tab.  New code 2/15/2011 to make sure that this works correctly,
                 'as the thumbnails are clsoe to the dimensions of the regular full-fledged RDP sessions...
-                ThumbnailChooseMain_DoClose()
+                CloseThumbnailChooser()
                 ' The chooser was closed first, so its restore of remembered pages can't
                 ' override the clicked page.
                 CType(tPage, TabPanel.Page).Focus()
@@ -605,7 +605,7 @@ Partial Public Class RDTabsMain
         End If
     End Sub
 
-    Private Sub ThumbnailChooseMain_DoClose()
+    Private Sub CloseThumbnailChooser()
 
         ' Closing is a no-op when the chooser is not open. This makes the many calls from the
         ' key hook and menus harmless.

@@ -69,7 +69,7 @@ Namespace My
         ''' Saves the settings and gives up the single-instance slot. forceExit ends the process at
         ''' once (the command line asked only for an import, export or help).
         ''' </summary>
-        Public Sub EXIT_RD_TABS(ByVal forceExit As Boolean)
+        Public Sub ExitRDTabs(ByVal forceExit As Boolean)
             ShuttingDown = True
             Try
                 AppSettings.Settings.Save()
