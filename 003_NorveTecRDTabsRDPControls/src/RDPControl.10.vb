@@ -318,7 +318,7 @@ Partial Public Class RDPControl
     AppSettings.DebugLog.WriteToLogFile("RDP_OnAutoReconnecting: Method entered.")
 
     _isPreConnecting = False
-    Dim trsEventArgs As New RDPControlEventArgs_RequestTitleBarStyles
+    Dim titleStyles As New RDPControlEventArgs_RequestTitleBarStyles
 
     Dim td As New TitleXlate.TitleData(_lastAXConnectionProperties.FavoriteName, _lastAXConnectionProperties.ServerName, _lastAXConnectionProperties.UserName, _lastAXConnectionProperties.RDPPort, _lastAXConnectionProperties.AuthenticationLevel)
 
@@ -326,9 +326,9 @@ Partial Public Class RDPControl
     _isReconnecting = True
     _isReconnectingUsingMSBuiltin = True
 
-    RaiseEvent RequestTitleBarStyles(Me, trsEventArgs)
+    RaiseEvent RequestTitleBarStyles(Me, titleStyles)
 
-    RaiseEvent TitleBarChanged(Me, New RDPControlEventArgs_TitleBarChanged(TitleXlate.Parse(trsEventArgs.Connecting, td, trsEventArgs.MaxLength)))
+    RaiseEvent TitleBarChanged(Me, New RDPControlEventArgs_TitleBarChanged(TitleXlate.Parse(titleStyles.Connecting, td, titleStyles.MaxLength)))
 
     RaiseEvent ConnectionStateChanged(Me, New RDPControlEventArgs_ConnectionStateChanged(RDPControlEventArgs_ConnectionStateChanged.RDPConnectionStates.Connecting))
 
@@ -351,17 +351,17 @@ Partial Public Class RDPControl
 
     AppSettings.DebugLog.WriteToLogFile("RDP_OnAutoReconnected: Method entered.")
 
-    Dim trsEventArgs As New RDPControlEventArgs_RequestTitleBarStyles
+    Dim titleStyles As New RDPControlEventArgs_RequestTitleBarStyles
 
     Dim td As New TitleXlate.TitleData(_lastAXConnectionProperties.FavoriteName, _lastAXConnectionProperties.ServerName, _lastAXConnectionProperties.UserName, _lastAXConnectionProperties.RDPPort, _lastAXConnectionProperties.AuthenticationLevel)
 
-    RaiseEvent RequestTitleBarStyles(Me, trsEventArgs)
+    RaiseEvent RequestTitleBarStyles(Me, titleStyles)
 
     _connectionState = Enums.RDPConnectionState.Connected
     _isReconnecting = False
     _isReconnectingUsingMSBuiltin = False
 
-    RaiseEvent TitleBarChanged(Me, New RDPControlEventArgs_TitleBarChanged(TitleXlate.Parse(trsEventArgs.Connected, td, trsEventArgs.MaxLength)))
+    RaiseEvent TitleBarChanged(Me, New RDPControlEventArgs_TitleBarChanged(TitleXlate.Parse(titleStyles.Connected, td, titleStyles.MaxLength)))
 
     RaiseEvent ConnectionStateChanged(Me, New RDPControlEventArgs_ConnectionStateChanged(RDPControlEventArgs_ConnectionStateChanged.RDPConnectionStates.Connected))
 
@@ -402,13 +402,13 @@ Partial Public Class RDPControl
 
   Private Sub UpdateTitlebar()
 
-    Dim trsEventArgs As New RDPControlEventArgs_RequestTitleBarStyles
+    Dim titleStyles As New RDPControlEventArgs_RequestTitleBarStyles
 
     Dim td As New TitleXlate.TitleData(_lastAXConnectionProperties.FavoriteName, _lastAXConnectionProperties.ServerName, _lastAXConnectionProperties.UserName, _lastAXConnectionProperties.RDPPort, _lastAXConnectionProperties.AuthenticationLevel)
 
-    RaiseEvent RequestTitleBarStyles(Me, trsEventArgs)
+    RaiseEvent RequestTitleBarStyles(Me, titleStyles)
 
-    RaiseEvent TitleBarChanged(Me, New RDPControlEventArgs_TitleBarChanged(TitleXlate.Parse(trsEventArgs.Disconnected, td, trsEventArgs.MaxLength)))
+    RaiseEvent TitleBarChanged(Me, New RDPControlEventArgs_TitleBarChanged(TitleXlate.Parse(titleStyles.Disconnected, td, titleStyles.MaxLength)))
 
   End Sub
 

@@ -31,16 +31,16 @@ Partial Public Class RDPControl
 
         ' Every step appends a line here. The text is attached to the exception thrown at the
         ' end if construction fails, so it shows how far construction got.
-        Dim exb As New DebugLog.ExceptionLogBuilder
+        Dim breadcrumbs As New DebugLog.ExceptionLogBuilder
 
         Try
 
-            exb.AppendLine("RDPControl.New: METHOD ENTERED.")
+            breadcrumbs.AppendLine("RDPControl.New: METHOD ENTERED.")
 
             ' This call is required by the Windows Form Designer.
             InitializeComponent()
 
-            exb.AppendLine("RDPControl.New: Forms designer components initialized.")
+            breadcrumbs.AppendLine("RDPControl.New: Forms designer components initialized.")
 
             ' Add any initialization after the InitializeComponent() call.
             Me.SuspendLayout()
@@ -109,14 +109,14 @@ Partial Public Class RDPControl
             'and set the position to the center
             MultilabelConnectTo.Location = New Point(CInt((PanelCoverAxControl.Width - MultilabelConnectTo.Width) / 2), CInt((PanelCoverAxControl.Height - MultilabelConnectTo.Height) / 2))
 
-            exb.AppendLine("RDPControl.New: Multilabel DPIs set.")
+            breadcrumbs.AppendLine("RDPControl.New: Multilabel DPIs set.")
 
             ' The scroll minimum is the panel size plus a 20-pixel scaled margin. At 1.25 and
             ' a width of 650 it is 675.
             MinScrollConnectToX = CInt(MultilabelConnectTo.Width + (DisplayProperties.DPIScaleFactorX * 20))
             MinScrollConnectToY = CInt(MultilabelConnectTo.Height + (DisplayProperties.DPIScaleFactorY * 20))
 
-            exb.AppendLine("RDPControl.New: Statusbar height set.")
+            breadcrumbs.AppendLine("RDPControl.New: Statusbar height set.")
 
             ' Layout resumes before the status bar and menu icons are set. Those steps do not
             ' depend on the suspended panel layout.
@@ -166,38 +166,38 @@ Partial Public Class RDPControl
             ' rounds away from zero to 32.
             _originalStatusBarHeight = ConnectionStatusBarRDP.Height
 
-            exb.AppendLine("RDPControl.New: Save original statusbar height.")
+            breadcrumbs.AppendLine("RDPControl.New: Save original statusbar height.")
 
             ' An argument equal to the enum's zero value cannot be told apart from an omitted
             ' one, so it also starts the chain at the newest version.
             If rdpType = Nothing Then
                 _RDPVersion = RDPVersionType.AX9
-                exb.AppendLine("RDPControl.New: RDPVersion not available, set to MAX_VALUE.")
+                breadcrumbs.AppendLine("RDPControl.New: RDPVersion not available, set to MAX_VALUE.")
 
             Else
                 _RDPVersion = rdpType
-                exb.AppendLine("RDPControl.New: RDPVersion set to " + _RDPVersion.ToString + ".")
+                breadcrumbs.AppendLine("RDPControl.New: RDPVersion set to " + _RDPVersion.ToString + ".")
             End If
 
             ' PropertiesControl receives the requested version here. When the control is
             ' initialized, it receives the version actually loaded at the end.
             If (Not (PropertiesControl Is Nothing)) Then
                 PropertiesControl.RDPVersion = _RDPVersion
-                exb.AppendLine("RDPControl.New: PropertiesControl RDPVersion set.")
+                breadcrumbs.AppendLine("RDPControl.New: PropertiesControl RDPVersion set.")
 
             Else
-                exb.AppendLine("RDPControl.New: PropertiesControl is not attached, so no RDPVersion has been set.")
+                breadcrumbs.AppendLine("RDPControl.New: PropertiesControl is not attached, so no RDPVersion has been set.")
             End If
 
             ' When initialization is skipped, AxMsRdpClientTerminal, _RDPVersionString and
             ' _tsGatewayIsSupported are not assigned by this constructor.
             If (DoNotInitializeRDPControl = True) Then
 
-                exb.AppendLine("RDPControl.New: RDPControl is set to NOT initialize.")
+                breadcrumbs.AppendLine("RDPControl.New: RDPControl is set to NOT initialize.")
 
             Else
 
-                exb.AppendLine("RDPControl.New: Start of RDPControl initialize.")
+                breadcrumbs.AppendLine("RDPControl.New: Start of RDPControl initialize.")
 
                 ' Each failed attempt lowers _RDPVersion one step and the While loop runs the
                 ' Select again. The chain is WIN61_SP1, WIN61, WIN61_BASE, WIN6, WIN5_2,
@@ -212,11 +212,11 @@ Partial Public Class RDPControl
 
                     ' One line is added per attempt, so the breadcrumb lists every version
                     ' that was tried.
-                    exb.AppendLine("RDPControl.New: Start of initialize loop.")
+                    breadcrumbs.AppendLine("RDPControl.New: Start of initialize loop.")
 
                     Select Case _RDPVersion
                         Case RDPVersionType.AX9
-                            exb.AppendLine("RDPControl.New: Attempting initialize of AX9.")
+                            breadcrumbs.AppendLine("RDPControl.New: Attempting initialize of AX9.")
 
                             Try
                                 ' AX9 must expose non-null TransportSettings4 and
@@ -224,10 +224,10 @@ Partial Public Class RDPControl
                                 ' support, and accept PublicMode writes. Any failure drops to
                                 ' AX8.
                                 Me.AxMsRdpClientTerminal = New AxMSTSCLib.AxMsRdpClient9NotSafeForScripting
-                                exb.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
+                                breadcrumbs.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
                                 InitAXControl()
 
-                                exb.AppendLine("RDPControl.New: AX9 sanity check.")
+                                breadcrumbs.AppendLine("RDPControl.New: AX9 sanity check.")
 
                                 'This will fail (not supported) on W7 or W-2k8R2
                                 If (AxMsRdpClientTerminal.TransportSettings4 Is Nothing) Then
@@ -239,16 +239,16 @@ Partial Public Class RDPControl
                                 End If
 
                                 'New test
-                                Dim mytest = AxMsRdpClientTerminal.GetStatusText(0)
+                                Dim statusTextProbe = AxMsRdpClientTerminal.GetStatusText(0)
 
-                                exb.AppendLine("RDPControl.New: Cache gateway support (this will fail if control does not *actually* fully support AX6, so it's a good sanity check).")
+                                breadcrumbs.AppendLine("RDPControl.New: Cache gateway support (this will fail if control does not *actually* fully support AX6, so it's a good sanity check).")
                                 ' The value is thrown away. The property read is the probe,
                                 ' and an exception from it makes the Catch below step down to
                                 ' AX8.
                                 Dim _gateway As Boolean = AxMsRdpClientTerminal.TransportSettings2.GatewayIsSupported
 
                                 'This will fail (not supported) after SP1
-                                exb.AppendLine("RDPControl.New: Test AX5 PublicMode support by setting this value to false (this will fail if control does not *actually* fully support AX5, so it's a good sanity check).")
+                                breadcrumbs.AppendLine("RDPControl.New: Test AX5 PublicMode support by setting this value to false (this will fail if control does not *actually* fully support AX5, so it's a good sanity check).")
                                 ' Only the False write is the probe. The value always ends as
                                 ' True.
                                 AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = False
@@ -257,7 +257,7 @@ Partial Public Class RDPControl
                                 'And it will now silently fail. So we're going to set it back to True here -- ALWAYS!
                                 AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = True
 
-                                exb.AppendLine("RDPControl.New: Tests generated no exceptions -- adding event handlers.")
+                                breadcrumbs.AppendLine("RDPControl.New: Tests generated no exceptions -- adding event handlers.")
 
                                 'Settings the error listeners here for that matter
                                 AddHandler CType(AxMsRdpClientTerminal, AxMSTSCLib.AxMsRdpClient9NotSafeForScripting).OnConnecting, AddressOf RDP_OnConnecting
@@ -279,11 +279,11 @@ Partial Public Class RDPControl
                                 ' older version instead.
                                 IsActiveXInitialized = True
 
-                                exb.AppendLine("RDPControl.New: Initialization completed.")
+                                breadcrumbs.AppendLine("RDPControl.New: Initialization completed.")
 
                             Catch ex As Exception
 
-                                exb.AppendLine("RDPControl.New: AX9 initialize failed: " + ex.GetType.ToString + ".")
+                                breadcrumbs.AppendLine("RDPControl.New: AX9 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX8.
                                 _RDPVersion = RDPVersionType.AX8
@@ -296,36 +296,36 @@ Partial Public Class RDPControl
 
                         Case RDPVersionType.AX8
 
-                            exb.AppendLine("RDPControl.New: Attempting initialize of AX8.")
+                            breadcrumbs.AppendLine("RDPControl.New: Attempting initialize of AX8.")
 
                             Try
                                 ' These are the same probes as AX9 without TransportSettings4,
                                 ' so a failure here drops to AX7.
                                 Me.AxMsRdpClientTerminal = New AxMSTSCLib.AxMsRdpClient8NotSafeForScripting
-                                exb.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
+                                breadcrumbs.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
                                 InitAXControl()
 
-                                exb.AppendLine("RDPControl.New: AX8 sanity check.")
+                                breadcrumbs.AppendLine("RDPControl.New: AX8 sanity check.")
 
                                 If AxMsRdpClientTerminal.AdvancedSettings9 Is Nothing Then
                                     Throw New Exception("AdvancedSetting9 is Null")
                                 End If
 
                                 'New test
-                                Dim mytest = AxMsRdpClientTerminal.GetStatusText(0)
+                                Dim statusTextProbe = AxMsRdpClientTerminal.GetStatusText(0)
 
-                                exb.AppendLine("RDPControl.New: Cache gateway support (this will fail if control does not *actually* fully support AX6, so it's a good sanity check).")
+                                breadcrumbs.AppendLine("RDPControl.New: Cache gateway support (this will fail if control does not *actually* fully support AX6, so it's a good sanity check).")
                                 Dim _gateway As Boolean = AxMsRdpClientTerminal.TransportSettings2.GatewayIsSupported
 
                                 'This will fail (not supported) after SP1
-                                exb.AppendLine("RDPControl.New: Test AX5 PublicMode support by setting this value to false (this will fail if control does not *actually* fully support AX5, so it's a good sanity check).")
+                                breadcrumbs.AppendLine("RDPControl.New: Test AX5 PublicMode support by setting this value to false (this will fail if control does not *actually* fully support AX5, so it's a good sanity check).")
                                 AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = False
                                 'Put this in for W81u2 and W10-AU fix - the above statement while returning an exception (on W7u4 it works fine)
                                 'no longer actually throws an exception. (Returns "2".)  The value MUST be 1 (true).
                                 'And it will now silently fail. So we're going to set it back to True here -- ALWAYS!
                                 AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = True
 
-                                exb.AppendLine("RDPControl.New: Tests generated no exceptions -- adding event handlers.")
+                                breadcrumbs.AppendLine("RDPControl.New: Tests generated no exceptions -- adding event handlers.")
 
                                 'Settings the error listeners here for that matter
                                 AddHandler CType(AxMsRdpClientTerminal, AxMSTSCLib.AxMsRdpClient8NotSafeForScripting).OnConnecting, AddressOf RDP_OnConnecting
@@ -341,11 +341,11 @@ Partial Public Class RDPControl
 
                                 IsActiveXInitialized = True
 
-                                exb.AppendLine("RDPControl.New: Initialization completed.")
+                                breadcrumbs.AppendLine("RDPControl.New: Initialization completed.")
 
                             Catch ex As Exception
 
-                                exb.AppendLine("RDPControl.New: AX8 initialize failed: " + ex.GetType.ToString + ".")
+                                breadcrumbs.AppendLine("RDPControl.New: AX8 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX7.
                                 _RDPVersion = RDPVersionType.AX7
@@ -355,24 +355,24 @@ Partial Public Class RDPControl
 
                         Case RDPVersionType.AX7
 
-                            exb.AppendLine("RDPControl.New: Attempting initialize of AX7.")
+                            breadcrumbs.AppendLine("RDPControl.New: Attempting initialize of AX7.")
 
                             Try
                                 ' AX7 is probed with GetStatusText, gateway support and
                                 ' PublicMode. A failure drops to AX6.
                                 Me.AxMsRdpClientTerminal = New AxMSTSCLib.AxMsRdpClient7NotSafeForScripting
-                                exb.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
+                                breadcrumbs.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
                                 InitAXControl()
 
-                                exb.AppendLine("RDPControl.New: GetStatusText is new to AX7, so it's a good sanity check.")
+                                breadcrumbs.AppendLine("RDPControl.New: GetStatusText is new to AX7, so it's a good sanity check.")
                                 'New - Test Get Status Text
-                                Dim mytest = AxMsRdpClientTerminal.GetStatusText(0)
+                                Dim statusTextProbe = AxMsRdpClientTerminal.GetStatusText(0)
 
 
-                                exb.AppendLine("RDPControl.New: Cache gateway support (this will fail if control does not *actually* fully support AX6, so it's a good sanity check).")
+                                breadcrumbs.AppendLine("RDPControl.New: Cache gateway support (this will fail if control does not *actually* fully support AX6, so it's a good sanity check).")
                                 Dim _gateway As Boolean = AxMsRdpClientTerminal.TransportSettings2.GatewayIsSupported
 
-                                exb.AppendLine("RDPControl.New: Test AX5 PublicMode support by setting this value to false (this will fail if control does not *actually* fully support AX5, so it's a good sanity check).")
+                                breadcrumbs.AppendLine("RDPControl.New: Test AX5 PublicMode support by setting this value to false (this will fail if control does not *actually* fully support AX5, so it's a good sanity check).")
                                 AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = False
                                 'Put this in for W81u2 and W10-AU fix - the above statement while returning an exception (on W7u4 it works fine)
                                 'no longer actually throws an exception. (Returns "2".)  The value MUST be 1 (true).
@@ -380,7 +380,7 @@ Partial Public Class RDPControl
                                 AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = True
 
 
-                                exb.AppendLine("RDPControl.New: Tests generated no exceptions -- adding event handlers.")
+                                breadcrumbs.AppendLine("RDPControl.New: Tests generated no exceptions -- adding event handlers.")
 
                                 'Settings the error listeners here for that matter
                                 AddHandler CType(AxMsRdpClientTerminal, AxMSTSCLib.AxMsRdpClient7NotSafeForScripting).OnConnecting, AddressOf RDP_OnConnecting
@@ -396,11 +396,11 @@ Partial Public Class RDPControl
 
                                 IsActiveXInitialized = True
 
-                                exb.AppendLine("RDPControl.New: Initialization completed.")
+                                breadcrumbs.AppendLine("RDPControl.New: Initialization completed.")
 
                             Catch ex As Exception
 
-                                exb.AppendLine("RDPControl.New: AX7 initialize failed: " + ex.GetType.ToString + ".")
+                                breadcrumbs.AppendLine("RDPControl.New: AX7 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX6.
                                 _RDPVersion = RDPVersionType.AX6
@@ -410,18 +410,18 @@ Partial Public Class RDPControl
 
 
                         Case RDPVersionType.AX6
-                            exb.AppendLine("RDPControl.New: Attempting initialize of AX6.")
+                            breadcrumbs.AppendLine("RDPControl.New: Attempting initialize of AX6.")
 
                             Try
                                 ' AX6 is probed with gateway support and PublicMode only.
                                 Me.AxMsRdpClientTerminal = New AxMSTSCLib.AxMsRdpClient6NotSafeForScripting
-                                exb.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
+                                breadcrumbs.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
                                 InitAXControl()
 
-                                exb.AppendLine("RDPControl.New: Cache gateway support (this will fail if control does not *actually* fully support AX6, so it's a good sanity check).")
+                                breadcrumbs.AppendLine("RDPControl.New: Cache gateway support (this will fail if control does not *actually* fully support AX6, so it's a good sanity check).")
                                 Dim _gateway As Boolean = AxMsRdpClientTerminal.TransportSettings2.GatewayIsSupported
 
-                                exb.AppendLine("RDPControl.New: Test AX5 PublicMode support by setting this value to false (this will fail if control does not *actually* fully support AX5, so it's a good sanity check).")
+                                breadcrumbs.AppendLine("RDPControl.New: Test AX5 PublicMode support by setting this value to false (this will fail if control does not *actually* fully support AX5, so it's a good sanity check).")
                                 AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = False
                                 'Put this in for W81u2 and W10-AU fix - the above statement while returning an exception (on W7u4 it works fine)
                                 'no longer actually throws an exception. (Returns "2".)  The value MUST be 1 (true).
@@ -429,7 +429,7 @@ Partial Public Class RDPControl
                                 AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = True
 
 
-                                exb.AppendLine("RDPControl.New: Tests generated no exceptions -- adding event handlers.")
+                                breadcrumbs.AppendLine("RDPControl.New: Tests generated no exceptions -- adding event handlers.")
 
                                 'Settings the error listeners here for that matter
                                 AddHandler CType(AxMsRdpClientTerminal, AxMSTSCLib.AxMsRdpClient6NotSafeForScripting).OnConnecting, AddressOf RDP_OnConnecting
@@ -446,10 +446,10 @@ Partial Public Class RDPControl
 
                                 IsActiveXInitialized = True
 
-                                exb.AppendLine("RDPControl.New: Initialization completed.")
+                                breadcrumbs.AppendLine("RDPControl.New: Initialization completed.")
                             Catch ex As Exception
 
-                                exb.AppendLine("RDPControl.New: AX6 initialize failed: " + ex.GetType.ToString + ".")
+                                breadcrumbs.AppendLine("RDPControl.New: AX6 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX5.
                                 _RDPVersion = RDPVersionType.AX5
@@ -460,23 +460,23 @@ Partial Public Class RDPControl
 
                         Case RDPVersionType.AX5
 
-                            exb.AppendLine("RDPControl.New: Attempting initialize of AX5.")
+                            breadcrumbs.AppendLine("RDPControl.New: Attempting initialize of AX5.")
 
                             Try
                                 ' AX5 is probed only through the PublicMode write on
                                 ' AdvancedSettings6.
                                 Me.AxMsRdpClientTerminal = New AxMSTSCLib.AxMsRdpClient5
-                                exb.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
+                                breadcrumbs.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
                                 InitAXControl()
 
-                                exb.AppendLine("RDPControl.New: Test AX5 PublicMode support by setting this value to false (this will fail if control does not *actually* fully support AX5, so it's a good sanity check).")
+                                breadcrumbs.AppendLine("RDPControl.New: Test AX5 PublicMode support by setting this value to false (this will fail if control does not *actually* fully support AX5, so it's a good sanity check).")
                                 AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = False
                                 'Put this in for W81u2 and W10-AU fix - the above statement while returning an exception (on W7u4 it works fine)
                                 'no longer actually throws an exception. (Returns "2".)  The value MUST be 1 (true).
                                 'And it will now silently fail. So we're going to set it back to True here -- ALWAYS!
                                 AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = True
 
-                                exb.AppendLine("RDPControl.New: Tests generated no exceptions -- adding event handlers.")
+                                breadcrumbs.AppendLine("RDPControl.New: Tests generated no exceptions -- adding event handlers.")
 
                                 'Settings the error listeners here for that matter
                                 AddHandler CType(AxMsRdpClientTerminal, AxMSTSCLib.AxMsRdpClient5).OnConnecting, AddressOf RDP_OnConnecting
@@ -492,11 +492,11 @@ Partial Public Class RDPControl
 
                                 IsActiveXInitialized = True
 
-                                exb.AppendLine("RDPControl.New: Initialization completed.")
+                                breadcrumbs.AppendLine("RDPControl.New: Initialization completed.")
 
                             Catch ex As Exception
 
-                                exb.AppendLine("RDPControl.New: AX5 initialize failed: " + ex.GetType.ToString + ".")
+                                breadcrumbs.AppendLine("RDPControl.New: AX5 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX4.
                                 _RDPVersion = RDPVersionType.AX4
@@ -506,16 +506,16 @@ Partial Public Class RDPControl
 
                         Case RDPVersionType.AX4
 
-                            exb.AppendLine("RDPControl.New: Attempting initialize of AX4.")
+                            breadcrumbs.AppendLine("RDPControl.New: Attempting initialize of AX4.")
 
                             Try
                                 ' AX4 has no probe, so only creation or InitAXControl can make
                                 ' it fail. It registers no auto-reconnect handlers.
                                 Me.AxMsRdpClientTerminal = New AxMSTSCLib.AxMsRdpClient4
-                                exb.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
+                                breadcrumbs.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
                                 InitAXControl()
 
-                                exb.AppendLine("RDPControl.New: Adding event handlers.")
+                                breadcrumbs.AppendLine("RDPControl.New: Adding event handlers.")
 
                                 'Settings the error listeners here for that matter
                                 AddHandler CType(AxMsRdpClientTerminal, AxMSTSCLib.AxMsRdpClient4).OnConnecting, AddressOf RDP_OnConnecting
@@ -529,11 +529,11 @@ Partial Public Class RDPControl
 
                                 IsActiveXInitialized = True
 
-                                exb.AppendLine("RDPControl.New: Initialization completed.")
+                                breadcrumbs.AppendLine("RDPControl.New: Initialization completed.")
 
                             Catch ex As Exception
 
-                                exb.AppendLine("RDPControl.New: AX4 initialize failed: " + ex.GetType.ToString + ".")
+                                breadcrumbs.AppendLine("RDPControl.New: AX4 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX3.
                                 _RDPVersion = RDPVersionType.AX3
@@ -542,16 +542,16 @@ Partial Public Class RDPControl
 
                         Case RDPVersionType.AX3
 
-                            exb.AppendLine("RDPControl.New: Attempting initialize of AX3.")
+                            breadcrumbs.AppendLine("RDPControl.New: Attempting initialize of AX3.")
 
                             Try
                                 ' AX3 has no probe and also registers no authentication
                                 ' warning handler.
                                 Me.AxMsRdpClientTerminal = New AxMSTSCLib.AxMsRdpClient3
-                                exb.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
+                                breadcrumbs.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
                                 InitAXControl()
 
-                                exb.AppendLine("RDPControl.New: Adding event handlers.")
+                                breadcrumbs.AppendLine("RDPControl.New: Adding event handlers.")
 
                                 'Settings the error listeners here for that matter
                                 AddHandler CType(AxMsRdpClientTerminal, AxMSTSCLib.AxMsRdpClient3).OnConnecting, AddressOf RDP_OnConnecting
@@ -564,11 +564,11 @@ Partial Public Class RDPControl
 
                                 IsActiveXInitialized = True
 
-                                exb.AppendLine("RDPControl.New: Initialization completed.")
+                                breadcrumbs.AppendLine("RDPControl.New: Initialization completed.")
 
                             Catch ex As Exception
 
-                                exb.AppendLine("RDPControl.New: AX3 initialize failed: " + ex.GetType.ToString + ".")
+                                breadcrumbs.AppendLine("RDPControl.New: AX3 initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' The next loop pass tries AX2.
                                 _RDPVersion = RDPVersionType.AX2
@@ -577,16 +577,16 @@ Partial Public Class RDPControl
                             Exit Select
 
                         Case RDPVersionType.AX2
-                            exb.AppendLine("RDPControl.New: Attempting initialize of AX2.")
+                            breadcrumbs.AppendLine("RDPControl.New: Attempting initialize of AX2.")
 
                             Try
                                 ' AX2 is the last fallback. A failure here ends the loop with
                                 ' an exception.
                                 Me.AxMsRdpClientTerminal = New AxMSTSCLib.AxMsRdpClient2
-                                exb.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
+                                breadcrumbs.AppendLine("RDPControl.New: Control created, calling InitAXControl.")
                                 InitAXControl()
 
-                                exb.AppendLine("RDPControl.New: Adding event handlers.")
+                                breadcrumbs.AppendLine("RDPControl.New: Adding event handlers.")
 
                                 'Settings the error listeners here for that matter
                                 AddHandler CType(AxMsRdpClientTerminal, AxMSTSCLib.AxMsRdpClient2).OnConnecting, AddressOf RDP_OnConnecting
@@ -601,11 +601,11 @@ Partial Public Class RDPControl
 
                                 IsActiveXInitialized = True
 
-                                exb.AppendLine("RDPControl.New: Initialization completed.")
+                                breadcrumbs.AppendLine("RDPControl.New: Initialization completed.")
 
                             Catch ex As Exception
 
-                                exb.AppendLine("RDPControl.New: AX2 (final version) initialize failed: " + ex.GetType.ToString + ".")
+                                breadcrumbs.AppendLine("RDPControl.New: AX2 (final version) initialize failed: " + ex.GetType.ToString + ".")
 
                                 ' ERROR is set before the throw, so _RDPVersion reflects the
                                 ' failure. The exception leaves the loop and is caught by one
@@ -631,30 +631,30 @@ Partial Public Class RDPControl
 
                 ' This is reached only after a successful attempt, because every failure path
                 ' either loops or throws.
-                exb.AppendLine("RDPControl.New: End of initialization loop.")
+                breadcrumbs.AppendLine("RDPControl.New: End of initialization loop.")
 
                 'Cache the string representation at this point so that if Terminal is disposed from here on, the string representation will still exist in this RDPControl
                 _RDPVersionString = AxMsRdpClientTerminal.ToString
 
-                exb.AppendLine("RDPControl.New: Version string set: " + _RDPVersion.ToString + " / " + _RDPVersionString)
+                breadcrumbs.AppendLine("RDPControl.New: Version string set: " + _RDPVersion.ToString + " / " + _RDPVersionString)
 
                 ' This relies on RDPVersionType values growing with version, so WIN6 and every
                 ' later member in the chain compare greater or equal.
                 If _RDPVersion >= RDPVersionType.AX6 Then
 
-                    exb.AppendLine("RDPControl.New: AX6 or newer, check if TS is supported.")
+                    breadcrumbs.AppendLine("RDPControl.New: AX6 or newer, check if TS is supported.")
                     Try
 
                         ' This reads gateway support again and keeps the result. A failure
                         ' here only clears the flag and does not abort construction.
                         _tsGatewayIsSupported = AxMsRdpClientTerminal.TransportSettings2.GatewayIsSupported
 
-                        exb.AppendLine("RDPControl.New: TS Gateway is supported?  " + _tsGatewayIsSupported.ToString + ".")
+                        breadcrumbs.AppendLine("RDPControl.New: TS Gateway is supported?  " + _tsGatewayIsSupported.ToString + ".")
 
                     Catch ex As Exception
                         _tsGatewayIsSupported = False
 
-                        exb.AppendLine("RDPControl.New: TS Gateway is NOT supported (GatewayIsSupported threw exception).  " + ex.Message)
+                        breadcrumbs.AppendLine("RDPControl.New: TS Gateway is NOT supported (GatewayIsSupported threw exception).  " + ex.Message)
 
                     End Try
 
@@ -662,14 +662,14 @@ Partial Public Class RDPControl
 
                     _tsGatewayIsSupported = False
 
-                    exb.AppendLine("RDPControl.New: AX5 or older, no TS gateway support.")
+                    breadcrumbs.AppendLine("RDPControl.New: AX5 or older, no TS gateway support.")
 
                 End If
 
                 'If PropertiesControl is present, add the RDP Version data into it now
                 If (Not (PropertiesControl Is Nothing)) Then
 
-                    exb.AppendLine("RDPControl.New: Set RDP version in properties control.")
+                    breadcrumbs.AppendLine("RDPControl.New: Set RDP version in properties control.")
 
                     ' _RDPVersion now holds the version that loaded, which may be lower than
                     ' the one set in PropertiesControl earlier.
@@ -678,7 +678,7 @@ Partial Public Class RDPControl
 
             End If
 
-            exb.AppendLine("RDPControl.New: End of constructor.")
+            breadcrumbs.AppendLine("RDPControl.New: End of constructor.")
 
         Catch ex As COMException
 
@@ -691,7 +691,7 @@ Partial Public Class RDPControl
             Else
 
                 ' Chr(13) & Chr(10) puts the breadcrumb on its own lines after the header.
-                Throw New Exception("-- Execution Breadcrumb (See Inner Exception for original error) --" & Chr(13) & Chr(10) & exb.ToString, ex)
+                Throw New Exception("-- Execution Breadcrumb (See Inner Exception for original error) --" & Chr(13) & Chr(10) & breadcrumbs.ToString, ex)
 
             End If
 
@@ -699,7 +699,7 @@ Partial Public Class RDPControl
             ' Every exception that reaches here is wrapped in a plain Exception with the
             ' breadcrumb text, including RDPNotRegisteredException from the loop. Callers that
             ' check the original type must look at InnerException.
-            Throw New Exception("-- Execution Breadcrumb (See Inner Exception for original error) --" & Chr(13) & Chr(10) & exb.ToString, ex)
+            Throw New Exception("-- Execution Breadcrumb (See Inner Exception for original error) --" & Chr(13) & Chr(10) & breadcrumbs.ToString, ex)
         End Try
 
     End Sub

@@ -21,7 +21,7 @@ Partial Public Class RDPControl : Inherits System.Windows.Forms.UserControl : Im
     Private Sub InitAXControl()
         ' The Finally block always removes the control from PanelTerminal. After this runs the
         ' control is detached, and ResumeTimersAndRDP adds it back.
-        Const floater As Integer = 0
+        Const initialOffset As Integer = 0
         Try
             With New ComponentResourceManager(GetType(RDPControl))
                 '-- Create the control.
@@ -30,8 +30,8 @@ Partial Public Class RDPControl : Inherits System.Windows.Forms.UserControl : Im
                 ' between BeginInit and EndInit.
                 AxMsRdpClientTerminal.OcxState = CType(.GetObject("AxMsRdpClientTerminal.OcxState"), System.Windows.Forms.AxHost.State)
                 AxMsRdpClientTerminal.Dock = System.Windows.Forms.DockStyle.None
-                AxMsRdpClientTerminal.Left = floater
-                AxMsRdpClientTerminal.Top = floater
+                AxMsRdpClientTerminal.Left = initialOffset
+                AxMsRdpClientTerminal.Top = initialOffset
                 AxMsRdpClientTerminal.Width = 500
                 AxMsRdpClientTerminal.Height = 500
                 AxMsRdpClientTerminal.Padding = New Padding(0)

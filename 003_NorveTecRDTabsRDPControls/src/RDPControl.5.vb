@@ -20,12 +20,12 @@ Partial Public Class RDPControl
 
         ' The host fills the MRU list through this event. If no handler sets it, the list stays
         ' Nothing and the overload below does nothing.
-        Dim RCEA As New RDPControlEventArgs_RequestCurrentMRUList
-        RaiseEvent RequestCurrentMRUList(Me, RCEA)
+        Dim mruListArgs As New RDPControlEventArgs_RequestCurrentMRUList
+        RaiseEvent RequestCurrentMRUList(Me, mruListArgs)
 
         ' The overload is given the list as the event left it, so a handler that never assigns
         ' MRUList makes this call do nothing.
-        UpdateMRU(RCEA.MRUList)
+        UpdateMRU(mruListArgs.MRUList)
 
     End Sub
     Public Sub UpdateMRU(ByVal MRUList As ArrayList) Implements IGenericTerminalProtocol.UpdateMRU
@@ -304,66 +304,66 @@ Partial Public Class RDPControl
     '-Connect---------------
     Private Sub DoConnect(Optional ByVal isReconnecting As Boolean = False)
 
-        Dim stp As New DebugLog.ExceptionLogBuilder
+        Dim breadcrumbs As New DebugLog.ExceptionLogBuilder
         Try
 
 
-            stp.AppendLine("RDPControl.DoConnect: METHOD ENTERED.")
+            breadcrumbs.AppendLine("RDPControl.DoConnect: METHOD ENTERED.")
 
             ' Reset so that DoConnectAfterScript calls Connect exactly once for this attempt,
             ' whichever path reaches it first.
             _hasAttemptedConnect = False
 
-            stp.AppendLine("RDPControl.DoConnect: Hide error icon, if visible.")
+            breadcrumbs.AppendLine("RDPControl.DoConnect: Hide error icon, if visible.")
             MultilabelConnectTo.Items("ErrorIcon").Visible = False
 
             ' While a dialog is open, the request is dropped entirely and not queued.
             If _isDialogOpen = True Then
-                stp.AppendLine("RDPControl.DoConnect: Dialog IS open. Exiting sub.")
+                breadcrumbs.AppendLine("RDPControl.DoConnect: Dialog IS open. Exiting sub.")
                 Exit Sub
             Else
 
 
                 If RDPVersion >= Enums.RDPVersionType.AX5 Then
 
-                    stp.AppendLine("RDPControl.DoConnect: AX5 or greater.")
+                    breadcrumbs.AppendLine("RDPControl.DoConnect: AX5 or greater.")
 
                     Dim appSettings As New RDPControlEventArgs_RequestMiscApplicationSettings
 
-                    stp.AppendLine("RDPControl.DoConnect: Raise RequestMiscApplicationSettings.")
+                    breadcrumbs.AppendLine("RDPControl.DoConnect: Raise RequestMiscApplicationSettings.")
                     RaiseEvent RequestMiscApplicationSettings(Me, appSettings)
 
                     If _RDPVersion >= Enums.RDPVersionType.AX6 Then
-                        stp.AppendLine("RDPControl.DoConnect: Set AdvancedSettings6.PublicMode = Not appSettings.PublicModeDisabled.")
+                        breadcrumbs.AppendLine("RDPControl.DoConnect: Set AdvancedSettings6.PublicMode = Not appSettings.PublicModeDisabled.")
                         AxMsRdpClientTerminal.AdvancedSettings6.PublicMode = Not appSettings.PublicModeDisabled
 
-                        stp.AppendLine("RDPControl.DoConnect: Disable relative mouse mode.")
+                        breadcrumbs.AppendLine("RDPControl.DoConnect: Disable relative mouse mode.")
                         AxMsRdpClientTerminal.AdvancedSettings7.RelativeMouseMode = False
                     Else
-                        stp.AppendLine("RDPControl.DoConnect: Less than AX6.")
+                        breadcrumbs.AppendLine("RDPControl.DoConnect: Less than AX6.")
                     End If
 
                     ' The auto-reconnect handler is chosen only on a fresh connect; a reconnect
                     ' keeps the earlier choice. Below version 5 this control's own auto-reconnect
                     ' is always used.
                     If Not isReconnecting Then
-                        stp.AppendLine("RDPControl.DoConnect: Not reconnecting.")
+                        breadcrumbs.AppendLine("RDPControl.DoConnect: Not reconnecting.")
 
                         If (appSettings.AutoReconnectMode = RDPControlEventArgs_RequestMiscApplicationSettings.AutoReconnectionModes.MicrosoftHandler) Then
-                            stp.AppendLine("RDPControl.DoConnect: Set RDP EnableAutoReconnect = True.")
+                            breadcrumbs.AppendLine("RDPControl.DoConnect: Set RDP EnableAutoReconnect = True.")
                             AxMsRdpClientTerminal.AdvancedSettings2.EnableAutoReconnect = True
                             _useRDTabsAutoReconnect = False
                         Else
-                            stp.AppendLine("RDPControl.DoConnect: Set RDP EnableAutoReconnect = False.")
+                            breadcrumbs.AppendLine("RDPControl.DoConnect: Set RDP EnableAutoReconnect = False.")
                             AxMsRdpClientTerminal.AdvancedSettings2.EnableAutoReconnect = False
                             _useRDTabsAutoReconnect = True
                         End If
 
                     Else
-                        stp.AppendLine("RDPControl.DoConnect: Is reconnecting.")
+                        breadcrumbs.AppendLine("RDPControl.DoConnect: Is reconnecting.")
                     End If
                 Else
-                    stp.AppendLine("RDPControl.DoConnect: AX4 or lower.")
+                    breadcrumbs.AppendLine("RDPControl.DoConnect: AX4 or lower.")
                     _useRDTabsAutoReconnect = True
                 End If
 
@@ -377,51 +377,51 @@ Partial Public Class RDPControl
 
 
                 SetAxControlSize()
-                stp.AppendLine("RDPControl.DoConnect: Hide connection properties box.")
+                breadcrumbs.AppendLine("RDPControl.DoConnect: Hide connection properties box.")
                 HideConnectTo()
 
-                stp.AppendLine("RDPControl.DoConnect: Check if status bar is hidden.")
+                breadcrumbs.AppendLine("RDPControl.DoConnect: Check if status bar is hidden.")
                 ' Without a properties control, the stored connection properties decide whether
                 ' the status bar is hidden.
                 If (PropertiesControl IsNot Nothing AndAlso PropertiesControl.HideStatusBar) OrElse (PropertiesControl Is Nothing AndAlso _currentAXConnectionProperties.HideStatusBar) Then
-                    stp.AppendLine("RDPControl.DoConnect: Status bar is hidden.")
+                    breadcrumbs.AppendLine("RDPControl.DoConnect: Status bar is hidden.")
                     StatusBarVisible = False
                 Else
-                    stp.AppendLine("RDPControl.DoConnect: Status bar is NOT hidden.")
+                    breadcrumbs.AppendLine("RDPControl.DoConnect: Status bar is NOT hidden.")
                 End If
 
 
-                stp.AppendLine("RDPControl.DoConnect: Set connection flags.")
+                breadcrumbs.AppendLine("RDPControl.DoConnect: Set connection flags.")
                 _isNewConnection = False
                 _isCancelling = False
 
-                stp.AppendLine("RDPControl.DoConnect: Set time connected to Date.Now.")
+                breadcrumbs.AppendLine("RDPControl.DoConnect: Set time connected to Date.Now.")
                 _timeConnected = DateTime.Now
 
-                stp.AppendLine("RDPControl.DoConnect: Update toolstrip and menus.")
+                breadcrumbs.AppendLine("RDPControl.DoConnect: Update toolstrip and menus.")
                 UpdateToolStripAndMenus()
 
                 ' A reconnect skips the before-connecting script and calls Connect right away.
                 If isReconnecting Then
-                    stp.AppendLine("RDPControl.DoConnect: Reconnecting.")
+                    breadcrumbs.AppendLine("RDPControl.DoConnect: Reconnecting.")
                     DoConnectAfterScript()
                 End If
 
 
-                stp.AppendLine("RDPControl.DoConnectAfterScript: Start connecting animation.")
+                breadcrumbs.AppendLine("RDPControl.DoConnectAfterScript: Start connecting animation.")
                 ConnectingAnimationStart(_lastAXConnectionProperties.ServerName, _lastAXConnectionProperties.ScriptEnabledBeforeConnecting AndAlso Not isReconnecting)
 
-                stp.AppendLine("RDPControl.DoConnectAfterScript: Invoke DoEvents.")
+                breadcrumbs.AppendLine("RDPControl.DoConnectAfterScript: Invoke DoEvents.")
                 ' Lets the animation paint before the script starts or Connect blocks. It also
                 ' pumps queued input, so other handlers on this control can run here.
                 Application.DoEvents()
 
                 If isReconnecting = False Then
 
-                    stp.AppendLine("RDPControl.DoConnect: Not reconnecting.")
+                    breadcrumbs.AppendLine("RDPControl.DoConnect: Not reconnecting.")
 
                     If _lastAXConnectionProperties.ScriptEnabledBeforeConnecting Then
-                        stp.AppendLine("RDPControl.DoConnect: Before connecting script enabled.")
+                        breadcrumbs.AppendLine("RDPControl.DoConnect: Before connecting script enabled.")
                         _engineThreadBeforeConnecting = Engine.ExecuteScriptFile(_lastAXConnectionProperties.ScriptBeforeConnecting, _lastAXConnectionProperties)
 
 
@@ -443,17 +443,17 @@ Partial Public Class RDPControl
 
                         ElseIf Engine.EngineThread.IsReferenceErrorSentinel(_engineThreadBeforeConnecting) Then
 
-                            stp.AppendLine("RDPControl.DoConnect: Before connecting script failed to execute (engine returned ERROR SENTINEL).")
+                            breadcrumbs.AppendLine("RDPControl.DoConnect: Before connecting script failed to execute (engine returned ERROR SENTINEL).")
 
                             _history.Add(New ConnectionHistoryItem(_lastAXConnectionProperties.ServerName, "Script Engine Error", "Unable to execute ""Before Connecting"" script.  Script missing?"))
 
                             ' The connect-anyway setting only applies to the sentinel case. When
                             ' the engine returns Nothing, the connection is always cancelled.
                             If _lastAXConnectionProperties.ScriptConnectAnywayOnError Then
-                                stp.AppendLine("RDPControl.DoConnect: Connecting anyway due to setting.")
+                                breadcrumbs.AppendLine("RDPControl.DoConnect: Connecting anyway due to setting.")
                                 DoConnectAfterScript()
                             Else
-                                stp.AppendLine("RDPControl.DoConnect: Cancelling connection due to error.")
+                                breadcrumbs.AppendLine("RDPControl.DoConnect: Cancelling connection due to error.")
                                 _history.Add(New ConnectionHistoryItem(_lastAXConnectionProperties.ServerName, "Cancelling", "Connection cancelling due to script engine error."))
                                 DisconnectedPanelCleanup()
                                 SetDisconnectReason("Unable to execute ""Before Connecting"" script.  Script missing?", "Error Connecting", False)
@@ -461,7 +461,7 @@ Partial Public Class RDPControl
                             End If
 
                         Else
-                            stp.AppendLine("RDPControl.DoConnect: Before connecting script failed to execute (engine returned NULL).")
+                            breadcrumbs.AppendLine("RDPControl.DoConnect: Before connecting script failed to execute (engine returned NULL).")
                             _history.Add(New ConnectionHistoryItem(_lastAXConnectionProperties.ServerName, "Script Engine Error", "Unable to execute ""Before Connecting"" script due to unknown fatal engine error."))
                             _history.Add(New ConnectionHistoryItem(_lastAXConnectionProperties.ServerName, "Cancelling", "Connection cancelling due to script engine error."))
                             DisconnectedPanelCleanup()
@@ -480,16 +480,16 @@ Partial Public Class RDPControl
 
         Catch ex As RDPRecoverableErrorException
             Throw
-        Catch cex As COMException
-            Throw New RDPRecoverableErrorException("-- Execution Breadcrumb (See Inner Exception for original error) --" & vbNewLine & stp.ToString, cex, Me)
+        Catch comEx As COMException
+            Throw New RDPRecoverableErrorException("-- Execution Breadcrumb (See Inner Exception for original error) --" & vbNewLine & breadcrumbs.ToString, comEx, Me)
         Catch ex As Exception
-            Throw New Exception("-- Execution Breadcrumb (See Inner Exception for original error) --" & vbNewLine & stp.ToString, ex)
+            Throw New Exception("-- Execution Breadcrumb (See Inner Exception for original error) --" & vbNewLine & breadcrumbs.ToString, ex)
         End Try
 
     End Sub
     Private Sub DoConnectAfterScript()
 
-        Dim stp As New DebugLog.ExceptionLogBuilder
+        Dim breadcrumbs As New DebugLog.ExceptionLogBuilder
 
         Try
 
@@ -503,15 +503,15 @@ Partial Public Class RDPControl
                 ' already run by this point.
                 ConnectingAnimationStart(_lastAXConnectionProperties.ServerName, False)
 
-                stp.AppendLine("RDPControl.DoConnectAfterScript: Call RDP Connect.")
+                breadcrumbs.AppendLine("RDPControl.DoConnectAfterScript: Call RDP Connect.")
                 AxMsRdpClientTerminal.Connect()
 
             End If
 
-        Catch cex As COMException
-            Throw New RDPRecoverableErrorException("-- Execution Breadcrumb (See Inner Exception for original error) --" & vbNewLine & stp.ToString, cex, Me)
+        Catch comEx As COMException
+            Throw New RDPRecoverableErrorException("-- Execution Breadcrumb (See Inner Exception for original error) --" & vbNewLine & breadcrumbs.ToString, comEx, Me)
         Catch ex As Exception
-            Throw New Exception("-- Execution Breadcrumb (See Inner Exception for original error) --" & vbNewLine & stp.ToString, ex)
+            Throw New Exception("-- Execution Breadcrumb (See Inner Exception for original error) --" & vbNewLine & breadcrumbs.ToString, ex)
         End Try
 
     End Sub

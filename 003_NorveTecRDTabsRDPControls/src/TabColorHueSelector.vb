@@ -24,10 +24,10 @@ Public Class TabColorHueSelector
             ' Maps each pixel column to a hue from 0 to 360; at the designed width of 360, column
             ' 180 gets hue 180.
             Dim Hue As Integer = CInt(Math.Round(360 / LastSize.Width * ix, MidpointRounding.AwayFromZero))
-            Using bruh As New SolidBrush(Themes.HSLToColor(Hue, Themes.HSL_TAB_SATURATION, Themes.HSL_TAB_LIGHTNESS_NORMAL))
+            Using brush As New SolidBrush(Themes.HSLToColor(Hue, Themes.HSL_TAB_SATURATION, Themes.HSL_TAB_LIGHTNESS_NORMAL))
             ' Each stripe is CInt(width / 360) + 1 wide (2 px at width 360), overlapping the next
             ' so no gaps show.
-            g.FillRectangle(bruh, ix, 0, CInt(LastSize.Width / 360) + 1, LastSize.Height)
+            g.FillRectangle(brush, ix, 0, CInt(LastSize.Width / 360) + 1, LastSize.Height)
             End Using
         Next
         BufferedGraphics.Render(e.Graphics)

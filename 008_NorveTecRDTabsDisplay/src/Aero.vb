@@ -50,9 +50,9 @@ Public Class Aero
     Public Shared Function GlassThisForm(hwndAero As IntPtr, m As MARGINS) As Boolean
         Try
             ' Enable non-client area rendering on the window.
-            Dim ncrp As Integer = 2
+            Dim ncRenderingPolicy As Integer = 2
             ' The last argument is the byte size of the Integer passed by reference.
-            DwmSetWindowAttribute(hwndAero, 2, ncrp, 4)
+            DwmSetWindowAttribute(hwndAero, 2, ncRenderingPolicy, 4)
             DwmExtendFrameIntoClientArea(hwndAero, m)
 
         Catch ex As Exception

@@ -17,13 +17,13 @@ Public Class Launch
         TimerLaunch.Stop()
 
         Try
-            Dim LaunchProperites As TSAdminLaunchProperties = FindTSAdmin()
+            Dim launchProperties As TSAdminLaunchProperties = FindTSAdmin()
 
-            If LaunchProperites.Found Then
+            If launchProperties.Found Then
                 Dim StartTask As New Process
                 With StartTask
-                    .StartInfo.FileName = LaunchProperites.FileName
-                    .StartInfo.Arguments = LaunchProperites.Arguments
+                    .StartInfo.FileName = launchProperties.FileName
+                    .StartInfo.Arguments = launchProperties.Arguments
                     .Start()
                 End With
             Else
@@ -31,7 +31,7 @@ Public Class Launch
                 Throw New FileNotFoundException("Could not find Remote Desktop Services Manager.")
             End If
 
-            LaunchProperites = Nothing
+            launchProperties = Nothing
         Catch ex As Exception
             MessageBox.Show("Cannot start Remote Desktop Services Manager.  Details: " & ex.Message, "RD Tabs", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -70,23 +70,23 @@ Public Class RDPScreenCap
         Return bmp
     End Function
 
-    Private Shared Function GetImage(formg As Graphics, w As Integer, h As Integer, yOffset As Integer) As Bitmap
+    Private Shared Function GetImage(formGraphics As Graphics, w As Integer, h As Integer, yOffset As Integer) As Bitmap
         ' The top yOffset rows are cut off: with w=800, h=600, yOffset=22 the bitmap is 800x578,
         ' copied from row 22 down.
         Dim bmp As New Bitmap(w, h - yOffset)
-        Using mEmg As Graphics = Graphics.FromImage(bmp)
-            Dim formh As IntPtr = formg.GetHdc
-            Dim bmpDC As IntPtr = mEmg.GetHdc
+        Using bitmapGraphics As Graphics = Graphics.FromImage(bmp)
+            Dim formHdc As IntPtr = formGraphics.GetHdc
+            Dim bmpDC As IntPtr = bitmapGraphics.GetHdc
             Try
-                BitBlt.BitBlt(bmpDC, 0, 0, w, h - yOffset, formh, 0, yOffset, BitBlt.TernaryRasterOperations.SRCCOPY)
+                BitBlt.BitBlt(bmpDC, 0, 0, w, h - yOffset, formHdc, 0, yOffset, BitBlt.TernaryRasterOperations.SRCCOPY)
                 Return bmp
             Catch
                 Throw
             Finally
                 ' Both device contexts are released even if BitBlt fails. Each release is guarded so
                 ' one failure cannot skip the other.
-                Try : formg.ReleaseHdc(formh) : Catch : End Try
-                Try : mEmg.ReleaseHdc(bmpDC) : Catch : End Try
+                Try : formGraphics.ReleaseHdc(formHdc) : Catch : End Try
+                Try : bitmapGraphics.ReleaseHdc(bmpDC) : Catch : End Try
             End Try
         End Using
     End Function

@@ -25,16 +25,16 @@ Public Class ProtectedPasswordKey
 
     Public Shared Sub InitializeLegacyKey()
         If __keyFileFullPath Is Nothing Then
-            Dim tslfd As DateTime = DateTime.MinValue
+            Dim newestWriteTime As DateTime = DateTime.MinValue
             Dim newestfile As String = ""
             For Each dir As String In Directory.GetDirectories(My.Computer.FileSystem.CombinePath(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), _
 "IsolatedStorage"), "RDTabs", SearchOption.AllDirectories)
                 Dim f As String = My.Computer.FileSystem.CombinePath(dir, "key.dat")
                 If My.Computer.FileSystem.FileExists(f) Then
                     Dim fi As FileInfo = My.Computer.FileSystem.GetFileInfo(f)
-                    If fi.Length = 1024 And fi.LastWriteTime > tslfd Then
+                    If fi.Length = 1024 And fi.LastWriteTime > newestWriteTime Then
                         newestfile = f
-                        tslfd = fi.LastWriteTime
+                        newestWriteTime = fi.LastWriteTime
                     End If
                 End If
             Next

@@ -51,10 +51,10 @@ Partial Public Class RDTabsMain
     End Sub
 
     Private Sub ThreadRemoteComputerInfoLaunch()
-        Dim InfoF As New RemoteComputerInfo.RemoteComputerInfoDialog
-        InfoF.ShowDialog()
+        Dim infoDialog As New RemoteComputerInfo.RemoteComputerInfoDialog
+        infoDialog.ShowDialog()
         ' ShowDialog leaves the dialog undisposed; disposing it stops its scan and ping threads.
-        InfoF.Dispose()
+        infoDialog.Dispose()
 
     End Sub
 

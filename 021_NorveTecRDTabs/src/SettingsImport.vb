@@ -123,12 +123,12 @@ Public Class SettingsImport
                                 Dim elemCont As String = xmlr.ReadElementContentAsString
                                 Dim ser As New Xml.Serialization.XmlSerializer(AppSettings.Favorites.DefaultConnection.GetType)
                                 Dim sr As New StringReader(elemCont)
-                                Dim rsml As New Xml.XmlTextReader(sr)
+                                Dim valueReader As New Xml.XmlTextReader(sr)
                                 ' With no resolver, the embedded XML cannot pull in external DTDs
                                 ' or entities.
-                                rsml.XmlResolver = Nothing
+                                valueReader.XmlResolver = Nothing
                                 Try
-                                    AppSettings.Favorites.DefaultConnection = CType(ser.Deserialize(rsml), ConnectionProperties.RDPConnectionProperties)
+                                    AppSettings.Favorites.DefaultConnection = CType(ser.Deserialize(valueReader), ConnectionProperties.RDPConnectionProperties)
                                 Catch ex As Exception
                                     mb.Display("Deserialization failed on property ""DefaultConnection.""  Property value will not be imported. Details: " & ex.Message & vbNewLine & vbNewLine & "Attempting to continue...", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning, True)
                                     finished_with_warnings = False
@@ -144,11 +144,11 @@ Public Class SettingsImport
                                 Dim elemCont As String = xmlr.ReadElementContentAsString
                                 Dim ser As New Xml.Serialization.XmlSerializer(propType)
                                 Dim sr As New StringReader(elemCont)
-                                Dim rsml As New Xml.XmlTextReader(sr)
-                                rsml.XmlResolver = Nothing
+                                Dim valueReader As New Xml.XmlTextReader(sr)
+                                valueReader.XmlResolver = Nothing
                                 If AppSettings.Settings.PropertyType(propName) Is propType Then
                                     Try
-                                        Dim result As Object = CType(ser.Deserialize(rsml), Object) ' Runtime binding so no exception is thrown if InvalidCastException
+                                        Dim result As Object = CType(ser.Deserialize(valueReader), Object) ' Runtime binding so no exception is thrown if InvalidCastException
                                         If result.GetType Is propType Then
                                             AppSettings.Settings.PropertyValue(propName) = result
                                         Else

@@ -65,8 +65,8 @@ Public Class SingleInstanceHandler
     ''' <summary>
     ''' Until this is called, every message is logged as a race condition and discarded.
     ''' </summary>
-    Public Sub SetMainFormReference(ByRef mnfrm As RDTabsMain)
-        _mainFormRef = mnfrm
+    Public Sub SetMainFormReference(ByRef mainForm As RDTabsMain)
+        _mainFormRef = mainForm
     End Sub
 
     Public Delegate Sub OnMessageReceivedDelegate(ByVal e As MessageEventArgs)
