@@ -459,7 +459,7 @@ Partial Public Class RDTabsMain
 
     End Sub
 
-    Public Sub InputHook_OnMouseActivity(sender As Object, e As MouseEventArgsX) Handles _inputHook.OnMouseActivity
+    Public Sub InputHook_OnMouseActivity(sender As Object, e As HandledMouseEventArgs) Handles _inputHook.OnMouseActivity
         'Pass mouse wheel movement on to the tab manager while the application is active
         If ActiveForm IsNot Nothing AndAlso e.Delta <> 0 Then
             e.Handled = TabManagerMain.InformMouseWheel(e.Delta, MousePosition)

@@ -1,20 +1,6 @@
 Namespace Global.NorveTec.Windows.InputHook
 
     ''' <summary>
-    ''' Mouse data of OnMouseActivity. Setting Handled keeps the message from the control under the
-    ''' mouse.
-    ''' </summary>
-    Public Class MouseEventArgsX
-        Inherits MouseEventArgs
-
-        Public Sub New(ByVal buttons As MouseButtons, ByVal clicks As Integer, ByVal x As Integer, ByVal y As Integer, ByVal delta As Integer)
-            MyBase.New(buttons, clicks, x, y, delta)
-        End Sub
-
-        Public Property Handled As Boolean = False
-    End Class
-
-    ''' <summary>
     ''' Reports the keyboard and mouse-wheel input of this program before its windows get it. There
     ''' is no system-wide hook here: it is an Application message filter, so it sees input only
     ''' while a window of this program has the focus. KeyDown/KeyUp carry the bare key (no modifier
@@ -31,7 +17,8 @@ Namespace Global.NorveTec.Windows.InputHook
 
         Public Event KeyDown As KeyEventHandler
         Public Event KeyUp As KeyEventHandler
-        Public Event OnMouseActivity(ByVal sender As Object, ByVal e As MouseEventArgsX)
+        ''' <summary>Setting e.Handled keeps the message from the control under the mouse.</summary>
+        Public Event OnMouseActivity(ByVal sender As Object, ByVal e As HandledMouseEventArgs)
 
         Private _mouse As Boolean
         Private _keyboard As Boolean
@@ -82,7 +69,7 @@ Namespace Global.NorveTec.Windows.InputHook
                     Dim delta As Integer = CInt((wParam << 32) >> 48)
                     Dim x As Integer = CInt((lParam << 48) >> 48)
                     Dim y As Integer = CInt((lParam << 32) >> 48)
-                    Dim e As New MouseEventArgsX(MouseButtons.None, 0, x, y, delta)
+                    Dim e As New HandledMouseEventArgs(MouseButtons.None, 0, x, y, delta)
                     RaiseEvent OnMouseActivity(Me, e)
                     Return e.Handled
             End Select
