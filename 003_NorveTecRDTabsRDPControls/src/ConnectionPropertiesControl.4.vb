@@ -583,7 +583,6 @@ Partial Public Class ConnectionPropertiesControl
                 CheckBoxClipboard.Checked = value
             Else
                 'always come in via the expected checked value of true
-                'to stop bug #3100544
                 CheckBoxClipboard.Checked = True
             End If
         End Set

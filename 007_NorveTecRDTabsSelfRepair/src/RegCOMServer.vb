@@ -8,7 +8,7 @@ Public Class RegCOMServer
     'this is the success return code from DllRegisterServer
     Const ERROR_SUCCESS As Short = 0
 
-    'Step 1: Declare external functions needed for dll
+    'kernel32/user32 entry points used to load the DLL and call its (un)registration export
     Private Declare Function FreeLibrary Lib "kernel32" (ByVal hLibModule As Integer) As Integer
 
     ''' <summary>
