@@ -99,7 +99,7 @@ Public Class ConnectionPropertiesEditorControl
         ' edited, and GetProperties uses the same fields to decide which values to merge.
         With Me.PropertiesControl
             .NumericUpDownPort.Enabled = CBool(mask.RDPPort)
-            .CheckBoxConnectConsole.Enabled = CBool(mask.ConnectToConsole)
+            .CheckBoxConnectConsole.Enabled = mask.ConnectToConsole
             .ComboBoxComputer.Enabled = mask.ServerName <> vbNullString
             .ButtonInfo.Enabled = mask.ServerName <> vbNullString
             .TextBoxDisplayName.Enabled = mask.FavoriteName <> vbNullString
@@ -254,7 +254,7 @@ Public Class ConnectionPropertiesEditorControl
             ' Numeric and flag mask fields count as selected when nonzero. For example, a mask
             ' port of 3389 keeps the UI port, and 0 keeps oldp.RDPPort.
             .RDPPort = If(CBool(mask.RDPPort), .RDPPort, oldp.RDPPort)
-            .ConnectToConsole = If(CBool(mask.ConnectToConsole), .ConnectToConsole, oldp.ConnectToConsole)
+            .ConnectToConsole = If(mask.ConnectToConsole, .ConnectToConsole, oldp.ConnectToConsole)
             ' Text fields in the mask count as selected when they are non-empty. Nothing and ""
             ' both compare equal to vbNullString. For example, mask.ServerName = "x" keeps the
             ' typed server name, while mask.ServerName = "" keeps oldp.ServerName.
@@ -280,57 +280,56 @@ Public Class ConnectionPropertiesEditorControl
             .DesktopHeight = If(mask.DesktopDisplayMode, .DesktopHeight, oldp.DesktopHeight)
             .DesktopWidth = If(mask.DesktopDisplayMode, .DesktopWidth, oldp.DesktopWidth)
             .BitDepth = If(mask.BitDepth, .BitDepth, oldp.BitDepth)
-            .ScaleDesktopToFit = If(CBool(mask.ScaleDesktopToFit), .ScaleDesktopToFit, oldp.ScaleDesktopToFit)
-            .HideStatusBar = If(CBool(mask.HideStatusBar), .HideStatusBar, oldp.HideStatusBar)
+            .ScaleDesktopToFit = If(mask.ScaleDesktopToFit, .ScaleDesktopToFit, oldp.ScaleDesktopToFit)
+            .HideStatusBar = If(mask.HideStatusBar, .HideStatusBar, oldp.HideStatusBar)
             .AudioRedirectionMode = If(mask.AudioRedirectionMode, .AudioRedirectionMode, oldp.AudioRedirectionMode)
             .KeyboardHookMode = If(mask.KeyboardHookMode, .KeyboardHookMode, oldp.KeyboardHookMode)
-            .ResourceDrives = If(CBool(mask.ResourceDrives), .ResourceDrives, oldp.ResourceDrives)
+            .ResourceDrives = If(mask.ResourceDrives, .ResourceDrives, oldp.ResourceDrives)
             ' The drive and device lists follow their on/off flags in the mask, so a flag and its
             ' list are always taken from the same source.
-            .ResourceDrivesList = If(CBool(mask.ResourceDrives), .ResourceDrivesList, oldp.ResourceDrivesList)
-            .ResourceDevices = If(CBool(mask.ResourceDevices), .ResourceDevices, oldp.ResourceDevices)
-            .ResourceDevicesList = If(CBool(mask.ResourceDevices), .ResourceDevicesList, oldp.ResourceDevicesList)
-            .ResourceClipboard = If(CBool(mask.ResourceClipboard), .ResourceClipboard, oldp.ResourceClipboard)
-            .ResourcePrinters = If(CBool(mask.ResourcePrinters), .ResourcePrinters, oldp.ResourcePrinters)
-            .ResourceSerialPorts = If(CBool(mask.ResourceSerialPorts), .ResourceSerialPorts, oldp.ResourceSerialPorts)
-            .ResourceSmartCards = If(CBool(mask.ResourceSmartCards), .ResourceSmartCards, oldp.ResourceSmartCards)
-            .StartProgramAfterLogon = If(CBool(mask.StartProgramAfterLogon), .StartProgramAfterLogon, oldp.StartProgramAfterLogon)
+            .ResourceDrivesList = If(mask.ResourceDrives, .ResourceDrivesList, oldp.ResourceDrivesList)
+            .ResourceDevices = If(mask.ResourceDevices, .ResourceDevices, oldp.ResourceDevices)
+            .ResourceDevicesList = If(mask.ResourceDevices, .ResourceDevicesList, oldp.ResourceDevicesList)
+            .ResourceClipboard = If(mask.ResourceClipboard, .ResourceClipboard, oldp.ResourceClipboard)
+            .ResourcePrinters = If(mask.ResourcePrinters, .ResourcePrinters, oldp.ResourcePrinters)
+            .ResourceSerialPorts = If(mask.ResourceSerialPorts, .ResourceSerialPorts, oldp.ResourceSerialPorts)
+            .ResourceSmartCards = If(mask.ResourceSmartCards, .ResourceSmartCards, oldp.ResourceSmartCards)
+            .StartProgramAfterLogon = If(mask.StartProgramAfterLogon, .StartProgramAfterLogon, oldp.StartProgramAfterLogon)
             .StartProgramPath = If(mask.StartProgramPath <> vbNullString, .StartProgramPath, oldp.StartProgramPath)
             .StartProgramWorkingFolder = If(mask.StartProgramWorkingFolder <> vbNullString, .StartProgramWorkingFolder, oldp.StartProgramWorkingFolder)
-            .DisplayDesktopBackground = If(CBool(mask.DisplayDesktopBackground), .DisplayDesktopBackground, oldp.DisplayDesktopBackground)
-            .DisplayCursorShadows = If(CBool(mask.DisplayCursorShadows), .DisplayCursorShadows, oldp.DisplayCursorShadows)
-            .DisplayDesktopComposition = If(CBool(mask.DisplayDesktopComposition), .DisplayDesktopComposition, oldp.DisplayDesktopComposition)
-            .DisplayMenuWindowAnimations = If(CBool(mask.DisplayMenuWindowAnimations), .DisplayMenuWindowAnimations, oldp.DisplayMenuWindowAnimations)
-            .DisplayThemes = If(CBool(mask.DisplayThemes), .DisplayThemes, oldp.DisplayThemes)
-            .DisplayCursorBlinking = If(CBool(mask.DisplayCursorBlinking), .DisplayCursorBlinking, oldp.DisplayCursorBlinking)
-            .DisplayContentsWhileDragging = If(CBool(mask.DisplayContentsWhileDragging), .DisplayContentsWhileDragging, oldp.DisplayContentsWhileDragging)
-            .DisplayFontSmoothing = If(CBool(mask.DisplayFontSmoothing), .DisplayFontSmoothing, oldp.DisplayFontSmoothing)
-            .CacheBitmaps = If(CBool(mask.CacheBitmaps), .CacheBitmaps, oldp.CacheBitmaps)
-            .AutoReconnect = If(CBool(mask.AutoReconnect), .AutoReconnect, oldp.AutoReconnect)
-            .AutoRedial = If(CBool(mask.AutoRedial), .AutoRedial, oldp.AutoRedial)
-            .SuspendBackgroundNetworkTraffic = If(CBool(mask.SuspendBackgroundNetworkTraffic), .SuspendBackgroundNetworkTraffic, oldp.SuspendBackgroundNetworkTraffic)
+            .DisplayDesktopBackground = If(mask.DisplayDesktopBackground, .DisplayDesktopBackground, oldp.DisplayDesktopBackground)
+            .DisplayCursorShadows = If(mask.DisplayCursorShadows, .DisplayCursorShadows, oldp.DisplayCursorShadows)
+            .DisplayDesktopComposition = If(mask.DisplayDesktopComposition, .DisplayDesktopComposition, oldp.DisplayDesktopComposition)
+            .DisplayMenuWindowAnimations = If(mask.DisplayMenuWindowAnimations, .DisplayMenuWindowAnimations, oldp.DisplayMenuWindowAnimations)
+            .DisplayThemes = If(mask.DisplayThemes, .DisplayThemes, oldp.DisplayThemes)
+            .DisplayCursorBlinking = If(mask.DisplayCursorBlinking, .DisplayCursorBlinking, oldp.DisplayCursorBlinking)
+            .DisplayContentsWhileDragging = If(mask.DisplayContentsWhileDragging, .DisplayContentsWhileDragging, oldp.DisplayContentsWhileDragging)
+            .DisplayFontSmoothing = If(mask.DisplayFontSmoothing, .DisplayFontSmoothing, oldp.DisplayFontSmoothing)
+            .CacheBitmaps = If(mask.CacheBitmaps, .CacheBitmaps, oldp.CacheBitmaps)
+            .AutoReconnect = If(mask.AutoReconnect, .AutoReconnect, oldp.AutoReconnect)
+            .AutoRedial = If(mask.AutoRedial, .AutoRedial, oldp.AutoRedial)
+            .SuspendBackgroundNetworkTraffic = If(mask.SuspendBackgroundNetworkTraffic, .SuspendBackgroundNetworkTraffic, oldp.SuspendBackgroundNetworkTraffic)
             .AuthenticationLevel = If(mask.AuthenticationLevel, .AuthenticationLevel, oldp.AuthenticationLevel)
-            .TSGatewayEnabled = If(CBool(mask.TSGatewayEnabled), .TSGatewayEnabled, oldp.TSGatewayEnabled)
-            .TSGatewayAutoDetect = If(CBool(mask.TSGatewayAutoDetect), .TSGatewayAutoDetect, oldp.TSGatewayAutoDetect)
+            .TSGatewayEnabled = If(mask.TSGatewayEnabled, .TSGatewayEnabled, oldp.TSGatewayEnabled)
+            .TSGatewayAutoDetect = If(mask.TSGatewayAutoDetect, .TSGatewayAutoDetect, oldp.TSGatewayAutoDetect)
             .TSGatewayServer = If(mask.TSGatewayServer <> vbNullString, .TSGatewayServer, oldp.TSGatewayServer)
             .TSGatewayLogonAuthMethod = If(mask.TSGatewayLogonAuthMethod, .TSGatewayLogonAuthMethod, oldp.TSGatewayLogonAuthMethod)
             .TSGatewayUsername = If(mask.TSGatewayUsername <> vbNullString, .TSGatewayUsername, oldp.TSGatewayUsername)
             .TSGatewayDomain = If(mask.TSGatewayDomain <> vbNullString, .TSGatewayDomain, oldp.TSGatewayDomain)
-            .TSGatewayBypassForLocal = If(CBool(mask.TSGatewayBypassForLocal), .TSGatewayBypassForLocal, oldp.TSGatewayBypassForLocal)
-            .DisableCompression = If(CBool(mask.DisableCompression), .DisableCompression, oldp.DisableCompression)
-            .NetworkLevelAuthentication = If(CBool(mask.NetworkLevelAuthentication), .NetworkLevelAuthentication, oldp.NetworkLevelAuthentication)
-            ' The hue goes through CInt before CBool, so any nonzero hue in the mask selects the
-            ' UI colour.
-            .TabColorHue = If(CBool(CInt(mask.TabColorHue)), .TabColorHue, oldp.TabColorHue)
-            .ScaleDesktopMaintainAspectRatio = If(CBool(mask.ScaleDesktopMaintainAspectRatio), .ScaleDesktopMaintainAspectRatio, oldp.ScaleDesktopMaintainAspectRatio)
-            .ScriptEnabledBeforeConnecting = If(CBool(mask.ScriptEnabledBeforeConnecting), .ScriptEnabledBeforeConnecting, oldp.ScriptEnabledBeforeConnecting)
+            .TSGatewayBypassForLocal = If(mask.TSGatewayBypassForLocal, .TSGatewayBypassForLocal, oldp.TSGatewayBypassForLocal)
+            .DisableCompression = If(mask.DisableCompression, .DisableCompression, oldp.DisableCompression)
+            .NetworkLevelAuthentication = If(mask.NetworkLevelAuthentication, .NetworkLevelAuthentication, oldp.NetworkLevelAuthentication)
+            ' The hue goes through CBool, so any nonzero hue in the mask selects the UI colour.
+            .TabColorHue = If(CBool(mask.TabColorHue), .TabColorHue, oldp.TabColorHue)
+            .ScaleDesktopMaintainAspectRatio = If(mask.ScaleDesktopMaintainAspectRatio, .ScaleDesktopMaintainAspectRatio, oldp.ScaleDesktopMaintainAspectRatio)
+            .ScriptEnabledBeforeConnecting = If(mask.ScriptEnabledBeforeConnecting, .ScriptEnabledBeforeConnecting, oldp.ScriptEnabledBeforeConnecting)
             .ScriptBeforeConnecting = If(mask.ScriptBeforeConnecting <> vbNullString, .ScriptBeforeConnecting, oldp.ScriptBeforeConnecting)
-            .ScriptConnectAnywayOnError = If(CBool(mask.ScriptConnectAnywayOnError), .ScriptConnectAnywayOnError, oldp.ScriptConnectAnywayOnError)
-            .ScriptEnabledAfterConnected = If(CBool(mask.ScriptEnabledAfterConnected), .ScriptEnabledAfterConnected, oldp.ScriptEnabledAfterConnected)
+            .ScriptConnectAnywayOnError = If(mask.ScriptConnectAnywayOnError, .ScriptConnectAnywayOnError, oldp.ScriptConnectAnywayOnError)
+            .ScriptEnabledAfterConnected = If(mask.ScriptEnabledAfterConnected, .ScriptEnabledAfterConnected, oldp.ScriptEnabledAfterConnected)
             .ScriptAfterConnected = If(mask.ScriptAfterConnected <> vbNullString, .ScriptAfterConnected, oldp.ScriptAfterConnected)
-            .ScriptEnabledAfterDisconnected = If(CBool(mask.ScriptEnabledAfterDisconnected), .ScriptEnabledAfterDisconnected, oldp.ScriptEnabledAfterDisconnected)
+            .ScriptEnabledAfterDisconnected = If(mask.ScriptEnabledAfterDisconnected, .ScriptEnabledAfterDisconnected, oldp.ScriptEnabledAfterDisconnected)
             .ScriptAfterDisconnected = If(mask.ScriptAfterDisconnected <> vbNullString, .ScriptAfterDisconnected, oldp.ScriptAfterDisconnected)
-            .Notes = If(CBool(mask.Notes <> vbNullString), .Notes, oldp.Notes)
+            .Notes = If(mask.Notes <> vbNullString, .Notes, oldp.Notes)
         End With
         Return newp
     End Function
