@@ -97,7 +97,7 @@ Public Class AppSettingsFavoritesTests
 
         Settings.Load()
 
-        Assert.Equal(RDTConfigFileBase.SettingsLoadedFrom.Normal, DirectCast(Settings.Properties, RDTConfigFileBase).LoadedFrom)
+        Assert.Equal(RDTConfigFileBase.SettingsLoadedFrom.Normal, Settings.Properties.LoadedFrom)
         Assert.False(Settings.InitialErrorLoading)
         Assert.Equal(33, Settings.Properties.TabTitleLength)
     End Sub
@@ -187,7 +187,7 @@ Public Class AppSettingsFavoritesTests
 
         Settings.Load()
 
-        Assert.Equal(RDTConfigFileBase.SettingsLoadedFrom.History, DirectCast(Settings.Properties, RDTConfigFileBase).LoadedFrom)
+        Assert.Equal(RDTConfigFileBase.SettingsLoadedFrom.History, Settings.Properties.LoadedFrom)
         Assert.True(Settings.InitialErrorLoading)
         Assert.Equal(21, Settings.Properties.TabTitleLength)
         Assert.Contains("XmlException", ConfigErrorDialog.ErrorDetails)

@@ -22,7 +22,7 @@ Public Class RDPScreenCap
 
             If p.Parent Is Nothing Then
                 'Single screen mode
-                frmHelper.Size = CType(p, TabPanel.Page).GetPageGroupSize()
+                frmHelper.Size = p.GetPageGroupSize()
                 frmHelper.Location = New Point(0, 0)
                 frmHelper.Refresh()
                 frmHelper.Controls.Add(p)
@@ -42,7 +42,7 @@ Public Class RDPScreenCap
                 parent.SuspendLayout()
                 Try
                     parent.Controls.Remove(p)
-                    frmHelper.Size = CType(p, TabPanel.Page).GetPageGroupSize()
+                    frmHelper.Size = p.GetPageGroupSize()
                     frmHelper.Location = New Point(0, 0)
                     frmHelper.Refresh()
                     frmHelper.Controls.Add(p)

@@ -73,10 +73,10 @@ Partial Public Class RDTabsMain
             ' Legacy and default loads are saved at once so the file on disk is in the current
             ' format. A normal load bumps the save history, and is re-saved only if validation
             ' failed and backup data was restored.
-            If CType(AppSettings.Settings.Properties, AppSettings.RDTConfigFileBase).LoadedFrom = AppSettings.RDTConfigFileBase.SettingsLoadedFrom.Legacy Then
+            If AppSettings.Settings.Properties.LoadedFrom = AppSettings.RDTConfigFileBase.SettingsLoadedFrom.Legacy Then
                 AppSettings.Settings.Save()
                 log.AppendLine("RDTabsMain.New: Legacy settings saved.")
-            ElseIf CType(AppSettings.Settings.Properties, AppSettings.RDTConfigFileBase).LoadedFrom = AppSettings.RDTConfigFileBase.SettingsLoadedFrom.Defaults Then
+            ElseIf AppSettings.Settings.Properties.LoadedFrom = AppSettings.RDTConfigFileBase.SettingsLoadedFrom.Defaults Then
                 AppSettings.Settings.Save()
                 log.AppendLine("RDTabsMain.New: New settings file created.")
             Else

@@ -457,7 +457,7 @@ Partial Public Class RDTabsMain
 
             Try
                 Dim curVer As Version = New Version(Application.ProductVersion)
-                Dim downloadURL As String = NorveTec.RDTabs.Update.CheckForUpdate.DoBackgroundCheck(curVer.Major, curVer.Minor, curVer.Build, My.Settings.UpdateURL, CType(My.Application.CompiledPlatform, Integer))
+                Dim downloadURL As String = NorveTec.RDTabs.Update.CheckForUpdate.DoBackgroundCheck(curVer.Major, curVer.Minor, curVer.Build, My.Settings.UpdateURL, My.Application.CompiledPlatform)
                 ' An empty URL means no newer version, and the ready flag stays False.
                 If downloadURL.Length > 0 Then
                     Settings.Properties.Update_LastUpdateURL = downloadURL

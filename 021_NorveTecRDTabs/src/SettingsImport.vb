@@ -148,7 +148,7 @@ Public Class SettingsImport
                                 valueReader.XmlResolver = Nothing
                                 If AppSettings.Settings.PropertyType(propName) Is propType Then
                                     Try
-                                        Dim result As Object = CType(ser.Deserialize(valueReader), Object) ' Runtime binding so no exception is thrown if InvalidCastException
+                                        Dim result As Object = ser.Deserialize(valueReader) ' Kept as Object, so a result of the wrong type is caught by the type check below
                                         If result.GetType Is propType Then
                                             AppSettings.Settings.PropertyValue(propName) = result
                                         Else
