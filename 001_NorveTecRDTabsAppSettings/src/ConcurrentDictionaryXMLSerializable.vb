@@ -74,8 +74,7 @@ Public Class ConcurrentDictionaryXMLSerializable
 
         ' Iterate and write out the pairs. 
         For Each p As KeyValuePair(Of String, String) In Me.Dictionary
-            Dim x As New Pair(p.Key, p.Value)
-            xs.Serialize(writer, x, ns)
+            xs.Serialize(writer, New Pair(p.Key, p.Value), ns)
         Next
 
 

@@ -51,8 +51,7 @@ Imports System.Xml.Serialization
 
 	Public Overrides Function Clone() As Object
 		' Shallow copy: the clone shares the same dictionary.
-		Dim newPersistentStorage As PersistentStorage = DirectCast(MemberwiseClone(), PersistentStorage)
-		Return newPersistentStorage
+		Return MemberwiseClone()
 	End Function
 
 	Public Shared Sub Load()

@@ -160,8 +160,7 @@ Public Class RDTConfigFileTools
 
                             ' Deserialize the config class direct from the reader.
                             Dim xs As New System.Xml.Serialization.XmlSerializer(t, "")
-                            Dim result As RDTConfigFileBase = DirectCast(xs.Deserialize(xr), RDTConfigFileBase)
-                            Return result
+                            Return DirectCast(xs.Deserialize(xr), RDTConfigFileBase)
                         Else
                             Throw New ConfigFileInvalidConfigElementException()
                         End If

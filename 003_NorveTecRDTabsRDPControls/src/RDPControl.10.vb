@@ -49,10 +49,8 @@ Partial Public Class RDPControl
     If RDPVersion >= Enums.RDPVersionType.AX4 Then
       Try
 
-        Dim x As Integer = e.discReason
-
         ' Append MS error description to results
-        requestErrorReason = Me.DisconnectionErrorCodeToString(x, AxMsRdpClientTerminal.GetErrorDescription(e.discReason, 0))
+        requestErrorReason = Me.DisconnectionErrorCodeToString(e.discReason, AxMsRdpClientTerminal.GetErrorDescription(e.discReason, 0))
 
       Catch ex As Exception
 

@@ -189,8 +189,7 @@ Public Class Themes
     End If
 
     ' Hue is in degrees. Saturation and lightness are percentages, rounded by CInt.
-    Dim hslResult As New HSL(CInt(h), CInt(s * 100), CInt(l * 100))
-    Return hslResult
+    Return New HSL(CInt(h), CInt(s * 100), CInt(l * 100))
   End Function
 
 #Region "Properties"

@@ -782,8 +782,7 @@ Public Class RDTabPanelManager
 
     Private Sub RDP_BadConnection(ByVal sender As Object, ByVal e As RDPControlEventArgs_BadConnection)
         If AppSettings.Settings.Properties.RemoveServerFromMRUOnFailure AndAlso Not String.IsNullOrEmpty(e.ServerName) Then
-            Dim server As String = e.ServerName
-            AppSettings.MRU.Servers.Remove(server)
+            AppSettings.MRU.Servers.Remove(e.ServerName)
             AppSettings.MRU.Save()
         End If
     End Sub

@@ -279,9 +279,7 @@ Partial Public Class RDTabsMain
     Private Sub AddToFavoriteFolder(ByRef curMenuFolder As ToolStripMenuItem, ByRef curFavFolder As FavoritesFolder)
         If curFavFolder.Children IsNot Nothing Then
             For Each favoritesFolder In curFavFolder.Children
-                Dim localFavoritesFolder As FavoritesFolder = favoritesFolder
-
-                Dim toolStripMenuItemFolder As New ToolStripMenuItem_Folder(RDPConnectionProperties.EncodePathArray(localFavoritesFolder.PathArray), favoritesFolder.FolderName)
+                Dim toolStripMenuItemFolder As New ToolStripMenuItem_Folder(RDPConnectionProperties.EncodePathArray(favoritesFolder.PathArray), favoritesFolder.FolderName)
                 AddHandler toolStripMenuItemFolder.Click_ContextMenuOpened, AddressOf FolderHandler_Context
                 AddHandler toolStripMenuItemFolder.Click_LaunchFolder, AddressOf FolderHandler_Launch
                 toolStripMenuItemFolder.Image = New Icon(My.Resources.M_Folder, _iconSize).ToBitmap
