@@ -8,7 +8,7 @@ Imports Xunit
 Imports Fav = NorveTec.RDTabs.Favorites
 
 ''' <summary>
-''' Parts 001 (config files in the user's config folder) and 002 (favorites export / import dialogs).
+''' The AppSettings part (config files in the user's config folder) and the Favorites part (favorites export / import dialogs).
 ''' </summary>
 Public Class AppSettingsFavoritesTests
 

@@ -7,7 +7,7 @@ Imports Xunit
 Imports NorveTec.Tests.MainToolsTests
 
 ''' <summary>
-''' The main window (021) started as Main starts it, driven through its menus and its tab manager.
+''' The main window (RDTabs) started as Main starts it, driven through its menus and its tab manager.
 ''' </summary>
 Public Class MainProgramTests
 

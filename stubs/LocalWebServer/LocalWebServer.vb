@@ -1,6 +1,6 @@
 ' Stand-in for the two web services RD Tabs talks to, which cannot be reached from here: the
-' update check (part 011, address in My.Settings.UpdateURL) and the error report receiver
-' (part 013, address in the report URL setting). A small HttpListener server on 127.0.0.1.
+' update check (the Update part, address in My.Settings.UpdateURL) and the error report receiver
+' (the ErrorReporter part, address in the report URL setting). A small HttpListener server on 127.0.0.1.
 '
 '   LocalWebServer.exe PORT LATEST_VERSION [REPORT_FOLDER]
 '

@@ -1,5 +1,5 @@
 ' Stand-in for the SecurityDriven.Inferno library, which the package registry does not serve.
-' It holds only what the RDTSX archive code (part 016) calls: Kdf.PBKDF2, a DeriveBytes that
+' It holds only what the RDTSX archive code (the ImportExport part) calls: Kdf.PBKDF2, a DeriveBytes that
 ' derives key bytes from a password, salt and iteration count with the HMAC the given factory
 ' makes (HMAC.Create gives HMAC-SHA1), done by the framework's Rfc2898DeriveBytes; and the
 ' Extensions ToBytes / FromBytes, which turn a String into its UTF-16LE bytes and back.
