@@ -1,5 +1,4 @@
 Imports System.ComponentModel
-Imports System.Runtime.InteropServices
 Imports NorveTec.Windows
 Imports NorveTec.Windows.DetectUAC
 
